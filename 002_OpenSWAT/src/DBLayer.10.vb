@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports MapWinUtility
-Imports System.Data.OleDb 'Requires reference to Microsoft.NET\Framework\v2.0.50727\System.Data.dll
+Imports OleDbStandIn 'Requires reference to Microsoft.NET\Framework\v2.0.50727\System.Data.dll
 
 Partial Module DBLayer
 

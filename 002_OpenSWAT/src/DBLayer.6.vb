@@ -6,7 +6,7 @@ Imports System.Data.SQLite
 Imports atcUtility.modFile
 Imports MapWinUtility
 Imports D4EM.Data
-Imports System.Data.OleDb
+Imports OleDbStandIn
 Imports D4EM.Data.LayerSpecs
 
 Partial Module DBLayer

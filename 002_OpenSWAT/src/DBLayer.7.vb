@@ -575,16 +575,16 @@ Partial Module DBLayer
         '       MEAN_SLOPE is the percentage value of the mean slope
         '       AREA is the area of the managed unit
         Dim conn As String
-        Dim CNNN As System.Data.OleDb.OleDbConnection
+        Dim CNNN As OleDbStandIn.OleDbConnection
         conn = ConString
-        CNNN = New System.Data.OleDb.OleDbConnection(conn)
+        CNNN = New OleDbStandIn.OleDbConnection(conn)
         CNNN.Open()
         Dim sql As String
         sql = "INSERT INTO slope" & _
         "( GRIDCODE , SUBBASIN, LU_NUM , LU_CODE ,SOIL_NUM ,SOIL_CODE, SLOPE_NUM, SLOPE_CODE ,MEAN_SLOPE ,AREA  ) " & _
         "VALUES ( ? , ?, ?, ?, ?, ?, ?, ?, ?, ? )"
-        Dim CMD As System.Data.OleDb.OleDbCommand
-        CMD = New System.Data.OleDb.OleDbCommand(sql, CNNN)
+        Dim CMD As OleDbStandIn.OleDbCommand
+        CMD = New OleDbStandIn.OleDbCommand(sql, CNNN)
         ' OleDb binds parameters by position, not by name, so these AddWithValue calls must stay
         ' in the same order as the column list and the ? placeholders in the INSERT. The @ names
         ' serve only as labels.
@@ -615,9 +615,9 @@ Partial Module DBLayer
         '      CODE #?
 
         Dim conn As String
-        Dim CNNN As System.Data.OleDb.OleDbConnection
+        Dim CNNN As OleDbStandIn.OleDbConnection
         conn = ConString
-        CNNN = New System.Data.OleDb.OleDbConnection(conn)
+        CNNN = New OleDbStandIn.OleDbConnection(conn)
         CNNN.Open()
         Dim sql As String
         sql = "INSERT INTO autooutpar" & _
@@ -625,8 +625,8 @@ Partial Module DBLayer
         " PARAMETER       , CODE )" & _
         " Values (?   ,? )"
 
-        Dim CMD As System.Data.OleDb.OleDbCommand
-        CMD = New System.Data.OleDb.OleDbCommand(sql, CNNN)
+        Dim CMD As OleDbStandIn.OleDbCommand
+        CMD = New OleDbStandIn.OleDbCommand(sql, CNNN)
         ' A Nothing PARAMETER is stored as an empty string.
         CMD.Parameters.AddWithValue("@PARAMETER", If(PARAMETER, String.Empty))
         CMD.Parameters.AddWithValue("@CODE", CODE)
@@ -651,9 +651,9 @@ Partial Module DBLayer
         'SENSGRP ?
 
         Dim conn As String
-        Dim CNNN As System.Data.OleDb.OleDbConnection
+        Dim CNNN As OleDbStandIn.OleDbConnection
         conn = ConString
-        CNNN = New System.Data.OleDb.OleDbConnection(conn)
+        CNNN = New OleDbStandIn.OleDbConnection(conn)
         CNNN.Open()
         Dim sql As String
         sql = "INSERT INTO autoinpar" & _
@@ -664,8 +664,8 @@ Partial Module DBLayer
         "        SENSGRP    ) " & _
         "Values (?  ,?  ,?  ,?  ,?  ,?  ,? )"
 
-        Dim CMD As System.Data.OleDb.OleDbCommand
-        CMD = New System.Data.OleDb.OleDbCommand(sql, CNNN)
+        Dim CMD As OleDbStandIn.OleDbCommand
+        CMD = New OleDbStandIn.OleDbCommand(sql, CNNN)
         ' As in AddSlope, the order of these seven parameters must match the placeholders in the
         ' INSERT, because OleDb ignores the names.
         CMD.Parameters.AddWithValue("@PARAMETER", If(PARAMETER, String.Empty))

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System
-Imports System.Data.OleDb
+Imports OleDbStandIn
 Imports System.Data
 Imports ADODB
 Imports ADOX

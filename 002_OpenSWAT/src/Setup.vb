@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports System.IO
-Imports System.Data.OleDb
+Imports OleDbStandIn
 Imports ADOX
 Imports ADODB
 Imports MapWinGIS

@@ -8,7 +8,7 @@ Imports MapWinGeoProc
 Imports atcUtility
 Imports atcMwGisUtility.GisUtil
 Imports D4EM.Data
-Imports System.Data.OleDb
+Imports OleDbStandIn
 Imports System.Xml
 
 Module Util

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 Imports System
-Imports System.Data.OleDb
+Imports OleDbStandIn
 Imports System.Data.SqlClient
 Imports System.Collections
 

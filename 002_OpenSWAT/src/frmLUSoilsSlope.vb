@@ -7,7 +7,7 @@ Imports MapWinGIS
 Imports MapWinInterfaces
 Imports System
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDbStandIn
 Imports System.Math
 Imports ADODB
 

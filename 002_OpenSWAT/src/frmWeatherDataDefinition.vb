@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDbStandIn
 Imports MapWinUtility
 
 ''' <summary>
@@ -64,11 +64,11 @@ Public Class frmWeatherDataDefinition
                 End If
 
                 Dim ds As New DataSet
-                Dim daWgn As OleDb.OleDbDataAdapter
-                Dim daMet As OleDb.OleDbDataAdapter
+                Dim daWgn As OleDbStandIn.OleDbDataAdapter
+                Dim daMet As OleDbStandIn.OleDbDataAdapter
                 Dim sqlWgn As String
                 Dim sqlMet As String
-                Dim Connection As OleDb.OleDbConnection
+                Dim Connection As OleDbStandIn.OleDbConnection
                 Dim strConnection As String
 
                 Try
@@ -78,12 +78,12 @@ Public Class frmWeatherDataDefinition
                     strConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
                                                 System.IO.Path.GetDirectoryName(g_OSCfg.US_SoilsDatabasePath) & "\Weather" _
                                                 & ";Extended Properties=dBase IV"
-                    Connection = New OleDb.OleDbConnection(strConnection)
+                    Connection = New OleDbStandIn.OleDbConnection(strConnection)
                     Connection.Open()
 
                     ' Read the locations table
                     sqlWgn = "SELECT STATION,WLATITUDE,WLONGITUDE, WELEV  FROM Statwgn"
-                    daWgn = New OleDb.OleDbDataAdapter(sqlWgn, Connection)
+                    daWgn = New OleDbStandIn.OleDbDataAdapter(sqlWgn, Connection)
                     daWgn.Fill(ds, "tableData")
 
                     Dim CurStn As Integer = 0
@@ -237,7 +237,7 @@ Public Class frmWeatherDataDefinition
             strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sFolderName & ";Extended Properties=dBase IV"
 
             Dim Connection As New OleDbConnection(strConn)
-            Dim Adaptre As OleDb.OleDbDataAdapter
+            Dim Adaptre As OleDbStandIn.OleDbDataAdapter
             Dim dSet As DataSet
             Dim sSelect As String
 
@@ -261,7 +261,7 @@ Public Class frmWeatherDataDefinition
             Else
                 sSelect = "SELECT NAME, XPR, YPR, ELEVATION FROM [" & Replace(sFileName, "]", "]]") & "]"
             End If
-            Adaptre = New OleDb.OleDbDataAdapter(sSelect, Connection)
+            Adaptre = New OleDbStandIn.OleDbDataAdapter(sSelect, Connection)
             Adaptre.Fill(dSet, "tableData")
 
             ' Read the locations table

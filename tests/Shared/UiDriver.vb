@@ -1,0 +1,81 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' The plug-ins' jobs share global state: their tests run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Answers the windows a job opens (forms shown with ShowDialog, message boxes) while the test's
+''' own thread waits inside them: a WinForms timer on that thread hands each newly visible window
+''' once to the test's answer. A window left open for a minute is closed, so that no test hangs.
+''' </summary>
+Public Class UiDriver
+    Implements IDisposable
+
+    Private WithEvents Clock As New Timer With {.Interval = 150}
+    Private ReadOnly Answer As Action(Of Form)
+    Private ReadOnly FirstSeen As New Dictionary(Of Form, Date)
+    ''' <summary>Every window seen, as "type|caption|message text".</summary>
+    Public ReadOnly Seen As New List(Of String)
+
+    Public Sub New(ByVal answer As Action(Of Form))
+        Me.Answer = answer
+        Clock.Start()
+    End Sub
+
+    Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.Visible OrElse f.IsDisposed Then Continue For
+            If Not FirstSeen.ContainsKey(f) Then
+                FirstSeen(f) = Now
+                Seen.Add(f.GetType().Name & "|" & f.Text & "|" & MessageText(f))
+                Dim target As Form = f
+                f.BeginInvoke(New MethodInvoker(Sub() Answer(target)))
+            ElseIf (Now - FirstSeen(f)).TotalSeconds > 60 Then
+                Seen.Add("timed out|" & f.Text)
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>The text of a message box; "" for other windows.</summary>
+    Public Shared Function MessageText(ByVal f As Form) As String
+        Dim fld As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If fld Is Nothing Then Return ""
+        Return CStr(fld.GetValue(f))
+    End Function
+
+    ''' <summary>Clicks the button whose caption (without "&amp;") is the given text.</summary>
+    Public Shared Sub Click(ByVal f As Form, ByVal caption As String)
+        Dim b As Button = Controls(Of Button)(f).First(Function(x) x.Text.Replace("&", "") = caption)
+        b.PerformClick()
+    End Sub
+
+    ''' <summary>The control of that name anywhere on the form.</summary>
+    Public Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
+        Return Controls(Of T)(f).First(Function(x) x.Name = name)
+    End Function
+
+    Public Shared Function Controls(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
+        Dim found As New List(Of T)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T Then found.Add(CType(c, T))
+            found.AddRange(Controls(Of T)(c))
+        Next
+        Return found
+    End Function
+
+    ''' <summary>A message box gets its first button (OK or Yes); any other window is closed.</summary>
+    Public Shared Sub Dismiss(ByVal f As Form)
+        If MessageText(f) <> "" OrElse f.GetType().Name = "MessageBoxForm" Then
+            Controls(Of Button)(f).First().PerformClick()
+        Else
+            f.Close()
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Clock.Stop()
+        Clock.Dispose()
+    End Sub
+End Class
