@@ -88,6 +88,8 @@ Partial Module GWLFUtilities
         Dim ext As New MapWinGIS.Extents
         Dim aryShapes As Object = Nothing
         LayerHndl = g_MapWin.Layers.CurrentLayer
+        ' A basin selection made before may still be listed; only the shapes under this click count.
+        SelectedShapes.Clear()
         Try
             ' The box reaches Buffer pixels on each side of the click, converted to map units. Any
             ' shape that touches it is selected.
@@ -107,17 +109,18 @@ Partial Module GWLFUtilities
         Catch ex As Exception
 
         End Try
+        ' ToolItemName holds the full item names that ItemClicked sets for point-source editing.
         If SelectedShapes.Count > 0 Then
-            If ToolItemName = "MenuPtSrcEdit" Or ToolItemName = "EditPtSources" Then
+            If ToolItemName = "GWLF_MenuPtSrcEdit" Or ToolItemName = "GWLF_EditPtSources" Then
                 SelectedPtSource()
             End If
         Else
             MsgBox("Could not select point in " & g_MapWin.Layers(LayerHndl).Name & " .", MsgBoxStyle.Exclamation, "No Shapes Selected")
         End If
-        If ToolItemName = "EditPtSources" Then
+        If ToolItemName = "GWLF_EditPtSources" Then
             ResetButtonSettings()
         End If
-        If ToolItemName = "MenuPtSrcEdit" Then
+        If ToolItemName = "GWLF_MenuPtSrcEdit" Then
             ResetMenuSettings()
         End If
         ' The selection only lasts for the SelectedPtSource call and is cleared on every path.
@@ -175,10 +178,11 @@ Partial Module GWLFUtilities
                 ClipSfName = Path.Combine(Path.GetDirectoryName(SfToClipPath), Path.GetFileNameWithoutExtension(SfToClipPath))
                 newShpfile = New Shapefile
                 newSFok = newShpfile.CreateNew(SfClipPath, ShpfileType.SHP_POLYGON)
-                FilewithExt = Path.GetFileNameWithoutExtension(SfToClipPath) & ".prj"
+                ' The .prj beside the source goes beside the clip.
+                FilewithExt = Path.ChangeExtension(SfToClipPath, ".prj")
                 Dim fileExists As Boolean = IO.File.Exists(FilewithExt)
                 If fileExists = True Then
-                    FileCopy(FilewithExt, IO.Path.GetFileNameWithoutExtension(SfClipPath) & ".prj")
+                    FileCopy(FilewithExt, IO.Path.ChangeExtension(SfClipPath, ".prj"))
                 End If
                 If newSFok = True Then
                     newSFok = newShpfile.StartEditingShapes(True)
@@ -247,6 +251,7 @@ Partial Module GWLFUtilities
                 File.Delete(BaseFileName & ".shx")
                 File.Delete(BaseFileName & ".dbf")
                 File.Delete(BaseFileName & ".prj")
+                File.Delete(BaseFileName & ".cpg")
                 ' Deleting a file that does not exist does not throw, but any other error stops
                 ' the remaining deletes silently.
                 File.Delete(BaseFileName & ".mwsr")
@@ -493,9 +498,11 @@ Partial Module GWLFUtilities
     Private Sub CopyGridFiles(ByVal ClipFileName As String)
         'Function to copy clipped grid files to data sub-directory of output folder
         Dim SourceGridPath As String = ClipPath & ClipFileName & BasinID & ".bgd"
+        ' The slope clip is a GeoTIFF; the other clips are .bgd.
+        If Not IO.File.Exists(SourceGridPath) Then SourceGridPath = IO.Path.ChangeExtension(SourceGridPath, ".tif")
         ' The file is overwritten if present. The Grids folder under CopyFilePath must already
         ' exist.
-        IO.File.Copy(SourceGridPath, CopyFilePath & "Grids\" & ClipFileName & BasinID & ".bgd", True)
+        IO.File.Copy(SourceGridPath, CopyFilePath & "Grids\" & IO.Path.GetFileName(SourceGridPath), True)
     End Sub
 #End Region
 End Module

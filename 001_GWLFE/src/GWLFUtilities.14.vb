@@ -26,8 +26,9 @@ Partial Module GWLFUtilities
         Dim ReclassCompleted As Boolean = False
         Dim Extension As String
 
-        ' NewLanduse is emptied first so that the count check after the dialog sees only entries
-        ' from this run.
+        ' Both lists are emptied first so that the count check after the dialog sees only values
+        ' and entries from this run.
+        PublicVariables.OldLanduse.Clear()
         PublicVariables.NewLanduse.Clear()
 
         ' If the grid cannot be opened, nothing else happens and no message is shown.
@@ -53,7 +54,7 @@ Partial Module GWLFUtilities
                     g_MapWin.StatusBar.ShowProgressBar = True
                     g_MapWin.StatusBar(2).Text = "Obtaining grid values..."
                     g_MapWin.StatusBar.ProgressBarValue = 0
-                    g_MapWin.View.CursorMode = tkCursor.crsrWait
+                    g_MapWin.View.MapCursor = tkCursor.crsrWait
 
                     ' Every cell is read one at a time, so the running time grows with rows times
                     ' columns.
@@ -79,7 +80,7 @@ Partial Module GWLFUtilities
                     g_MapWin.StatusBar.ShowProgressBar = False
                     g_MapWin.StatusBar(2).Text = ""
                     g_MapWin.StatusBar.ProgressBarValue = 0
-                    g_MapWin.View.CursorMode = tkCursor.crsrMapDefault
+                    g_MapWin.View.MapCursor = tkCursor.crsrMapDefault
 
                     ' Sorting fixes the order of both the dialog rows and NewLanduse, so
                     ' NewLanduse(i) is read as the new code for OldLanduse(i).

@@ -16,9 +16,10 @@ Partial Module GWLFUtilities
         FileFilterString = "Point Sources"
 
         ' The form starts from the current point-source path and returns the user's choice through
-        ' PtSrcDbfPath, which then replaces the global.
+        ' PtSrcDbfPath, which then replaces the global. A cancelled form returns its "Canceled"
+        ' default, which keeps the current path.
         MyForm.OpenChangeForm(PublicVariables.PtSrcDbfPath)
-        PublicVariables.PtSrcDbfPath = MyForm.PtSrcDbfPath
+        If MyForm.PtSrcDbfPath <> "Canceled" Then PublicVariables.PtSrcDbfPath = MyForm.PtSrcDbfPath
         ' The settings file is rewritten only when the chosen file exists. A cancelled or invalid
         ' choice leaves the earlier settings file untouched.
         If System.IO.File.Exists(PublicVariables.PtSrcDbfPath) = True Then
@@ -89,9 +90,9 @@ Partial Module GWLFUtilities
                 End If
                 If System.IO.Directory.Exists(PublicVariables.WxDirPath) Then
                     Dim TempFiles As String()
-                    ' Only files matching "sta*.csv" count as station data. A directory holding
-                    ' only other files is reported as empty.
-                    TempFiles = System.IO.Directory.GetFiles(PublicVariables.WxDirPath, "sta*.csv")
+                    ' Only files matching "sta*.csv", in any letter case, count as station data. A
+                    ' directory holding only other files is reported as empty.
+                    TempFiles = Array.FindAll(System.IO.Directory.GetFiles(PublicVariables.WxDirPath, "*.csv"), Function(f) System.IO.Path.GetFileName(f).ToLower.StartsWith("sta"))
                     If TempFiles.GetLength(0) = 0 Then
                         PublicVariables.ErrorList.Add("Major Problem Encountered: The Weather directory is empty. No weather data files were found. GWLF-E will not run.")
                         PublicVariables.MajorErrs = True

@@ -36,8 +36,8 @@ Partial Module GWLFUtilities
             MinorErrs = True
         End If
         ' Value is indexed column first, then row.
-        For L = 0 To LuRows
-            For LL = 0 To LuCols
+        For L = 0 To LuRows - 1
+            For LL = 0 To LuCols - 1
                 LuValue = LuGrid.Value(LL, L)
                 ' NoData cells are skipped, so a grid holding only NoData passes.
                 If LuValue <> LuNoData Then
@@ -317,9 +317,9 @@ Partial Module GWLFUtilities
                 Year = Line1(2)
                 Dim DayUnits As String = Line1(3).ToUpper
                 ' Month holds the parameter column of the tmax row, not a month, and only that
-                ' row's parameter is tested.
-                If Month.ToLower <> "tmax" And Month <> "tmin" And Month <> "prec" Then
-                    ErrorList.Add("Major Problem Encountered: Data header format in weather file " & WxFl & " at line " & LnCnt.ToString & " is incorrect at year " & Year.ToString & ". It should be TMAX, TMIN, PREC. GWLF-E will not run.")
+                ' row's parameter is tested against the names the files hold.
+                If Month.ToLower <> "tmax" And Month <> "tmin" And Month <> "prcp" Then
+                    ErrorList.Add("Major Problem Encountered: Data header format in weather file " & WxFl & " at line " & LnCnt.ToString & " is incorrect at year " & Year.ToString & ". It should be TMAX, TMIN, PRCP. GWLF-E will not run.")
                     MajorErrs = True
                 End If
                 ' The year is tested after conversion, so leading zeros are lost: "02005" passes

@@ -37,9 +37,8 @@ Partial Module GWLFUtilities
         With pTbl
             bOpen = .Open(BasinTabPath)
             If bOpen Then
-                ' The field count is taken before any insert. Each new field's position is this
-                ' original count plus a fixed offset from 1 to 6, whichever other fields are
-                ' added.
+                ' The field count is taken before any insert. Each new field is appended after
+                ' the last field (0-based index NumFields) and then zero-filled there.
                 NumFlds = .NumFields
                 For i = 0 To .NumFields - 1
                     ' If two fields share a name, the later index wins.
@@ -69,12 +68,12 @@ Partial Module GWLFUtilities
                     SedF.Name = "SED_TON"
                     SedF.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                     SedF.Precision = 3
-                    bl = .EditInsertField(SedF, (NumFlds + 1))
+                    bl = .EditInsertField(SedF, .NumFields)
                     If bl Then
                         ' Runs only if the insert succeeded. It does nothing on a table with no
                         ' rows.
                         For nms = 0 To .NumRows - 1
-                            .EditCellValue(NumFlds + 1, nms, 0.0#)
+                            .EditCellValue(.NumFields - 1, nms, 0.0#)
                         Next
                     End If
                 End If
@@ -82,10 +81,10 @@ Partial Module GWLFUtilities
                     NF.Name = "TOTN_KG"
                     NF.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                     NF.Precision = 3
-                    bl = .EditInsertField(NF, (NumFlds + 2))
+                    bl = .EditInsertField(NF, .NumFields)
                     If bl Then
                         For nms = 0 To .NumRows - 1
-                            .EditCellValue(NumFlds + 2, nms, 0.0#)
+                            .EditCellValue(.NumFields - 1, nms, 0.0#)
                         Next
                     End If
                 End If
@@ -93,10 +92,10 @@ Partial Module GWLFUtilities
                     PF.Name = "TOTP_KG"
                     PF.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                     PF.Precision = 3
-                    bl = .EditInsertField(PF, (NumFlds + 3))
+                    bl = .EditInsertField(PF, .NumFields)
                     If bl Then
                         For nms = 0 To .NumRows - 1
-                            .EditCellValue(NumFlds + 3, nms, 0.0#)
+                            .EditCellValue(.NumFields - 1, nms, 0.0#)
                         Next
                     End If
                 End If
@@ -104,10 +103,10 @@ Partial Module GWLFUtilities
                     SedFHa.Name = "SED_TON_HA"
                     SedFHa.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                     SedFHa.Precision = 3
-                    bl = .EditInsertField(SedFHa, (NumFlds + 4))
+                    bl = .EditInsertField(SedFHa, .NumFields)
                     If bl Then
                         For nms = 0 To .NumRows - 1
-                            .EditCellValue(NumFlds + 4, nms, 0.0#)
+                            .EditCellValue(.NumFields - 1, nms, 0.0#)
                         Next
                     End If
                 End If
@@ -115,10 +114,10 @@ Partial Module GWLFUtilities
                     NFHa.Name = "TOTN_KG_HA"
                     NFHa.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                     NFHa.Precision = 3
-                    bl = .EditInsertField(NFHa, (NumFlds + 5))
+                    bl = .EditInsertField(NFHa, .NumFields)
                     If bl Then
                         For nms = 0 To .NumRows - 1
-                            .EditCellValue(NumFlds + 5, nms, 0.0#)
+                            .EditCellValue(.NumFields - 1, nms, 0.0#)
                         Next
                     End If
                 End If
@@ -126,10 +125,10 @@ Partial Module GWLFUtilities
                     PFHa.Name = "TOTP_KG_HA"
                     PFHa.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                     PFHa.Precision = 3
-                    bl = .EditInsertField(PFHa, (NumFlds + 6))
+                    bl = .EditInsertField(PFHa, .NumFields)
                     If bl Then
                         For nms = 0 To .NumRows - 1
-                            .EditCellValue(NumFlds + 6, nms, 0.0#)
+                            .EditCellValue(.NumFields - 1, nms, 0.0#)
                         Next
                     End If
                 End If

@@ -209,14 +209,16 @@ Partial Module GWLFUtilities
             If UnpavedFlag = 1 Then
                 ' Clip file names and the column name both use BasinID. Two selected basins with
                 ' the same ID therefore share the same file names.
-                Dim upflnm = ClipPath & "upcovclip" & BasinID & ".shp"
+                ' UnpavedRdArea reads the clip under this name.
+                Dim upflnm = ClipPath & "unpavedclip" & BasinID & ".shp"
                 ClipShapeFiles(UnpavedShapeFile.Filename, upflnm, BasinPoly, unpvdIndx)
             End If
             LUClipper = ClipPath & "luCov" & BasinID & ".bgd"
             ClipGridFiles(LandUseGrd.Filename, LUClipper, BasinPoly, luIndx)
             ' This call sits after the clips and after the reset of LuArea17 and UnpavedRdLen, and
-            ' before the sum. LuArea17 is not assigned anywhere else in this method.
-            If UnpavedFlag = 1 Then Call UnpavedRdArea()
+            ' before the sum. UnpavedRdArea leaves the road area in LuArea11, which the grid count
+            ' below reuses for Emergent Wetland, so the Unpaved Roads row takes it over first.
+            If UnpavedFlag = 1 Then Call UnpavedRdArea() : LuArea17 = LuArea11
             Dim LUClpGrd As MapWinGIS.Grid = ClipGrid
             LUClpGrd.Open(LUClipper, MapWinGIS.GridDataType.UnknownDataType)
 

@@ -34,8 +34,9 @@ Partial Module GWLFUtilities
                 Exit Sub
             End If
 
+            ' Any one name that differs from the land cover layout rejects the file.
             If _
-                    .Field(1).Name <> "Landuse" And .CellValue(1, 0) <> "Water Bodies" And .CellValue(1, 1) <> "Low Development" And .CellValue(1, 2) <> "High Development" And .CellValue(1, 3) <> "Hay/Pasture" And .CellValue(1, 4) <> "Row Crops" And .CellValue(1, 5) <> "Coniferous Forest" And .CellValue(1, 6) <> "Mixed Forest" And .CellValue(1, 7) <> "Deciduous Forest" And .CellValue(1, 8) <> "Woody Wetland" And .CellValue(1, 9) <> "Emergent Wetland" And .CellValue(1, 10) <> "Coal Mines" And .CellValue(1, 11) <> "Turf/Golf" And .CellValue(1, 12) <> "Unpaved Roads" And .CellValue(1, 13) <> "Total" Then
+                    .Field(1).Name <> "Landuse" Or .CellValue(1, 0) <> "Water Bodies" Or .CellValue(1, 1) <> "Low Development" Or .CellValue(1, 2) <> "High Development" Or .CellValue(1, 3) <> "Hay/Pasture" Or .CellValue(1, 4) <> "Row Crops" Or .CellValue(1, 5) <> "Coniferous Forest" Or .CellValue(1, 6) <> "Mixed Forest" Or .CellValue(1, 7) <> "Deciduous Forest" Or .CellValue(1, 8) <> "Woody Wetland" Or .CellValue(1, 9) <> "Emergent Wetland" Or .CellValue(1, 10) <> "Coal Mines" Or .CellValue(1, 11) <> "Turf/Golf" Or .CellValue(1, 12) <> "Unpaved Roads" Or .CellValue(1, 13) <> "Total" Then
                 MsgBox("This file does not appear to be a land cover file. Please check the file that was selected for correct data.", MsgBoxStyle.Exclamation, "Not Land Cover File")
                 Exit Sub
             End If

@@ -985,10 +985,11 @@ Partial Module GWLFUtilities
                             g_MapWin.StatusBar.Item(2).Text = "Basin: " & BasinID & " Clearing temporary files..."
 
                             ' Each basin's temporary files are deleted before the next basin
-                            ' starts. The first file that throws stops the deletion of the rest of
-                            ' that list, and the error is ignored.
+                            ' starts, the GeoTIFF clips (DEM, slope, flow grids) with the .bgd ones.
+                            ' The first file that throws stops the deletion of the rest of that
+                            ' list, and the error is ignored.
                             shpFiles = Directory.GetFiles(ClipPath, "*.shp")
-                            grdFiles = Directory.GetFiles(ClipPath, "*.bgd")
+                            grdFiles = Directory.GetFiles(ClipPath, "*.bgd").Concat(Directory.GetFiles(ClipPath, "*.tif")).ToArray
 
                             Try
                                 For Each piter In shpFiles
@@ -1084,7 +1085,7 @@ Processing_Stopped:
                     'delete the grid files if the directory still exists
                     If Directory.Exists(ClipPath) Then
 
-                        grdFiles = Directory.GetFiles(ClipPath, "*.bgd")
+                        grdFiles = Directory.GetFiles(ClipPath, "*.bgd").Concat(Directory.GetFiles(ClipPath, "*.tif")).ToArray
 
                         Try
                             For Each piter2 In grdFiles

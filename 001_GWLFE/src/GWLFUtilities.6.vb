@@ -412,13 +412,13 @@ Partial Module GWLFUtilities
             End If
         ElseIf Lu = 14 Then
             If HygGrp = "A" Then
-                CN13 = 20
+                CN14 = 20
             ElseIf HygGrp = "B" Then
-                CN13 = 20
+                CN14 = 20
             ElseIf HygGrp = "C" Then
-                CN13 = 20
+                CN14 = 20
             ElseIf HygGrp = "D" Then
-                CN13 = 20
+                CN14 = 20
             End If
         ElseIf Lu = 15 Then
             If HygGrp = "A" Then

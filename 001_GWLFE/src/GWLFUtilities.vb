@@ -455,8 +455,10 @@ CheckErrors:
             If System.IO.File.Exists(ExtractPath) Then
                 AddShapeFileLayer(ExtractPath, "Water Extraction", 15)
             End If
+            ' PointSrcFlag = 1 lets WriteWxPtSrcDbfPaths build the rows of a new point-source table.
             If System.IO.File.Exists(PtSrcPath) Then
                 AddShapeFileLayer(PtSrcPath, "Point Sources", 16)
+                PointSrcFlag = 1
             End If
             If System.IO.File.Exists(AFOsPath) Then
                 AddShapeFileLayer(AFOsPath, "AFOs", 17)

@@ -101,6 +101,7 @@ Public Class PlugIn
         g_MapWin.Menus.AddMenu("GWLF_MenuSpacer2", pGWLFMenuName, Mnuitem, "-")
         AddedMenues.Push("GWLF_MenuEditing")
         AddedMenues.Push("GWLF_MenuPtSrcEdit")
+        AddedMenues.Push("GWLF_MenuReclassifyLu")
         AddedMenues.Push("GWLF_MenuCheckLayerDat")
         AddedMenues.Push("GWLF_MenuCheckLayerAlign")
         AddedMenues.Push("GWLF_MenuCheckWxDat")
@@ -167,8 +168,7 @@ Public Class PlugIn
         End If
         g_MapWin.Menus("GWLF_MenuAnalyze").Enabled = False
         ' GWLF_MenuAnalyze stays disabled until ShapesSelected sees at least one selected basin or
-        ' result shape.
-        AddedMenues.Push("GWLF_MenuAnalyze")
+        ' result shape. Its name was pushed with its group above.
         Dim GWLFBasins16 As Bitmap
         Dim newButt As MapWindow.Interfaces.ToolbarButton
         Dim MyIcon As Icon
@@ -284,8 +284,8 @@ Public Class PlugIn
             End With
             While AddedMenues.Count > 0
                 Try
-                    ' Each Remove has its own Try, so a name pushed twice (GWLF_MenuAnalyze) or
-                    ' already gone does not stop the rest from being removed.
+                    ' Each Remove has its own Try, so a name already gone does not stop the rest
+                    ' from being removed.
                     g_MapWin.Menus.Remove(AddedMenues.Pop.ToString)
                 Catch ex As Exception
 
@@ -927,8 +927,9 @@ Public Class PlugIn
             End If
 
             ' The .mwdat settings file sits beside the project file and shares its name, e.g.
-            ' "ohio.mwprj" becomes "ohio.mwdat".
-            DataFile = LCase(Replace(g_MapWin.Project.FileName, ".mwprj", ".mwdat"))
+            ' "ohio.mwprj" becomes "ohio.mwdat". Paths keep their case, which matters where file
+            ' names are case-sensitive.
+            DataFile = Replace(g_MapWin.Project.FileName, ".mwprj", ".mwdat")
 
             FullDbfFilePath = Nothing     'Initialize variable before checking if file exists
             If File.Exists(DataFile) Then
@@ -966,9 +967,8 @@ Public Class PlugIn
                         TextLine = DataReader.ReadLine()
                         TextNo += 1
                         If TextNo = 1 Then
-                            ' If the tag text is missing, Replace leaves the whole line in place,
-                            ' and LCase lowercases the whole path.
-                            WxDirPath = LCase(Replace(TextLine, "[WeatherFiles] = ", ""))
+                            ' If the tag text is missing, Replace leaves the whole line in place.
+                            WxDirPath = Replace(TextLine, "[WeatherFiles] = ", "")
                             ' In Visual Basic, comparing a String to Nothing with = is also True
                             ' for an empty string, so a bare "[WeatherFiles] = " line ends up as
                             ' "".
@@ -976,18 +976,19 @@ Public Class PlugIn
                                 WxDirPath = ""
                             Else
                                 ' A path with an extension is taken as a WDM file; otherwise it is
-                                ' treated as a weather directory, and a missing directory only
-                                ' raises a message.
+                                ' treated as a weather directory (WDMFile "" marks csv weather), and
+                                ' a missing directory only raises a message.
                                 If Path.HasExtension(WxDirPath) Then
                                     WDMFile = WxDirPath
                                 Else
+                                    WDMFile = ""
                                     If Directory.Exists(WxDirPath) = False Then
                                         Call MsgBox("Weather directory " & WxDirPath & " could not be found.", MsgBoxStyle.Information, "Weather Directory Not Found")
                                     End If
                                 End If
                             End If
                         ElseIf TextNo = 2 Then
-                            FullDbfFilePath = LCase(Replace(TextLine, "[PointSourceDataDBFFile] = ", ""))
+                            FullDbfFilePath = Replace(TextLine, "[PointSourceDataDBFFile] = ", "")
                             If FullDbfFilePath = Nothing Then
                                 FullDbfFilePath = ""
                             End If
@@ -1162,7 +1163,8 @@ Public Class PlugIn
 
         ' The settings file is copied only when the project is saved under a different name.
         If File.Exists((DataFile)) And Not (CurrentMWDATFile = NewMWDATFileName) Then
-            File.Copy(DataFile, NewMWDATFileName, True)
+            ' The copy goes beside the new project file.
+            File.Copy(DataFile, Path.Combine(Path.GetDirectoryName(ProjectFile), NewMWDATFileName), True)
         End If
 
         ' Later commands work from the new project path and folder.

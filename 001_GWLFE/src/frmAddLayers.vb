@@ -35,7 +35,8 @@ Public Class frmAddLayers
     Public WxDirPath As String
     Public AFOsPath As String
     ''' <summary>
-    ''' LoadPaths has indices 0 to 21, i.e. 22 slots. LoadCount is the next free index.
+    ''' LoadPaths starts with indices 0 to 21 and grows in AddLoadPath. LoadCount is the next free
+    ''' index.
     ''' </summary>
     Public LoadPaths(21) As String
     Public LoadCount As Short
@@ -88,7 +89,8 @@ Public Class frmAddLayers
         AFOsPath = TxtbxAFOs.Text
         UAsPath = TxtbxUAs.Text
 
-        If DEMpath = "" And StreamPath = "" And BasinsPath = "" And LuPath = "" And SoilsPath = "" And WxStaPath = "" Or WxDirPath = "" Then
+        ' Each required layer is tested on its own, as in ButtonUpdate.
+        If DEMpath = "" Or StreamPath = "" Or BasinsPath = "" Or LuPath = "" Or SoilsPath = "" Or WxDirPath = "" Then
             MsgBox("You must add all required GIS layer paths to the form.")
             ' Setting DialogResult to None overrides the OK result that btnOK's own DialogResult
             ' property set before this handler ran, so the form stays open. The checks do not
@@ -208,13 +210,12 @@ Public Class frmAddLayers
         ' PathChangedFlag. The previous DEM is dropped as soon as the picker opens. Every picker
         ' clears its own box this way.
         TxtbxDEM.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             TxtbxDEM.Text = FdiagOpen.FileName
             DEMpath = TxtbxDEM.Text
             ' Each successful pick appends to LoadPaths at LoadCount. Picking the same layer again
             ' adds a second entry rather than replacing the first.
-            LoadPaths(LoadCount) = DEMpath
-            LoadCount = LoadCount + 1
+            AddLoadPath(DEMpath)
             ButtonUpdate()
             PathChangedFlag = True
         Else
@@ -229,7 +230,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Streams Shapefile"
         FdiagOpen.FileName = ""
         TxtbxStreamPath.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Streams must be a polyline shapefile. The file is opened only to read its geometry
             ' type. If the file fails to open or has the wrong type, the box stays empty because
             ' it was cleared above.
@@ -239,8 +240,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxStreamPath.Text = FdiagOpen.FileName
                     StreamPath = TxtbxStreamPath.Text
-                    LoadPaths(LoadCount) = StreamPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(StreamPath)
                 Else
                     MsgBox("The Streams shapefile must be a polyline shapefile")
                 End If
@@ -257,7 +257,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Basins Shapefile"
         FdiagOpen.FileName = ""
         TxtbxBasins.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Basins must be a polygon shapefile. If the file fails to open or has the wrong type,
             ' the box stays empty.
             If OpenshpBasins.Open(FdiagOpen.FileName) Then
@@ -266,8 +266,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxBasins.Text = FdiagOpen.FileName
                     BasinsPath = TxtbxBasins.Text
-                    LoadPaths(LoadCount) = BasinsPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(BasinsPath)
                 Else
                     MsgBox("The Basins shapefile must be a polygon shapefile")
                 End If
@@ -284,7 +283,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Roads Shapefile"
         FdiagOpen.FileName = ""
         TxtbxRoads.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Roads must be a polyline shapefile.
             If OpenshpRoads.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -292,8 +291,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxRoads.Text = FdiagOpen.FileName
                     RoadsPath = TxtbxRoads.Text
-                    LoadPaths(LoadCount) = RoadsPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(RoadsPath)
                 Else
                     MsgBox("The Roads shapefile must be a polyline shapefile")
                 End If
@@ -310,7 +308,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Unpaved Roads Shapefile"
         FdiagOpen.FileName = ""
         TxtbxUnpaved.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Unpaved roads must be a polyline shapefile.
             If OpenshpUnpaved.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -318,8 +316,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxUnpaved.Text = FdiagOpen.FileName
                     UnpavedPath = TxtbxUnpaved.Text
-                    LoadPaths(LoadCount) = UnpavedPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(UnpavedPath)
                 Else
                     MsgBox("The Unpaved Roads shapefile must be a polyline shapefile")
                 End If
@@ -339,11 +336,10 @@ Public Class frmAddLayers
         ' total P is set by the pickers.
         TxtbxSoilTestP.Text = ""
         TxtbxSoilTotalP.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             TxtbxSoilTestP.Text = FdiagOpen.FileName
             SoilTestPPath = TxtbxSoilTestP.Text
-            LoadPaths(LoadCount) = SoilTestPPath
-            LoadCount = LoadCount + 1
+            AddLoadPath(SoilTestPPath)
             PathChangedFlag = True
             ButtonUpdate()
         Else
@@ -360,11 +356,10 @@ Public Class frmAddLayers
         TxtbxSoilTotalP.Text = ""
         TxtbxSoilTestP.Text = ""
 
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             TxtbxSoilTotalP.Text = FdiagOpen.FileName
             SoilTotPPath = TxtbxSoilTotalP.Text
-            LoadPaths(LoadCount) = SoilTotPPath
-            LoadCount = LoadCount + 1
+            AddLoadPath(SoilTotPPath)
             PathChangedFlag = True
             ButtonUpdate()
         Else
@@ -379,11 +374,10 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for the Groundwater N Grid"
         FdiagOpen.FileName = ""
         TxtbxGWN.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             TxtbxGWN.Text = FdiagOpen.FileName
             GWNPath = TxtbxGWN.Text
-            LoadPaths(LoadCount) = GWNPath
-            LoadCount = LoadCount + 1
+            AddLoadPath(GWNPath)
             PathChangedFlag = True
             ButtonUpdate()
         Else
@@ -398,11 +392,10 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for the Landuse Grid"
         FdiagOpen.FileName = ""
         TxtbxLanduse.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             TxtbxLanduse.Text = FdiagOpen.FileName
             LuPath = TxtbxLanduse.Text
-            LoadPaths(LoadCount) = LuPath
-            LoadCount = LoadCount + 1
+            AddLoadPath(LuPath)
             PathChangedFlag = True
             ButtonUpdate()
 
@@ -418,7 +411,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Physiographic Provinces Shapefile"
         FdiagOpen.FileName = ""
         TxtbxPhysProv.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Physiographic provinces must be a polygon shapefile.
             If OpenshpPhysProv.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -426,8 +419,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxPhysProv.Text = FdiagOpen.FileName
                     PhysPath = TxtbxPhysProv.Text
-                    LoadPaths(LoadCount) = PhysPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(PhysPath)
                 Else
                     MsgBox("The Physiographic Provinces shapefile must be a polygon shapefile")
                 End If
@@ -444,7 +436,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Soils Shapefile"
         FdiagOpen.FileName = ""
         TxtbxSoils.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Soils must be a polygon shapefile.
             If OpenshpSoils.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -452,8 +444,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxSoils.Text = FdiagOpen.FileName
                     SoilsPath = TxtbxSoils.Text
-                    LoadPaths(LoadCount) = SoilsPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(SoilsPath)
                 Else
                     MsgBox("The Soils shapefile must be a polygon shapefile")
                 End If
@@ -470,7 +461,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Animal Density Shapefile"
         FdiagOpen.FileName = ""
         TxtbxAnimalDensity.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Animal density must be a polygon shapefile.
             If OpenshpAniDens.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -478,8 +469,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxAnimalDensity.Text = FdiagOpen.FileName
                     AniDensPath = TxtbxAnimalDensity.Text
-                    LoadPaths(LoadCount) = AniDensPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(AniDensPath)
                 Else
                     MsgBox("The Animal Density shapefile must be a polygon shapefile")
                 End If
@@ -496,7 +486,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Septic Systems Shapefile"
         FdiagOpen.FileName = ""
         TxtbxSepticSystems.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Septic systems must be a polygon shapefile.
             If OpenshpSeptic.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -504,8 +494,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxSepticSystems.Text = FdiagOpen.FileName
                     SeptPath = TxtbxSepticSystems.Text
-                    LoadPaths(LoadCount) = SeptPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(SeptPath)
                 Else
                     MsgBox("The Septic Systems shapefile must be a polygon shapefile")
                 End If
@@ -524,7 +513,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Counties Shapefile"
         FdiagOpen.FileName = ""
         TxtbxCounties.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Counties must be a polygon shapefile.
             If OpenCounties.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -532,8 +521,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxCounties.Text = FdiagOpen.FileName
                     CountiesPath = TxtbxCounties.Text
-                    LoadPaths(LoadCount) = CountiesPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(CountiesPath)
                 Else
                     MsgBox("The Counties shapefile must be a polygon shapefile")
                 End If
@@ -550,7 +538,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Water Extraction Shapefile"
         FdiagOpen.FileName = ""
         TxtbxExtraction.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Water extraction must be a point shapefile; the geometry check is what decides.
             If OpenshpExtraction.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -558,8 +546,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxExtraction.Text = FdiagOpen.FileName
                     ExtractPath = TxtbxExtraction.Text
-                    LoadPaths(LoadCount) = ExtractPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(ExtractPath)
                 Else
                     MsgBox("The Water Extraction shapefile must be a polygon shapefile")
                 End If
@@ -576,7 +563,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Point Source Shapefile"
         FdiagOpen.FileName = ""
         TxtbxPointSource.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Point sources must be a point shapefile; the geometry check is what decides.
             If OpengridPtSource.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -584,8 +571,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxPointSource.Text = FdiagOpen.FileName
                     PtSrcPath = TxtbxPointSource.Text
-                    LoadPaths(LoadCount) = PtSrcPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(PtSrcPath)
                     ' A recorded point-source layer enables the data-file row, which btnOK_Click
                     ' then requires.
                     If Len(PtSrcPath) > 0 Then
@@ -613,7 +599,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Weather Stations Shapefile"
         FdiagOpen.FileName = ""
         TxtbxWxStations.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Weather stations must be a point shapefile.
             If OpenshpWxStaions.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -621,8 +607,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxWxStations.Text = FdiagOpen.FileName
                     WxStaPath = TxtbxWxStations.Text
-                    LoadPaths(LoadCount) = WxStaPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(WxStaPath)
                 Else
                     MsgBox("The Weather Stations must be a polygon shapefile")
                 End If
@@ -639,7 +624,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for AFOs Shapefile"
         FdiagOpen.FileName = ""
         TxtbxAFOs.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' AFOs must be a point shapefile.
             If OpenshpAFOs.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -647,8 +632,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxAFOs.Text = FdiagOpen.FileName
                     AFOsPath = TxtbxAFOs.Text
-                    LoadPaths(LoadCount) = AFOsPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(AFOsPath)
                 Else
                     MsgBox("The AFOs must be a polygon shapefile")
                 End If
@@ -664,7 +648,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Weather files"
         FdiagOpen.FileName = ""
         TxtbxWxDir.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' A .csv pick stores only its folder with a trailing backslash, e.g. "C:\wx\sta1.csv"
             ' gives "C:\wx\". Any other pick is treated as a WDM file and stored whole.
             Dim chosenFile As String = FdiagOpen.FileName
@@ -676,8 +660,7 @@ Public Class frmAddLayers
                     TxtbxWxDir.Text = WxDirPath
                     ' Tag keeps a copy of the same path alongside the displayed text.
                     TxtbxWxDir.Tag = WxDirPath
-                    LoadPaths(LoadCount) = WxDirPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(WxDirPath)
                 End If
             Else
                 ' A WDM pick fills both WxDirPath and WDMFile, so ButtonUpdate and btnOK_Click
@@ -685,8 +668,7 @@ Public Class frmAddLayers
                 WxDirPath = chosenFile
                 TxtbxWxDir.Text = WxDirPath
                 TxtbxWxDir.Tag = WxDirPath
-                LoadPaths(LoadCount) = WxDirPath
-                LoadCount = LoadCount + 1
+                AddLoadPath(WxDirPath)
                 WDMFile = WxDirPath
             End If
             PathChangedFlag = True
@@ -990,7 +972,7 @@ Public Class frmAddLayers
             MsgAns = MsgBox("Do you want to use an existing point source data file?", MsgBoxStyle.YesNo, "Existing Point Source Data")
             If MsgAns = MsgBoxResult.Yes Then
                 'Display the Open File Dialog
-                If FdiagOpen.ShowDialog() Then
+                If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     'Extract filename to a string - Need the extracted name
                     FullDbfFilePath = FdiagOpen.FileName
                     ' Only a non-empty name is recorded. The flag and ButtonUpdate still run after
@@ -998,14 +980,22 @@ Public Class frmAddLayers
                     If Len(FullDbfFilePath) > 0 Then
                         TxtbxPointSourceData.Text = FullDbfFilePath
                         TxtbxPointSourceData.Tag = FullDbfFilePath
-                        LoadPaths(LoadCount) = FullDbfFilePath
-                        LoadCount = LoadCount + 1
+                        AddLoadPath(FullDbfFilePath)
                     End If
                     PathChangedFlag = True
                     ButtonUpdate()
                 End If
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Appends a picked path at LoadCount, growing LoadPaths when its slots are used up.
+    ''' </summary>
+    Private Sub AddLoadPath(ByVal PickedPath As String)
+        If LoadCount > UBound(LoadPaths) Then ReDim Preserve LoadPaths(LoadCount)
+        LoadPaths(LoadCount) = PickedPath
+        LoadCount = LoadCount + 1
     End Sub
 
     ''' <summary>
@@ -1581,7 +1571,7 @@ Public Class frmAddLayers
         FdiagOpen.Title = "Browse for Urban Areas Shapefile"
         FdiagOpen.FileName = ""
         TxtbxUAs.Text = ""
-        If (FdiagOpen.ShowDialog()) Then
+        If FdiagOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Urban areas must be a polygon shapefile.
             If OpenshpUrbanAreas.Open(FdiagOpen.FileName) Then
                 'Check shapefile type
@@ -1589,8 +1579,7 @@ Public Class frmAddLayers
                     'Extract filename to a string - Need the extracted name
                     TxtbxUAs.Text = FdiagOpen.FileName
                     UAsPath = TxtbxUAs.Text
-                    LoadPaths(LoadCount) = UAsPath
-                    LoadCount = LoadCount + 1
+                    AddLoadPath(UAsPath)
                 Else
                     MsgBox("The Urban Areas shapefile must be a polygon shapefile")
                 End If

@@ -1,5 +1,6 @@
 Public Class frmPreProcessData
-    Public VersionNo, WxStaId, CopyFilePath As String
+    ' CopyFilePath is the global of PublicVariables, which CopyShapeFiles and CopyGridFiles read.
+    Public VersionNo, WxStaId As String
     Public DaysMonth As Integer
     Private Sub frmPreProcessData_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing by the window's close box also yields Cancel, so that path sets CancelProcess
@@ -44,8 +45,9 @@ Public Class frmPreProcessData
                 ' order, so item 0 is the earlier year.
                 WxYrs = WxEndYr - WxBegYr
                 RunYrs = WxYrs + 1
-                ' Two adjacent years, such as 2004 and 2005, give WxYrs = 1 and are rejected here.
-                If WxYrs = 1 Then
+                ' Two adjacent years, such as 2004 and 2005, give WxYrs = 1 and two run years; only
+                ' a single year (WxYrs = 0) is too short.
+                If WxYrs < 1 Then
                     MsgBox("There is only one year of data selected. This will generate unreliable results.", MsgBoxStyle.Exclamation, "One Weather Year")
                     Exit Sub
                 End If
@@ -203,8 +205,9 @@ Public Class frmPreProcessData
             Else : FolderBrowserDialog1.SelectedPath = RunDirPath
             End If
             If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-                RunDirPath = FolderBrowserDialog1.SelectedPath
-                SaveDirPath = RunDirPath & IFN.Text
+                ' The file goes into the chosen folder, and RunDirPath keeps its trailing separator.
+                RunDirPath = FolderBrowserDialog1.SelectedPath & "\"
+                SaveDirPath = FolderBrowserDialog1.SelectedPath
             Else : CancelProcess = True
             End If
         End If

@@ -351,8 +351,8 @@ Public Class frmTimeSeriesSelector
                 lpreviousmonth = lDate(1)
             End If
             ' A day number that does not rise means a new month has begun. The header written then
-            ' holds the previous month's last day number and name, with the year of the date just
-            ' reached. Example: reaching 1 Feb 1996 writes "31,Jan,1996".
+            ' holds the previous month's last day number, name and year. Example: reaching 1 Feb
+            ' 1996 writes "31,Jan,1996", and reaching 1 Jan 1997 writes "31,Dec,1996".
             If lDate(2) > lpreviousday Then
                 'day has advanced, update month and day
                 lpreviousday = lDate(2)
@@ -386,7 +386,7 @@ Public Class frmTimeSeriesSelector
                     monthstr = "Dec"
                 End If
 
-                lWxDataLines.Add(lpreviousday & "," & monthstr & "," & lDate(0))
+                lWxDataLines.Add(lpreviousday & "," & monthstr & "," & IIf(lpreviousmonth > lDate(1), lDate(0) - 1, lDate(0)))
                 'update month and day
                 lpreviousday = lDate(2)
                 lpreviousmonth = lDate(1)

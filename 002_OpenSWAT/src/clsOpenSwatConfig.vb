@@ -107,6 +107,8 @@ Friend Class clsOpenSwatConfig
                     End If
                 Loop
             End With
+            ' Closed here, so that a later Save can write the same file.
+            strmFileReader.Close()
         End If
     End Function
 

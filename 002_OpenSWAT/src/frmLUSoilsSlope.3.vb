@@ -477,7 +477,7 @@ Partial Public Class frmLUSoilsSlope
                 g_OSCfg.SoilReclassifiedFileName = SoilGridName & "\reclassifiedSoil" & Path.GetExtension(SoilGridKey)
                 ' The pairs are applied to the clipped soil grid, and the result is written beside
                 ' the selected soil grid's file.
-                Util.ReclassifyWithMask(newValueArray, g_OSCfg.SoilClippedFileName, g_OSCfg.SoilReclassifiedFileName, , 2)
+                Util.ReclassifyWithMask(newValueArray, g_OSCfg.SoilClippedFileName, g_OSCfg.SoilReclassifiedFileName, Me, 2)
                 Dim b As Boolean = NewSoilGrid.Open(g_OSCfg.SoilReclassifiedFileName)
                 g_MapWin.Layers.Add(NewSoilGrid, gdConvScheme, "Soil ARCls")
                 g_OSCfg.SoilReclassified = True

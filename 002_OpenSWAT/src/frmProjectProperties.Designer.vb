@@ -65,7 +65,6 @@ Partial Class frmProjectProperties
         '
         'lblProjectDatabaseName
         '
-        Me.lblProjectDatabaseName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblProjectDatabaseName.AutoSize = True
         Me.lblProjectDatabaseName.Location = New System.Drawing.Point(187, 20)
         Me.lblProjectDatabaseName.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
@@ -76,7 +75,6 @@ Partial Class frmProjectProperties
         '
         'lblProjectFolder
         '
-        Me.lblProjectFolder.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblProjectFolder.AutoSize = True
         Me.lblProjectFolder.Location = New System.Drawing.Point(187, 52)
         Me.lblProjectFolder.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
@@ -87,7 +85,6 @@ Partial Class frmProjectProperties
         '
         'lblParameterDatabase
         '
-        Me.lblParameterDatabase.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblParameterDatabase.AutoSize = True
         Me.lblParameterDatabase.Location = New System.Drawing.Point(187, 82)
         Me.lblParameterDatabase.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)

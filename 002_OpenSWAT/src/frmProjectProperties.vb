@@ -20,6 +20,13 @@ Public Class frmProjectProperties
         End If
     End Sub
 
-    Private Sub frmProjectProperties_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    ''' <summary>
+    ''' Shows the current project's database name, folder and parameter database. The form is
+    ''' hidden, not closed, between showings, so the values are read again each time it shows.
+    ''' </summary>
+    Private Sub frmProjectProperties_Load(sender As Object, e As EventArgs) Handles MyBase.Load, MyBase.VisibleChanged
+        lblProjectDatabaseName.Text = g_OSCfg.SwatProjectName
+        lblProjectFolder.Text = g_OSCfg.SwatProjectFolder
+        lblParameterDatabase.Text = g_OSCfg.Swat2005ParamDbPath
     End Sub
 End Class

@@ -116,7 +116,18 @@ Public Class HostToolbar
         AddToolbar(Toolbar)
         Dim button As New ToolStripButton(Name) With {.Name = Name}
         AddHandler button.Click, Sub() mHost.RaiseItemClicked(Name)
-        mHost.Toolbars(Toolbar).Items.Add(button)
+        If ParentButton <> "" AndAlso mHost.ButtonsByName.ContainsKey(ParentButton) Then
+            ' A button under a parent goes into the parent's drop-down, which the parent's click opens.
+            Dim parent As ToolStripButton = mHost.ButtonsByName(ParentButton)
+            If parent.Tag Is Nothing Then
+                Dim menu As New ToolStripDropDown
+                parent.Tag = menu
+                AddHandler parent.Click, Sub() menu.Show(parent.Owner, parent.Bounds.Left, parent.Bounds.Bottom)
+            End If
+            CType(parent.Tag, ToolStripDropDown).Items.Add(button)
+        Else
+            mHost.Toolbars(Toolbar).Items.Add(button)
+        End If
         mHost.ButtonsByName(Name) = button
         Return New HostButton(button)
     End Function

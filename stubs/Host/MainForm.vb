@@ -111,6 +111,14 @@ Public Class MainForm
     ' Loads the first public class implementing IPlugin from the DLL; its own references resolve
     ' beside it.
     Public Function LoadPluginFile(ByVal dllPath As String) As IPlugin
+        ' Assemblies asked for by full name (a resource reader named in the plug-in's resources, say)
+        ' are not looked for beside it by the runtime: the handler does.
+        Dim folder As String = Path.GetDirectoryName(Path.GetFullPath(dllPath))
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve,
+            Function(sender As Object, e As ResolveEventArgs) As Assembly
+                Dim candidate As String = Path.Combine(folder, New AssemblyName(e.Name).Name & ".dll")
+                Return If(File.Exists(candidate), Assembly.LoadFrom(candidate), Nothing)
+            End Function
         Dim asm As Assembly = Assembly.LoadFrom(Path.GetFullPath(dllPath))
         For Each t As Type In asm.GetExportedTypes()
             If GetType(IPlugin).IsAssignableFrom(t) AndAlso t.IsClass AndAlso Not t.IsAbstract Then

@@ -1,0 +1,173 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports MapWindowHost
+Imports Xunit
+
+''' <summary>
+''' The project jobs from OpenSWAT's menu: New, Copy, Delete and Properties, and the project state
+''' g_OSCfg kept with the host project.
+''' </summary>
+Public Class ProjectTests
+    Implements IDisposable
+
+    Private ReadOnly Host As New MainForm
+    Private ReadOnly Plugin As New Global.OpenSWAT.PlugIn
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "ProjectTests_" & Guid.NewGuid().ToString("N"))
+    ' Globals.g_OSCfg is Friend: reached by reflection, its fields late bound.
+    Private Shared ReadOnly CfgField As FieldInfo = GetType(Global.OpenSWAT.PlugIn).Assembly.GetType("OpenSWAT.Globals").GetField("g_OSCfg", BindingFlags.NonPublic Or BindingFlags.Static)
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        Host.LoadPlugin(Plugin)
+        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Host.UnloadPlugins()
+        Host.Dispose()
+        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
+        If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
+    End Sub
+
+    Private Shared ReadOnly Property Cfg As Object
+        Get
+            Return CfgField.GetValue(Nothing)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Clicks the menu item: its form gets fill (and is closed if it stays open), each message box
+    ''' the button named reply (its first button when Nothing). Returns every window seen.
+    ''' </summary>
+    Private Function Run(ByVal item As String, ByVal fill As Action(Of Form), Optional ByVal reply As String = Nothing) As List(Of String)
+        Using ui As New UiDriver(Sub(f)
+                                     If UiDriver.MessageText(f) <> "" Then
+                                         If reply Is Nothing Then UiDriver.Dismiss(f) Else UiDriver.Click(f, reply)
+                                     Else
+                                         fill(f)
+                                         If f.Visible Then f.Close()
+                                     End If
+                                 End Sub)
+            Dim handled As Boolean = False
+            Plugin.ItemClicked(item, handled)
+            Assert.True(handled)
+            Return ui.Seen
+        End Using
+    End Function
+
+    Private Shared Sub SetText(ByVal f As Form, ByVal name As String, ByVal text As String)
+        UiDriver.Find(Of TextBox)(f, name).Text = text
+    End Sub
+
+    Private Function NewProject(ByVal folder As String, ByVal dbName As String, Optional ByVal reply As String = Nothing) As List(Of String)
+        ' The parameter database the part ships, where the form's picker opens.
+        Dim paramDb As String = Path.Combine(Path.GetDirectoryName(GetType(Global.OpenSWAT.PlugIn).Assembly.Location), "Databases", "SWAT2005.mdb")
+        Return Run("OpenSWAT_NewProject", Sub(f)
+                                              SetText(f, "txtOpenPath", folder)
+                                              SetText(f, "txtOutGDB", dbName)
+                                              SetText(f, "txtSWATGDB", paramDb)
+                                              UiDriver.Click(f, "OK")
+                                          End Sub, reply)
+    End Function
+
+    Private Shared Function TableCount(ByVal connection As String) As Integer
+        Using cn As New OleDbStandIn.OleDbConnection(connection)
+            cn.Open()
+            Return cn.GetOleDbSchemaTable(OleDbStandIn.OleDbSchemaGuid.Tables, Nothing).Rows.Count
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub NewProjectMakesFoldersEmptyDatabaseAndConfigAndKeepsAnExistingDatabaseOnNo()
+        Dim seen As List(Of String) = NewProject(Dir, "Test.mdb")
+        Assert.Contains(seen, Function(s) s.EndsWith("SWAT Project Setup successful!"))
+        For Each folder As String In {"Scenarios/Default/Scen", "Scenarios/Default/TablesIn", "Scenarios/Default/TablesOut",
+                                      "Scenarios/Default/TxtInOut", "Watershed/Grid", "Watershed/Shapes", "Watershed/Tables", "Watershed/text"}
+            Assert.True(Directory.Exists(Path.Combine(Dir, folder)), folder)
+        Next
+        Dim connection As String = File.ReadAllLines(Path.Combine(Dir, "prjDBConfig.txt"))(0)
+        Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Dir & "\Test.mdb", connection)
+        Assert.Equal(0, TableCount(connection))
+        Assert.Equal(Path.Combine(Path.GetDirectoryName(CStr(Cfg.Swat2005ParamDbPath)), "SWAT_US_Soils.mdb").Replace("/", "\"), CStr(Cfg.US_SoilsDatabasePath).Replace("/", "\"))
+        Assert.True(File.Exists(CStr(Cfg.US_SoilsDatabasePath)))
+
+        ' The project gets a table; a new project of the same name there, answered No, keeps it.
+        Using cn As New OleDbStandIn.OleDbConnection(connection)
+            cn.Open()
+            Call New OleDbStandIn.OleDbCommand("CREATE TABLE slope (AREA DOUBLE)", cn).ExecuteNonQuery()
+        End Using
+        seen = NewProject(Dir, "Test.mdb", "No")
+        Assert.Contains(seen, Function(s) s.Contains("already exists"))
+        Assert.Equal(1, TableCount(connection))
+    End Sub
+
+    <Fact>
+    Public Sub CopyProjectCopiesTheDatabaseIntoTheFolder()
+        Dim source As String = Path.Combine(Dir, "Source.mdb")
+        Dim target As String = Path.Combine(Dir, "Copy")
+        Directory.CreateDirectory(target)
+        Dim catalog As New ADOX.Catalog
+        CType(catalog.Create("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & source), ADODB.Connection).Close()
+
+        Dim seen As List(Of String) = Run("OpenSWAT_CopyProject", Sub(f)
+                                                                     SetText(f, "txtSourceGDB", source)
+                                                                     SetText(f, "txtDestinationGDB", target)
+                                                                     UiDriver.Click(f, "OK")
+                                                                 End Sub)
+        Assert.Contains(seen, Function(s) s.EndsWith("Project has been copied successfully"))
+        Assert.Equal(File.ReadAllBytes(source), File.ReadAllBytes(Path.Combine(target, "Source.mdb")))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteProjectRemovesTheFolderOnYesAndKeepsItOnNo()
+        For Each answer As String In {"Yes", "No"}
+            Dim folder As String = Path.Combine(Dir, answer)
+            Directory.CreateDirectory(Path.Combine(folder, "Watershed"))
+            File.WriteAllText(Path.Combine(folder, "prjDBConfig.txt"), "")
+            Dim seen As List(Of String) = Run("OpenSWAT_DeleteProject", Sub(f)
+                                                                           SetText(f, "txtPrjDir", folder)
+                                                                           UiDriver.Click(f, "OK")
+                                                                       End Sub, answer)
+            Assert.Contains(seen, Function(s) s.Contains("Do you want to delete all the project data in " & folder))
+            Assert.Equal(answer = "No", Directory.Exists(folder))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ProjectPropertiesShowsTheProjectsValues()
+        Cfg.SwatProjectName = "Test.mdb"
+        Cfg.SwatProjectFolder = Dir
+        Cfg.Swat2005ParamDbPath = "/data/SWAT2005.mdb"
+        Dim shown As New List(Of String)
+        Run("OpenSWAT_ProjectProperties", Sub(f)
+                                              For Each name As String In {"lblProjectDatabaseName", "lblProjectFolder", "lblParameterDatabase"}
+                                                  shown.Add(UiDriver.Find(Of Label)(f, name).Text)
+                                              Next
+                                          End Sub)
+        Assert.Equal({"Test.mdb", Dir, "/data/SWAT2005.mdb"}, shown.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub HostProjectSavedAndReopenedBringsBackTheProjectState()
+        Cfg.SwatProjectName = "Test.mdb"
+        Cfg.SwatProjectFolder = Dir
+        Cfg.SubWatershedIdFieldIndex = 2
+        Cfg.LUReclassified = True
+        Dim hostProject As String = Path.Combine(Dir, "host.mwprj")
+        Host.Save(hostProject)
+        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
+
+        Host.OpenProject(hostProject)
+        Assert.Equal("Test.mdb", CStr(Cfg.SwatProjectName))
+        Assert.Equal(Dir, CStr(Cfg.SwatProjectFolder))
+        Assert.Equal(2, CInt(Cfg.SubWatershedIdFieldIndex))
+        Assert.True(CBool(Cfg.LUReclassified))
+        ' The state read back is saved again in the same file.
+        Cfg.HruDefKey = True
+        Host.Save(hostProject)
+        Host.OpenProject(hostProject)
+        Assert.True(CBool(Cfg.HruDefKey))
+    End Sub
+
+End Class
