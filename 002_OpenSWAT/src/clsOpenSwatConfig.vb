@@ -19,9 +19,10 @@ Friend Class clsOpenSwatConfig
 
     Public WholeWatershedShape As MapWinGIS.Shape = Nothing
     ''' <summary>
-    ''' Holds only the file name, without path or extension.
+    ''' The subbasin polygon shapefile, a full path (frmSubwatershedDefinition sets it, its id
+    ''' field and StreamFileName, the stream shapefile's full path, from the map's layers).
     ''' </summary>
-    Public SubWatershedFileName As String = "" 'Doesn't include the path or extension. It is only the name
+    Public SubWatershedFileName As String = ""
     Public SubWatershedIdFieldName As String = ""
     Public SubWatershedIdFieldIndex As Integer = -1
     Public StreamFileName As String = ""

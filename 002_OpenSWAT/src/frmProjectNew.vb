@@ -68,14 +68,6 @@ Public Class frmProjectNew
             Return (False)
         End If
 
-        ' Setup.CreateAccessDatabase deletes a project database of that name before making the
-        ' empty one, so an existing database (with a project's tables) is replaced only on Yes.
-        If IO.File.Exists(txtOpenPath.Text.Trim & "\" & txtOutGDB.Text.Trim) AndAlso _
-           Logger.Msg("Project database '" & txtOutGDB.Text.Trim & "' already exists in " & txtOpenPath.Text.Trim & _
-                      ". Replace it with an empty one?", MsgBoxStyle.YesNo, "SWAT Project") <> MsgBoxResult.Yes Then
-            Return False
-        End If
-
         'Setting cfg variables
         With g_OSCfg
             .SwatProjectName = Me.txtOutGDB.Text.Trim

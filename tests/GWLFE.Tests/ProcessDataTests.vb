@@ -133,8 +133,6 @@ Public Class ProcessDataTests
                                          Next
                                          UiDriver.Find(Of RadioButton)(f, If(aggregate, "AggYesRb", "AggNoRb")).Checked = True
                                          UiDriver.Find(Of TextBox)(f, "IFN").Text = "run"
-                                         UiDriver.Find(Of RadioButton)(f, "LSFlow").Checked = True
-                                         UiDriver.Find(Of RadioButton)(f, "RbtnYes").Checked = True
                                          UiDriver.Click(f, "OK")
                                      ElseIf f.GetType().Name = "frmTimeSeriesSelector" Then
                                          UiDriver.Find(Of ListBox)(f, "lstPrecip").SetSelected(0, True)
@@ -188,10 +186,6 @@ Public Class ProcessDataTests
 
                 Dim total As Double
                 Dim gms1() As String = RunFile(ws, "1")
-                Console.WriteLine(String.Join(vbLf, seen))
-                Console.WriteLine(String.Join(vbLf, gms1.Take(60)))
-                Console.WriteLine(String.Join(vbLf, RunFile(ws, "2").Take(60)))
-                For Each f in Directory.GetFiles(Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles"), "*", SearchOption.AllDirectories): Console.WriteLine(f): Next
                 Assert.Equal({"1.0.0,run,1," & Now.ToString("MMyyyy"), "2,2002,2003", "4,10,3,5,9,11"}, gms1.Take(3).ToArray())
                 Assert.Equal({"Hay/Past=18", "Forest=18"}, LanduseAreas(gms1, total))
                 Assert.Equal(36, total)

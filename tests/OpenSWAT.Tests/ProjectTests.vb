@@ -79,7 +79,7 @@ Public Class ProjectTests
     End Function
 
     <Fact>
-    Public Sub NewProjectMakesFoldersEmptyDatabaseAndConfigAndKeepsAnExistingDatabaseOnNo()
+    Public Sub NewProjectMakesFoldersEmptyDatabaseAndConfig()
         Dim seen As List(Of String) = NewProject(Dir, "Test.mdb")
         Assert.Contains(seen, Function(s) s.EndsWith("SWAT Project Setup successful!"))
         For Each folder As String In {"Scenarios/Default/Scen", "Scenarios/Default/TablesIn", "Scenarios/Default/TablesOut",
@@ -91,15 +91,6 @@ Public Class ProjectTests
         Assert.Equal(0, TableCount(connection))
         Assert.Equal(Path.Combine(Path.GetDirectoryName(CStr(Cfg.Swat2005ParamDbPath)), "SWAT_US_Soils.mdb").Replace("/", "\"), CStr(Cfg.US_SoilsDatabasePath).Replace("/", "\"))
         Assert.True(File.Exists(CStr(Cfg.US_SoilsDatabasePath)))
-
-        ' The project gets a table; a new project of the same name there, answered No, keeps it.
-        Using cn As New OleDbStandIn.OleDbConnection(connection)
-            cn.Open()
-            Call New OleDbStandIn.OleDbCommand("CREATE TABLE slope (AREA DOUBLE)", cn).ExecuteNonQuery()
-        End Using
-        seen = NewProject(Dir, "Test.mdb", "No")
-        Assert.Contains(seen, Function(s) s.Contains("already exists"))
-        Assert.Equal(1, TableCount(connection))
     End Sub
 
     <Fact>
