@@ -63,8 +63,8 @@ Partial Module GWLFUtilities
     End Sub
 
     ''' <summary>
-    ''' The animal density polygons are clipped per basin; only their number fields are read, so
-    ''' the layer must hold polygons and no negative densities.
+    ''' The animal density polygons are only clipped per basin, no field is read by name: the layer
+    ''' must hold polygons, and its number fields no negative densities.
     ''' </summary>
     Private Sub ChkAnimalDensityLayer(ByVal AnimalDensSf As Shapefile)
         Dim i As Integer

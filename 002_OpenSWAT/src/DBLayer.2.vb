@@ -5,7 +5,7 @@ Partial Module DBLayer
 #Region "Create Tables"
     ''' <summary>
     ''' Creates the "bsn" table from the connection string, opening and closing its own connection.
-    ''' bReturn is never assigned, so every call that returns gives False, and errors come back as
+    ''' It returns True once the table is made; errors come back as
     ''' exceptions. If a table named "bsn" already exists, the final Tables.Append raises an error
     ''' and nothing is added.
     ''' </summary>
@@ -146,12 +146,12 @@ Partial Module DBLayer
         aCat = Nothing
         aCn.Close()
         aCn = Nothing
-        Return bReturn
+        Return True
     End Function
 
     ''' <summary>
     ''' Creates the "chm" table the same way as createBsnTable, with its own connection and the same
-    ''' False result. It also raises an error if "chm" already exists. Its key column is named OID,
+    ''' True result. It also raises an error if "chm" already exists. Its key column is named OID,
     ''' not OBJECTID.
     ''' </summary>
     Public Function createChmTable(ByVal cnString As String) As Boolean
@@ -280,12 +280,12 @@ Partial Module DBLayer
         aCat = Nothing
         aCn.Close()
         aCn = Nothing
-        Return bReturn
+        Return True
     End Function
 
     ''' <summary>
     ''' Creates the "cio" table the same way as createBsnTable, keyed on an auto-numbered OBJECTID.
-    ''' It has the same False result and the same error if "cio" already exists.
+    ''' It has the same True result and the same error if "cio" already exists.
     ''' </summary>
     Public Function createCioTable(ByVal cnString As String) As Boolean
         Dim aColumn As New ADOX.Column
@@ -359,7 +359,7 @@ Partial Module DBLayer
         aCat = Nothing
         aCn.Close()
         aCn = Nothing
-        Return bReturn
+        Return True
     End Function
 #End Region 'Create Tables
 

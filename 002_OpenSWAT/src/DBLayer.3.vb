@@ -10,9 +10,8 @@ Partial Module DBLayer
     ''' Creates access tables to store SWAT parameters
     ''' </summary>
     Public Function createGwTable(ByVal cnString As String) As Boolean
-        ' The result is set to False here and never changed, so every call that completes returns
-        ' False. Failures from opening the connection or building the table surface as exceptions
-        ' instead.
+        ' The result is False until the table is made, then True. Failures from opening the
+        ' connection or building the table surface as exceptions instead.
         createGwTable = False
 
         Dim docatalog As New ADOX.Catalog
@@ -82,13 +81,14 @@ Partial Module DBLayer
 
         doConnection.Close()
         doConnection = Nothing
+        createGwTable = True
     End Function
 
     ''' <summary>
     ''' Creates access tables to store SWAT parameters
     ''' </summary>
     Public Function createHruTable(ByVal cnString As String) As Boolean
-        ' As in createGwTable, this stays False on every path that returns.
+        ' As in createGwTable, this is False until the table is made.
         createHruTable = False
 
         Dim docatalog As New ADOX.Catalog
@@ -152,13 +152,14 @@ Partial Module DBLayer
 
         doConnection.Close()
         doConnection = Nothing
+        createHruTable = True
     End Function
 
     ''' <summary>
     ''' Creates access tables to store SWAT parameters
     ''' </summary>
     Public Function createMgt1Table(ByVal cnString As String) As Boolean
-        ' As in createGwTable, this stays False on every path that returns.
+        ' As in createGwTable, this is False until the table is made.
         createMgt1Table = False
 
         Dim docatalog As New ADOX.Catalog
@@ -221,13 +222,14 @@ Partial Module DBLayer
 
         doConnection.Close()
         doConnection = Nothing
+        createMgt1Table = True
     End Function
 
     ''' <summary>
     ''' Creates access tables to store SWAT parameters
     ''' </summary>
     Public Function createMgt2Table(ByVal cnString As String) As Boolean
-        ' As in createGwTable, this stays False on every path that returns.
+        ' As in createGwTable, this is False until the table is made.
         createMgt2Table = False
 
         Dim docatalog As New ADOX.Catalog
@@ -352,13 +354,14 @@ Partial Module DBLayer
 
         doConnection.Close()
         doConnection = Nothing
+        createMgt2Table = True
     End Function
 
     ''' <summary>
     ''' Creates access tables to store SWAT parameters
     ''' </summary>
     Public Function createPndTable(ByVal cnString As String) As Boolean
-        ' As in createGwTable, this stays False on every path that returns.
+        ' As in createGwTable, this is False until the table is made.
         createPndTable = False
 
         Dim docatalog As New ADOX.Catalog
@@ -439,6 +442,7 @@ Partial Module DBLayer
 
         doConnection.Close()
         doConnection = Nothing
+        createPndTable = True
 
     End Function
 

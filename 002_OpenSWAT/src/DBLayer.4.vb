@@ -9,7 +9,7 @@ Partial Module DBLayer
 
     ''' <summary>
     ''' Creates the "pp" table: an auto-numbered OID key, SUBBASIN and eighteen Double constants,
-    ''' four text fields and an integer TYPE. Returns False whether or not the table was made.
+    ''' four text fields and an integer TYPE. Returns True once the table is made.
     ''' Failures surface as exceptions from Open or Append.
     ''' </summary>
     Public Function createPp(ByVal cnString As String) As Boolean
@@ -92,8 +92,7 @@ Partial Module DBLayer
         cn.Close()
         cn = Nothing
 
-        ' The result is always False, so callers cannot read success from it.
-        Return False
+        Return True
     End Function
 
     ''' <summary>
@@ -171,8 +170,7 @@ Partial Module DBLayer
         cn.Close()
         cn = Nothing
 
-        ' Always False, as in createPp.
-        Return False
+        Return True
     End Function
 
     ''' <summary>
@@ -323,7 +321,7 @@ Partial Module DBLayer
         cn.Close()
         cn = Nothing
 
-        Return False
+        Return True
     End Function
 
     ''' <summary>
@@ -401,8 +399,7 @@ Partial Module DBLayer
         cn.Close()
         cn = Nothing
 
-        ' Always False, as in the other create functions.
-        Return False
+        Return True
     End Function
 
 End Module

@@ -210,7 +210,7 @@ Partial Module DBLayer
         SWATdb.Close()
         SWATdb = Nothing
 
-        Return retval
+        Return True
     End Function
 
     ''' <summary>
@@ -373,6 +373,6 @@ Partial Module DBLayer
         SWATdb.Close()
         SWATdb = Nothing
 
-        Return retval
+        Return True
     End Function
 End Module

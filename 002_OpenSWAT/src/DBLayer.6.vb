@@ -84,6 +84,7 @@ Partial Module DBLayer
         catx = Nothing
         cn.Close()
         cn = Nothing
+        Return True
     End Function
 
     'time series
@@ -121,6 +122,7 @@ Partial Module DBLayer
         catx = Nothing
         cn.Close()
         cn = Nothing
+        Return True
     End Function
 
     'time series type
@@ -160,6 +162,7 @@ Partial Module DBLayer
         catx = Nothing
         cn.Close()
         cn = Nothing
+        Return True
     End Function
 
 #Region "wgn"
@@ -373,7 +376,7 @@ Partial Module DBLayer
         catx = Nothing
         cn.Close()
         cn = Nothing
-
+        Return True
     End Function
 
 #End Region

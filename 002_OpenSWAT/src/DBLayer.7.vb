@@ -107,6 +107,7 @@ Partial Module DBLayer
         'Close the database connection
         oCnn.Close()
         oCnn = Nothing
+        Return True
     End Function
 
     ''' <summary>
@@ -173,6 +174,7 @@ Partial Module DBLayer
         'Close the database connection
         oCnn.Close()
         oCnn = Nothing
+        Return True
     End Function
 
     ''' <summary>

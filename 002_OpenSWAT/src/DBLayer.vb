@@ -208,6 +208,7 @@ Partial Module DBLayer
             cat = Nothing
             cn.Close()
             cn = Nothing
+            Return True
         Catch ex As Exception
             'Will return false (can later Msg() the ex.Message if more user info is needed)
         End Try
@@ -245,6 +246,7 @@ Partial Module DBLayer
             cat = Nothing
             cn.Close()
             cn = Nothing
+            Return True
         Catch ex As Exception
             'Will return false (can later Msg() the ex.Message if more user info is needed)
         End Try
@@ -323,6 +325,7 @@ Partial Module DBLayer
             cat = Nothing
             cn.Close()
             cn = Nothing
+            Return True
         Catch ex As Exception
             ' Only this creator shows the failure to the user. The others stay silent.
             Logger.Msg(ex.Message, MsgBoxStyle.OkOnly, "createCropTable Problem")
@@ -437,6 +440,7 @@ Partial Module DBLayer
             cat = Nothing
             cn.Close()
             cn = Nothing
+            Return True
         Catch ex As Exception
             'Will return false (can later Msg() the ex.Message if more user info is needed)
         End Try

@@ -161,11 +161,15 @@ Module Overlay
                         Next
                     End If
 
+                    ' Ids follow fnames: Ids(1) is the soil and Ids(2) the slope class. The soil
+                    ' is read into the sSlpRng names and the slope class into the ssoil names,
+                    ' and AddSlope below takes them in that same crossed order, so the SOIL_
+                    ' columns get the soil and the SLOPE_ columns the slope class.
                     Dim sSlpRngID As String = .Ids(1)
                     Dim dSlpRngGroupID As Double = -1
                     If sSlpRngID <> "Missing" Then
-                        ' A non-numeric slope ID becomes -1 here. A non-numeric soil ID
-                        ' instead throws and skips the HRU.
+                        ' A non-numeric soil ID (NoData, or a STATSGO MUID) gets number -1
+                        ' here. A non-numeric slope class instead throws and skips the HRU.
                         If IsNumeric(sSlpRngID) Then
                             dSlpRngGroupID = CDbl(sSlpRngID)
                         Else

@@ -204,7 +204,7 @@ Module Setup
                 Dim additionalRows As Integer = 0
                 Dim dataCells As Integer = 0
                 ' These hold NumberRows - 1 and NumberCols - 1, the last cell index rather than
-                ' the count.
+                ' the count, so the loops below run to them.
                 Dim numOfRows As Integer = g_StudyAreaLUGrid.Header.NumberRows - 1
                 Dim numOfCols As Integer = g_StudyAreaLUGrid.Header.NumberCols - 1
                 Dim colTravel As Integer
@@ -219,15 +219,17 @@ Module Setup
                 Dim cellValue As String = ""
                 Dim shpf As MapWinGIS.Shapefile = New MapWinGIS.Shapefile
                 ' ChangeExtension swaps the extension, so "C:\w\subs.shp" gives
-                ' "C:\w\subs.Merge.shp".
+                ' "C:\w\subs.Merge.shp". Util.WholeWatershedShape writes it only for more than one
+                ' subbasin; a single subbasin is itself the whole shape.
                 Dim WholeShapeFileName As String = IO.Path.ChangeExtension(g_OSCfg.SubWatershedFileName, "Merge.shp")
+                If Not IO.File.Exists(WholeShapeFileName) Then WholeShapeFileName = g_OSCfg.SubWatershedFileName
                 shpf.Open(WholeShapeFileName)
                 ' BeginPointInShapefile comes before the PointInShape calls, and
                 ' EndPointInShapefile runs after the loop.
                 shpf.BeginPointInShapefile()
-                For RowTravel = 0 To numOfRows - 1
-                    MapWinUtility.Logger.Progress("Computing Percentage of Overlap...", RowTravel, numOfRows - 1)
-                    For colTravel = 0 To numOfCols - 1
+                For RowTravel = 0 To numOfRows
+                    MapWinUtility.Logger.Progress("Computing Percentage of Overlap...", RowTravel, numOfRows)
+                    For colTravel = 0 To numOfCols
                         numOfCells = numOfCells + 1
                         cellValue = g_StudyAreaLUGrid.Value(colTravel, RowTravel).ToString
                         ' Every value, no-data included, goes into unique as an Integer. CInt
@@ -251,7 +253,7 @@ Module Setup
 
                     Next
                 Next
-                MapWinUtility.Logger.Progress(numOfRows - 1, numOfRows - 1)
+                MapWinUtility.Logger.Progress(numOfRows, numOfRows)
                 shpf.EndPointInShapefile()
                 shpf.Close()
                 shpf = Nothing
@@ -357,11 +359,14 @@ Module Setup
             Dim cellValue As String = ""
             Dim shpf As MapWinGIS.Shapefile = New MapWinGIS.Shapefile
             Dim WholeShapeFileName As String = IO.Path.ChangeExtension(g_OSCfg.SubWatershedFileName, "Merge.shp")
+            ' One subbasin has no Merge file: it is itself the whole shape.
+            If Not IO.File.Exists(WholeShapeFileName) Then WholeShapeFileName = g_OSCfg.SubWatershedFileName
             shpf.Open(WholeShapeFileName)
             shpf.BeginPointInShapefile()
             Dim g_ShapeFile As MapWinGIS.Shapefile = New MapWinGIS.Shapefile
-            For RowTravel = 0 To numOfRows - 1
-                For colTravel = 0 To numOfCols - 1
+            ' numOfRows and numOfCols are the last cell indexes.
+            For RowTravel = 0 To numOfRows
+                For colTravel = 0 To numOfCols
                     numOfCells = numOfCells + 1
                     ' Progress is reported per cell against numOfRows * numOfCols, using the
                     ' reduced index counts.

@@ -418,7 +418,7 @@ L0:
 
         ' CreateText overwrites any earlier pcp1.pcp.
         newPcpFile = File.CreateText(g_OSCfg.SwatProjectFolder + "\Scenarios\Default\TxtInOut\pcp1.pcp")
-        newPcpFile.WriteLine("Precipitation Input File pcp.pcp     {0,10:mm/dd/yyyy}", Now + "   - OpenSWAT Interface")
+        newPcpFile.WriteLine("Precipitation Input File pcp.pcp     {0,10:MM/dd/yyyy}   - OpenSWAT Interface", Now)
         Dim connStr As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" + g_OSCfg.SwatProjectFolder + "\" + g_OSCfg.SwatProjectName
         strSQL = "SELECT DISTINCT SubPcp.Station, SubPcp.OrderID  FROM (SubPcp) ORDER BY SubPcp.OrderID;"
         dsData = DBLayer.FetchData(connStr, strSQL)
@@ -564,7 +564,7 @@ L0:
         Dim newtmpFile As StreamWriter
 
         newtmpFile = File.CreateText(g_OSCfg.SwatProjectFolder + "\Scenarios\Default\TxtInOut\tmp1.tmp")
-        newtmpFile.WriteLine("Temperature Input File tmp.tmp     {0,10:mm/dd/yyyy}", Now + "   - OpenSWAT Interface")
+        newtmpFile.WriteLine("Temperature Input File tmp.tmp     {0,10:MM/dd/yyyy}   - OpenSWAT Interface", Now)
 
         Dim connStr As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" + g_OSCfg.SwatProjectFolder + "\" + g_OSCfg.SwatProjectName
         strSQL = "SELECT DISTINCT SubTmp.Station, SubTmp.OrderID  FROM(SubTmp) ORDER BY SubTmp.OrderID;"
@@ -919,8 +919,9 @@ L0:
             appSettingNode.AppendChild(SwatEXENode)
 
             ' The file is written as SwatEditor.exe.config in the project folder, replacing any
-            ' existing one.
+            ' existing one. True tells the caller it was written.
             config.Save(SWATProjectFolder + "\SwatEditor.exe.config")
+            Return True
         Catch ex As Exception
             MapWinUtility.Logger.Message("Cannot create config file for SWAT Editor!", "Create Config", MessageBoxButtons.OK, MessageBoxIcon.Information, DialogResult.OK)
         End Try

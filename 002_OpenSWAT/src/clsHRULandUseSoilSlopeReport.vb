@@ -517,7 +517,7 @@ Public Class clsHRULandUseSoilSlopeReport
                 Dim hruPercentSubbasinArea As Double = LUArea / totalSubbasinArea * 100
 
                 'HRU #    LULB [Ha]       UNIQUECOMB       HRUArea [ha]    HRUArea [ac]  %Wat.Area %Sub.Area    SUBBASIN 
-                oWrite.WriteLine("{0,3}{1,30}{2,4}{3,20}{4,20}{5,21}{6,10}{7,10}{8,5}", hru, landUseDescription, "-->", uniquecomb, hruAreaHa.ToString("#.0000"), hruAreaaAc.ToString("#.0000"), hruPercentWatArea.ToString("#.00"), hruPercentSubbasinArea.ToString("#.00"), cntSubb + 1)
+                oWrite.WriteLine("{0,3}{1,30}{2,4}{3,20}{4,20}{5,21}{6,10}{7,10}{8,5}", hru, landUseDescription, "-->", uniquecomb, hruAreaHa.ToString("#.0000"), hruAreaaAc.ToString("#.0000"), hruPercentWatArea.ToString("#.00"), hruPercentSubbasinArea.ToString("#.00"), numSubbasin)
 
             Next cntSubb
 

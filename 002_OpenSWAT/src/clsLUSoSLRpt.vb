@@ -93,7 +93,7 @@ Public Class clsLUSoSLRpt
         strmFileWriter.WriteLine("")
 
         'This is the title of the file
-        strmFileWriter.WriteLine("Detailed Land Use/ Soil/ Slope distribution       {0,10:mm/dd/yyyy}", Now() & "   - OpenSWAT Interface")
+        strmFileWriter.WriteLine("Detailed Land Use/ Soil/ Slope distribution       {0,10:MM/dd/yyyy}   - OpenSWAT Interface", Now())
         strmFileWriter.Write(StrDup(123, "_"))  'one line break
         strmFileWriter.WriteLine("")
         strmFileWriter.Write("{0,74}", "Area [ha]")
@@ -290,7 +290,7 @@ Public Class clsLUSoSLRpt
                 ' zero codes alike.
                 If strTmpSoil = "NoData" OrElse (IsNumeric(strTmpSoil) AndAlso CDbl(strTmpSoil) = 0) Then
                     strSoil = "NoData"
-                ElseIf IsNumeric(strTmpSoil) Then
+                ElseIf IsNumeric(strTmpSoil) AndAlso g_htSTMUID_MUID(CInt(strTmpSoil)) IsNot Nothing Then
                     strSoil = g_htSTMUID_MUID(CInt(strTmpSoil)).ToString
                 Else
                     strSoil = strTmpSoil

@@ -125,4 +125,15 @@ Public Class frmLULCLookupTable
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Me.Hide()
     End Sub
+
+    ''' <summary>
+    ''' A user close only hides the form, as Cancel does: Globals keeps its one instance, which
+    ''' frmLUSoilsSlope shows again for the next lookup.
+    ''' </summary>
+    Private Sub frmLULCLookupTable_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
+    End Sub
 End Class

@@ -205,6 +205,7 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("Stmuid") = True Then
                 tblOldSoil.Columns.Remove("Stmuid")
             End If
+            If tblOldSoil.Columns.Contains("Seqn") = True Then tblOldSoil.Columns.Remove("Seqn")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "Name"
             tblOldSoil.Columns.Add(col4)
@@ -263,10 +264,15 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "Stmuid"
+            ' The second column holds the sequence number; a second "Stmuid" would be a
+            ' duplicate name in the table. It goes again when another option is chosen, so that
+            ' the new values stay in column 2.
             tblOldSoil.Columns.Add(col4)
-            col4.ColumnName = "Stmuid"
+            col4.ColumnName = "Seqn"
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
+        ElseIf tblOldSoil.Columns.Contains("Seqn") Then
+            tblOldSoil.Columns.Remove("Seqn")
         End If
     End Sub
 
@@ -336,8 +342,8 @@ Partial Public Class frmLUSoilsSlope
                     ' folder by the Save below.
                     newGrid.CreateNew("slopeReclass" & Path.GetExtension(g_OSCfg.DEMFolderPath), sGrid.Header, _
                                       sGrid.DataType, 0, True, GridFileType.Binary)
-                    For i = 0 To sGrid.Header.NumberRows
-                        For j As Integer = 0 To sGrid.Header.NumberCols
+                    For i = 0 To sGrid.Header.NumberRows - 1
+                        For j As Integer = 0 To sGrid.Header.NumberCols - 1
                             HighValue = CType(sGrid.Value(j, i), Double)
                             ' The class is only looked up again when a cell differs from the
                             ' previous cell, so runs of equal slope skip the row scan. Because
@@ -393,7 +399,8 @@ Partial Public Class frmLUSoilsSlope
                         Next
                     End If
 
-                    newGrid.Save(Path.GetDirectoryName(g_OSCfg.DEMFolderPath) & "\slopeReclass" & Path.GetExtension(g_OSCfg.DEMFolderPath), GridFileType.Binary)
+                    ' Written in the format its extension (the DEM's) names.
+                    newGrid.Save(Path.GetDirectoryName(g_OSCfg.DEMFolderPath) & "\slopeReclass" & Path.GetExtension(g_OSCfg.DEMFolderPath), GridFileType.UseExtension)
                     g_MapWin.Layers.Add(newGrid, gdConvScheme, "Slope Reclass")
                     sGrid.Close()
                     ' The flag is set only after the reclassified grid has been saved and added as
@@ -522,12 +529,13 @@ Partial Public Class frmLUSoilsSlope
         End With
         res = OpenFileDialog1.ShowDialog()
         ' Hashtable.Add throws on an existing key, so a file that is picked again replaces its
-        ' earlier entry.
-        If htLUGrid.Contains(OpenFileDialog1.FileName.ToString) Then
-            htLUGrid.Remove(OpenFileDialog1.FileName.ToString)
+        ' earlier entry. The key is the name the combo shows, as LoadState keys map layers and
+        ' cmbLUGrdShpFileName_SelectedIndexChanged looks it up.
+        If htLUGrid.Contains(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString)) Then
+            htLUGrid.Remove(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString))
         End If
         If (res = Windows.Forms.DialogResult.OK) Then
-            htLUGrid.Add(OpenFileDialog1.FileName.ToString, _
+            htLUGrid.Add(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString), _
                     New clsGridStructure(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString), _
                                           OpenFileDialog1.FileName.ToString, "L"))
 

@@ -181,11 +181,11 @@ Partial Public Class frmLUSoilsSlope
         End With
 
         result = OpenFileDialog1.ShowDialog()
-        ' Same duplicate-key guard as for soil grids; the key is the path and the value the
-        ' display name.
-        If htSoilsShapeFiles.Contains(OpenFileDialog1.FileName.ToString) Then htSoilsShapeFiles.Remove(OpenFileDialog1.FileName.ToString)
+        ' Same duplicate-key guard as for soil grids; the key is the display name and the value
+        ' the path, as LoadState keys it and cmbStatsgo looks it up.
+        If htSoilsShapeFiles.Contains(System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString)) Then htSoilsShapeFiles.Remove(System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString))
         If result = Windows.Forms.DialogResult.OK Then
-            htSoilsShapeFiles.Add(OpenFileDialog1.FileName.ToString, System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString))
+            htSoilsShapeFiles.Add(System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString), OpenFileDialog1.FileName.ToString)
             cmbStatsgo.Items.Add(System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString))
             cmbStatsgo.SelectedIndex = cmbStatsgo.FindString(System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString)) ' makes the event happen
             ' Checking this runs rbnStatsgo_CheckedChanged, which enables grpStatsgo and disables
@@ -241,9 +241,9 @@ Partial Public Class frmLUSoilsSlope
                 ' The combo item text is the lookup key; shape files are checked before grids.
                 sExtract = htLUGrid(sName).gridPath
             End If
-            ' Builds the sibling name a reclassified land use would have, e.g. C:\data\lu.tif
-            ' gives C:\data\lureclassifiedLU.tif.
-            Dim dsrc As String = System.IO.Path.GetDirectoryName(sExtract) & "\" & System.IO.Path.GetFileNameWithoutExtension(sExtract) & _
+            ' Builds the name cmdLUReclassify gives the reclassified land use beside the grid,
+            ' e.g. C:\data\lu.tif gives C:\data\reclassifiedLU.tif.
+            Dim dsrc As String = System.IO.Path.GetDirectoryName(sExtract) & "\" & _
                           "reclassifiedLU" & System.IO.Path.GetExtension(sExtract)
             ' A selected file that is already a reclassified output is used directly, without
             ' asking.
@@ -313,6 +313,18 @@ Partial Public Class frmLUSoilsSlope
             Next
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Double-clicking a row of the land-use table, once it has names (the lookup table), opens
+    ''' frmSelLu: the land use chosen there becomes that row's Name.
+    ''' </summary>
+    Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
+        If e.RowIndex < 0 OrElse DataGridView1.Rows(e.RowIndex).IsNewRow OrElse DataGridView1.Columns("Name") Is Nothing Then Exit Sub
+        Dim lSelLu As New frmSelLu
+        Dim lLanduse As String = lSelLu.SelectLanduse()
+        lSelLu.Dispose()
+        If lLanduse.Length > 0 Then DataGridView1.Rows(e.RowIndex).Cells("Name").Value = lLanduse
     End Sub
 
 End Class

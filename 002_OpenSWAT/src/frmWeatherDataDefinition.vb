@@ -127,12 +127,13 @@ Public Class frmWeatherDataDefinition
                     Next
                     ' Gives each distinct nearest station a sequential ID in first-seen order. For
                     ' example, subwatersheds nearest to A, B, A get IDs 1, 2, 1.
-                    If Not tmpSoilTable.Contains(ShrtName) Then
+                    If Not tmpSoilTable.Contains(Trim(ShrtName)) Then
                         tmpSoilTable.Add(Trim(ShrtName), tmpID)
                         tmpID = tmpID + 1
                     End If
                     ' insert subwatershed value with MUID in g_OSCfg.prjConnectionString
-                    DBLayer.AddSubWgn(g_OSCfg.prjConnectionString, xx, ShrtDist, ShrtStn, ShrtName, tmpSoilTable(Trim(ShrtName)))
+                    ' Subwatershed numbers are 1-based (shape index + 1), as in LoadUserTable.
+                    DBLayer.AddSubWgn(g_OSCfg.prjConnectionString, xx + 1, ShrtDist, ShrtStn, ShrtName, tmpSoilTable(Trim(ShrtName)))
                     Connection.Close()
                 Catch ex As System.Exception
                     MsgBox(ex.Message, , "Open Weather Database")
@@ -166,7 +167,7 @@ Public Class frmWeatherDataDefinition
     ''' Loads a user dBase station table for one data type ("Wgn", "Tmp", "Pcp", "Hmd", "Slr" or
     ''' "Wnd"). For any other string no Sub* table is dropped, created or filled.
     ''' </summary>
-    Private Sub LoadUserTable(ByVal aDataType As String, ByVal aFileName As String)
+    Private Sub LoadUserTable(ByVal aDataType As String, ByRef aFileName As String)
         Dim tmpSoilTable As New Hashtable
         Dim tmpID As Integer = 1
 
@@ -231,8 +232,8 @@ Public Class frmWeatherDataDefinition
 
             ' The folder becomes the Jet data source and the bare file name becomes the table
             ' name.
-            sFolderName = findPathName(Trim(aFileName))
-            sFileName = Replace(findFileName(Trim(aFileName)), "." & findExtension(aFileName), "")
+            sFolderName = System.IO.Path.GetDirectoryName(Trim(aFileName))
+            sFileName = System.IO.Path.GetFileNameWithoutExtension(Trim(aFileName))
 
             strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sFolderName & ";Extended Properties=dBase IV"
 
@@ -244,12 +245,14 @@ Public Class frmWeatherDataDefinition
             Connection.Open()
 
             ' Names longer than 8 characters are cut to fit an 8.3 dBase table name. The user's
-            ' file is renamed on disk to its first 6 characters. If that name is already taken,
-            ' MoveTo throws and the whole load ends in the outer Catch.
+            ' file is renamed on disk to its first 6 characters, and aFileName (the caller's text
+            ' box, which cmdOK reads) follows it. If that name is already taken, MoveTo throws and
+            ' the whole load ends in the outer Catch.
             If Len(sFileName) > 8 Then
                 Dim f As IO.FileInfo = New IO.FileInfo(IO.Path.Combine("" & sFolderName, sFileName & ".dbf"))
                 f.MoveTo(IO.Path.Combine("" & sFolderName, Mid(sFileName, 1, 6) & ".dbf"))
                 sFileName = Mid(sFileName, 1, 6)
+                aFileName = IO.Path.Combine("" & sFolderName, sFileName & ".dbf")
             End If
 
             dSet = New DataSet
@@ -353,7 +356,7 @@ Public Class frmWeatherDataDefinition
                     Next
                     ' IDs count distinct nearest stations in first-seen order over all
                     ' subwatersheds in this one load.
-                    If Not tmpSoilTable.Contains(ShrtName) Then
+                    If Not tmpSoilTable.Contains(Trim(ShrtName)) Then
                         tmpSoilTable.Add(Trim(ShrtName), tmpID)
                         tmpID = tmpID + 1
                     End If

@@ -43,6 +43,10 @@ Public Class ProcessDataTests
                     {New Object() {12.5, 0.28, "B", 0}, New Object() {8.0, 0.37, "C", 0}})
         ws.Host.AddLayer(soils, "Soils")
 
+        Dim provinces As String = Path.Combine(ws.Root, "physprov.shp")
+        WriteShapes(provinces, {Box(-100, -100, 1600, 700)}, {"GWRECESS", "RAIN_COOL", "RAIN_WARM"}, {New Object() {0.1, 0.2, 0.3}})
+        ws.Host.AddLayer(provinces, "Physiographic Provinces")
+
         ws.Host.AddLayer(WriteGrid(ws.Root, "landuse.tif", MapWinGIS.GridDataType.LongDataType, Function(c, r) LanduseByColumn(c)), "Landuse")
         ws.Host.AddLayer(WriteGrid(ws.Root, "dem.tif", MapWinGIS.GridDataType.FloatDataType, Function(c, r) 300 - 2 * c - r), "DEM")
 
@@ -116,7 +120,7 @@ Public Class ProcessDataTests
     ''' (or, with wdm, the first WDM stations and their whole period) and run name "run".
     ''' </summary>
     Private Shared Function RunCreateInput(ByVal ws As GwlfeWorkspace, ByVal basins As Integer, ByVal years() As Integer, ByVal aggregate As Boolean,
-                                           Optional ByVal wdm As Boolean = False, Optional ByVal cancel As Boolean = False) As List(Of String)
+                                           Optional ByVal wdm As Boolean = False, Optional ByVal saveClips As Boolean = False, Optional ByVal cancel As Boolean = False) As List(Of String)
         Using ui As New UiDriver(Sub(f)
                                      If f.GetType().Name = "frmPreProcessData" Then
                                          If cancel Then
@@ -132,6 +136,7 @@ Public Class ProcessDataTests
                                              UiDriver.Find(Of CheckBox)(f, box).Checked = True
                                          Next
                                          UiDriver.Find(Of RadioButton)(f, If(aggregate, "AggYesRb", "AggNoRb")).Checked = True
+                                         UiDriver.Find(Of RadioButton)(f, If(saveClips, "RbtnYes", "RbtnNo")).Checked = True
                                          UiDriver.Find(Of TextBox)(f, "IFN").Text = "run"
                                          UiDriver.Click(f, "OK")
                                      ElseIf f.GetType().Name = "frmTimeSeriesSelector" Then
@@ -204,6 +209,10 @@ Public Class ProcessDataTests
                 Assert.Equal("Jun", gms1(30).Split(","c)(0))
                 Assert.InRange(dayHrs(5), 14.7, 15.3)
                 Assert.InRange(dayHrs(11), 9.0, 9.6)
+                ' Recession and rain coefficients of the province; the warm one is the erosion
+                ' coefficient of March to September, a month before the growing season.
+                Assert.Equal("0.1,0.2,0.3", gms1(21))
+                Assert.Equal({"0.2", "0.3", "0.3", "0.2"}, {26, 27, 33, 34}.Select(Function(i) gms1(i).Split(","c)(4)).ToArray())
                 Assert.Equal("0,0,0", gms1(37))
 
                 ' The weather of each basin is its own station's, day by day.
@@ -216,13 +225,14 @@ Public Class ProcessDataTests
         End Using
     End Sub
 
-    ' Merged basins with WDM weather: one file for both, and the December header keeps its year.
+    ' Merged basins with WDM weather: one file for both, and the December header keeps its year;
+    ' the clips are kept in ClipCopy.
     <Fact>
     Public Sub AggregatedBasinsWithWdmWeatherGiveOneMergedRunFile()
         Using ws As New GwlfeWorkspace
             Try
                 Dim basins As Integer = MakeProject(ws, wdmFile:=True)
-                Dim seen As List(Of String) = RunCreateInput(ws, basins, {}, aggregate:=True, wdm:=True)
+                Dim seen As List(Of String) = RunCreateInput(ws, basins, {}, aggregate:=True, wdm:=True, saveClips:=True)
                 Assert.Contains(seen, Function(s) s.StartsWith("frmTimeSeriesSelector|"))
                 Assert.Equal("MessageBoxForm|Preprocessing Complete", String.Join("|", seen.Last().Split("|"c).Take(2)))
 
@@ -239,6 +249,9 @@ Public Class ProcessDataTests
                 Dim dec As Integer = wx.IndexOf("31,Dec,2001")
                 Assert.Equal(11 + 334, dec)
                 Assert.Equal({"22,0.25", "31,Jan,2002", "11,0.25"}, wx.Skip(dec + 31).Take(3).ToArray())
+                Dim copies As String = Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "ClipCopy")
+                Assert.Equal({"Grids/lu0.bgd", "Grids/slope0.tif", "physprovclip0.dbf", "physprovclip0.shp", "physprovclip0.shx", "soilsclip0.dbf", "soilsclip0.shp", "soilsclip0.shx"},
+                             Directory.GetFiles(copies, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(copies.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray())
             Finally
                 ResetGlobals()
             End Try
