@@ -190,6 +190,8 @@ Partial Public Class frmLUSoilsSlope
             ' The name is set after the column is in the table, so the table checks it against the
             ' existing column names.
             col3.ColumnName = "Name"
+            ' Bound anew: Mono's DataGridView shows no column added to the table it already shows.
+            DataGridView2.DataSource = Nothing
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         End If
@@ -211,6 +213,7 @@ Partial Public Class frmLUSoilsSlope
             tblOldSoil.Columns.Add(col4)
             col4.ColumnName = "Stmuid"
 
+            DataGridView2.DataSource = Nothing
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         End If
@@ -224,6 +227,7 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "S5id"
+            DataGridView2.DataSource = Nothing
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         End If
@@ -241,6 +245,7 @@ Partial Public Class frmLUSoilsSlope
 
                 tblOldSoil.Columns.Add(col3)
                 col3.ColumnName = "Stmuid"
+                DataGridView2.DataSource = Nothing
                 DataGridView2.DataSource = tblOldSoil
 
                 Dim k As Integer
@@ -269,6 +274,7 @@ Partial Public Class frmLUSoilsSlope
             ' the new values stay in column 2.
             tblOldSoil.Columns.Add(col4)
             col4.ColumnName = "Seqn"
+            DataGridView2.DataSource = Nothing
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         ElseIf tblOldSoil.Columns.Contains("Seqn") Then

@@ -46,7 +46,7 @@ Public Class frmLaunchSWATEditor
     ''' </summary>
     Private Sub frmLaunchSWATEditor_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Not Me.Visible Then Exit Sub
-        lblProjectDb.Text = "Project database: " & ProjectDatabase()
+        lblProjectDb.Text = "Project database: " & If(g_OSCfg.SwatProjectName.Length > 0, ProjectDatabase(), "")
         lblParamDb.Text = "Parameter database: " & g_OSCfg.Swat2005ParamDbPath
         Dim lPlugInDir As String = IO.Path.GetDirectoryName(g_dllLoc.Location)
         If txtEditorExe.Text.Length = 0 Then txtEditorExe.Text = IO.Path.Combine(lPlugInDir, "SwatEditor.exe")

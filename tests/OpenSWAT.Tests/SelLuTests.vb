@@ -69,7 +69,6 @@ Public Class SelLuTests
         names.Columns.Add("Name")
         names.Rows.Add("11", "URMD")
         names.Rows.Add("41", "NoData")
-        luss.Show()
         Try
             grid.DataSource = names
             Assert.Equal({"AGRL - Agricultural Land-Generic", "FRSD - Forest-Deciduous"}, DoubleClick(grid, 1, Nothing))
@@ -82,7 +81,6 @@ Public Class SelLuTests
             Assert.Equal("URMD", names.Rows(0)("Name"))
         Finally
             grid.DataSource = Nothing
-            luss.Hide()
         End Try
     End Sub
 End Class

@@ -70,8 +70,14 @@ Friend Class WatershedWorkspace
                                          UiDriver.Dismiss(f)
                                      ElseIf open.Contains(f) Then
                                      ElseIf file IsNot Nothing Then
-                                         UiDriver.Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                         UiDriver.Controls(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                         ' The toolkit's dialog may start in a folder that is gone: it goes
+                                         ' to the file's folder first.
+                                         Dim nameBox As ComboBox = UiDriver.Controls(Of ComboBox)(f).Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()(1)
+                                         Dim openButton As Button = UiDriver.Controls(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "Open")
+                                         nameBox.Text = Path.GetDirectoryName(file)
+                                         openButton.PerformClick()
+                                         nameBox.Text = file
+                                         openButton.PerformClick()
                                      ElseIf answer IsNot Nothing Then
                                          answer(f)
                                      Else
@@ -79,7 +85,6 @@ Friend Class WatershedWorkspace
                                      End If
                                  End Sub)
             action()
-            Console.WriteLine("ACT: " & String.Join(" || ", ui.Seen))
             Return ui.Seen
         End Using
     End Function

@@ -62,6 +62,7 @@ Public Class WeatherDefinitionTests
             seen.AddRange(ws.Click(f, "cmdUSD"))
             seen.AddRange(ws.Click(f, "cmdRain", Path.Combine(ws.Root, "pcp", "raingauges.dbf")))
             seen.AddRange(ws.Click(f, "cmdTemp", Path.Combine(ws.Root, "tmp", "tstat.dbf")))
+            File.WriteAllLines("/tmp/seen.txt", seen)
             Assert.Equal(Path.Combine(ws.Root, "pcp", "rainga.dbf"), UiDriver.Find(Of TextBox)(f, "txtPcp").Text)
             seen.AddRange(ws.Click(f, "cmdOK"))
             Assert.Equal({"MessageBoxForm|Weather data definition|Weather data definition successfully completed!"}, seen.Where(Function(s) s.StartsWith("MessageBoxForm")).ToArray())
