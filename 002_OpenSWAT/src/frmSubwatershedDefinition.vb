@@ -151,8 +151,12 @@ Public Class frmSubwatershedDefinition
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
+    ''' <summary>
+    ''' Shown as a dialog, the form is closed as a dialog (which keeps it); cancelling that close
+    ''' would leave Mono's other windows disabled.
+    ''' </summary>
     Private Sub frmSubwatershedDefinition_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If e.CloseReason = CloseReason.UserClosing Then
+        If e.CloseReason = CloseReason.UserClosing AndAlso Not Me.Modal Then
             e.Cancel = True
             Me.Hide()
         End If

@@ -142,11 +142,17 @@ Friend Class GwlfeWorkspace
         Return New System.Drawing.Point(CInt((x - x0) / (x1 - x0) * Host.MapPanel.Width), CInt((y1 - y) / (y1 - y0) * Host.MapPanel.Height))
     End Function
 
-    ' Answers a file dialog of the toolkit with these files (several are given quoted).
+    ' Answers a file dialog of the toolkit with these files (several are given quoted). An open
+    ' dialog goes to their folder first, as one with no start folder may stand in a missing one.
     Public Shared Sub ChooseFiles(ByVal f As Form, ByVal ParamArray files() As String)
         Dim box As ComboBox = UiDriver.Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+        Dim ok As Button = UiDriver.Controls(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
+        If ok.Text.Replace("&", "") = "Open" Then
+            box.Text = Path.GetDirectoryName(files(0))
+            ok.PerformClick()
+        End If
         box.Text = If(files.Length = 1, files(0), String.Join(" ", files.Select(Function(p) """" & p & """")))
-        UiDriver.Controls(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+        ok.PerformClick()
     End Sub
 
     ' The cells of a .dbf table, as text.

@@ -122,7 +122,6 @@ Public Class PointSourceTests
                 Assert.True(ws.Host.ClickItem("GWLF_MenuResetPtSrcData"))
                 cancel = True
                 Assert.True(ws.Host.ClickItem("GWLF_MenuResetPtSrcData"))
-                Console.WriteLine("SEEN " & String.Join(" // ", ui.Seen))
             End Using
             Assert.Equal({"", chosen}, shownPaths.ToArray())
             Assert.Equal(chosen, GW.PtSrcDbfPath)

@@ -32,6 +32,28 @@ Public Class WeatherDefinitionTests
         WriteDbf(file, {"DATE"}.Concat(fields).ToArray(), values.Select(Function(v, d) {CObj(New DateTime(2005, 1, 1).AddDays(d))}.Concat(v.Cast(Of Object)()).ToArray()).ToArray())
     End Sub
 
+    ''' <summary>
+    ''' Clicks the form's button, its tab page brought up first: the file dialog it opens gets the
+    ''' file, message boxes their first button. Returns every window seen.
+    ''' </summary>
+    Private Shared Function Press(ByVal f As Form, ByVal button As String, Optional ByVal file As String = Nothing) As List(Of String)
+        Dim b As Button = UiDriver.Find(Of Button)(f, button)
+        Dim page As TabPage = TryCast(b.Parent, TabPage)
+        If page IsNot Nothing Then CType(page.Parent, TabControl).SelectedTab = page
+        Using ui As New UiDriver(Sub(w)
+                                     File.AppendAllText("/tmp/dbg.txt", Now.ToString("ss.fff") & " " & w.GetType().Name & " " & String.Join(";", UiDriver.Controls(Of ComboBox)(w).Select(Function(c) c.DropDownStyle.ToString & "=" & c.Text)) & vbLf)
+                                     If UiDriver.MessageText(w) = "" AndAlso w.GetType().Name = "DialogForm" Then
+                                         UiDriver.Controls(Of ComboBox)(w).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                         UiDriver.Click(w, "Open")
+                                     ElseIf w IsNot f Then
+                                         UiDriver.Dismiss(w)
+                                     End If
+                                 End Sub)
+            b.PerformClick()
+            Return ui.Seen
+        End Using
+    End Function
+
     <Fact>
     Public Sub EachSubbasinGetsItsNearestStationsAndThePcpAndTmpFilesHoldTheirDays()
         Using ws As New WatershedWorkspace
@@ -59,12 +81,12 @@ Public Class WeatherDefinitionTests
             ws.Plugin.ItemClicked("OpenSWAT_WeatherData", handled)
             Dim f As Form = WatershedWorkspace.GlobalForm("g_PrjWeatherDataDefinition")
             Dim seen As New List(Of String)
-            seen.AddRange(ws.Click(f, "cmdUSD"))
-            seen.AddRange(ws.Click(f, "cmdRain", Path.Combine(ws.Root, "pcp", "raingauges.dbf")))
-            seen.AddRange(ws.Click(f, "cmdTemp", Path.Combine(ws.Root, "tmp", "tstat.dbf")))
+            seen.AddRange(Press(f, "cmdUSD"))
+            seen.AddRange(Press(f, "cmdRain", Path.Combine(ws.Root, "pcp", "raingauges.dbf")))
+            seen.AddRange(Press(f, "cmdTemp", Path.Combine(ws.Root, "tmp", "tstat.dbf")))
             File.WriteAllLines("/tmp/seen.txt", seen)
             Assert.Equal(Path.Combine(ws.Root, "pcp", "rainga.dbf"), UiDriver.Find(Of TextBox)(f, "txtPcp").Text)
-            seen.AddRange(ws.Click(f, "cmdOK"))
+            seen.AddRange(Press(f, "cmdOK"))
             Assert.Equal({"MessageBoxForm|Weather data definition|Weather data definition successfully completed!"}, seen.Where(Function(s) s.StartsWith("MessageBoxForm")).ToArray())
             Assert.True(CBool(ws.Cfg.WeatherStationKey))
             Assert.False(f.Visible)
