@@ -74,6 +74,7 @@ Public Class frmReports
         frmView.Size = New System.Drawing.Size(900, 600)
         frmView.StartPosition = FormStartPosition.CenterScreen
         frmView.Show()
+        txtReport.Select(0, 0)
         Me.Hide()
     End Sub
 End Class

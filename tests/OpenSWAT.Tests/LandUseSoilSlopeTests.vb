@@ -16,8 +16,7 @@ Public Class LandUseSoilSlopeTests
         ws.Cfg.SubWatershedIdFieldName = "SUBID"
         Dim handled As Boolean = False
         ws.Act(Sub() ws.Plugin.ItemClicked("OpenSWAT_LuSoilSlope", handled))
-        Dim ff As Form = WatershedWorkspace.GlobalForm("g_PrjLuSoilSlope") : Dim bb As Button = UiDriver.Find(Of Button)(ff, "cmdOverlay") : Console.WriteLine("DBG2 vis=" & ff.Visible & " en=" & ff.Enabled & " bvis=" & bb.Visible & " ben=" & bb.Enabled & " cansel=" & bb.CanSelect & " handle=" & ff.IsHandleCreated & " open=" & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & ":" & x.Visible & ":" & x.Enabled)))
-        Return ff
+        Return WatershedWorkspace.GlobalForm("g_PrjLuSoilSlope")
     End Function
 
     ' Land use named from the NLCD 2001 table and reclassified; slope in two classes split at 5 %.
@@ -79,8 +78,7 @@ Public Class LandUseSoilSlopeTests
             ws.Click(f, "cmdSoilLookUpTable", Path.Combine(ws.Root, "reclass.txt"))
             Assert.Contains(ws.Click(f, "cmdSoilReclassify"), Function(s) s.EndsWith("Soil reclassification successfully completed!"))
 
-            Dim dbgSeen = ws.Click(f, "cmdOverlay") : Console.WriteLine("DBG3 " & String.Join("||", dbgSeen))
-            Assert.Contains(dbgSeen, Function(s) s.EndsWith("Overlay operation successfully completed!"))
+            Assert.Contains(ws.Click(f, "cmdOverlay"), Function(s) s.EndsWith("Overlay operation successfully completed!"))
             Assert.True(CBool(ws.Cfg.LuSoilSlopeReclassifyKey))
             Dim areas As SortedDictionary(Of String, Double) = OverlaidAreas(ws)
             Assert.Equal(ExpectedAreas(Function(r) If(r = 0, "42001", "42002")), areas)
@@ -118,8 +116,7 @@ Public Class LandUseSoilSlopeTests
             Assert.Contains(seen, Function(s) s.EndsWith("Would you like to continue soil processing with statsgo shape file?"))
             Assert.Equal(statsgo, CStr(ws.Cfg.SoilReclassifiedFileName))
 
-            Dim dbgSeen = ws.Click(f, "cmdOverlay") : Console.WriteLine("DBG3 " & String.Join("||", dbgSeen))
-            Assert.Contains(dbgSeen, Function(s) s.EndsWith("Overlay operation successfully completed!"))
+            Assert.Contains(ws.Click(f, "cmdOverlay"), Function(s) s.EndsWith("Overlay operation successfully completed!"))
             Assert.Equal(ExpectedAreas(Function(r) If(r = 0, "PA001", "PA002")), OverlaidAreas(ws))
             Dim report As String = File.ReadAllText(Path.Combine(ws.ProjectFolder, "Watershed", "text", "LandUseSoilSlopeReport.txt"))
             Assert.Contains("PA002", report)

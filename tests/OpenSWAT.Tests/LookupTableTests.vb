@@ -10,7 +10,7 @@ Public Class LookupTableTests
 
     ' The land use step's table after the lookup with the option given, as "code name" rows.
     Private Shared Function LookUp(ByVal ws As WatershedWorkspace, ByVal f As Form, ByVal optionName As String, Optional ByVal file As String = Nothing) As String()
-        Console.WriteLine("DBG " & f.Visible & " " & String.Join(",", ws.Click(f, "cmdLookUpTable")) & " layers=" & String.Join(",", ws.LayerNames()) & " btn=" & UiDriver.Find(Of Button)(f, "cmdLookUpTable").CanSelect & UiDriver.Find(Of Button)(f, "cmdLookUpTable").Enabled)
+        ws.Click(f, "cmdLookUpTable")
         Dim lookupForm As Form = WatershedWorkspace.GlobalForm("g_PrjLULCLookupTable")
         Assert.True(lookupForm.Visible)
         UiDriver.Find(Of RadioButton)(lookupForm, optionName).Checked = True

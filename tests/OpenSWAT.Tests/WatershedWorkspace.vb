@@ -187,10 +187,14 @@ Friend Class WatershedWorkspace
         NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures(features, file)
     End Sub
 
-    ''' <summary>Hides the step forms, puts back the globals the jobs set and deletes the folder.</summary>
+    ''' <summary>Hides the step forms, puts back the state the jobs set and deletes the folder.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each name As String In {"g_PrjLuSoilSlope", "g_PrjLULCLookupTable", "g_SubwatershedDefinition"}
             GlobalForm(name).Hide()
+        Next
+        ' The land use step keeps the grids and shapefiles it has seen, by name or path.
+        For Each fld As FieldInfo In GetType(Global.OpenSWAT.frmLUSoilsSlope).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(Hashtable))
+            CType(fld.GetValue(GlobalForm("g_PrjLuSoilSlope")), Hashtable).Clear()
         Next
         CType(GlobalsType.GetField("g_htSTMUID_MUID", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable).Clear()
         Host.UnloadPlugins()

@@ -33,17 +33,20 @@ Public Class WeatherDefinitionTests
     End Sub
 
     ''' <summary>
-    ''' Clicks the form's button, its tab page brought up first: the file dialog it opens gets the
-    ''' file, message boxes their first button. Returns every window seen.
+    ''' Clicks the form's button, its tab page brought up first: the file dialog it opens is taken
+    ''' to the file's folder, then given the file; message boxes get their first button. Returns
+    ''' every window seen.
     ''' </summary>
     Private Shared Function Press(ByVal f As Form, ByVal button As String, Optional ByVal file As String = Nothing) As List(Of String)
         Dim b As Button = UiDriver.Find(Of Button)(f, button)
         Dim page As TabPage = TryCast(b.Parent, TabPage)
         If page IsNot Nothing Then CType(page.Parent, TabControl).SelectedTab = page
         Using ui As New UiDriver(Sub(w)
-                                     File.AppendAllText("/tmp/dbg.txt", Now.ToString("ss.fff") & " " & w.GetType().Name & " " & String.Join(";", UiDriver.Controls(Of ComboBox)(w).Select(Function(c) c.DropDownStyle.ToString & "=" & c.Text)) & vbLf)
                                      If UiDriver.MessageText(w) = "" AndAlso w.GetType().Name = "DialogForm" Then
-                                         UiDriver.Controls(Of ComboBox)(w).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                         Dim box As ComboBox = UiDriver.Controls(Of ComboBox)(w).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                         box.Text = Path.GetDirectoryName(file)
+                                         UiDriver.Click(w, "Open")
+                                         box.Text = Path.GetFileName(file)
                                          UiDriver.Click(w, "Open")
                                      ElseIf w IsNot f Then
                                          UiDriver.Dismiss(w)
@@ -84,7 +87,6 @@ Public Class WeatherDefinitionTests
             seen.AddRange(Press(f, "cmdUSD"))
             seen.AddRange(Press(f, "cmdRain", Path.Combine(ws.Root, "pcp", "raingauges.dbf")))
             seen.AddRange(Press(f, "cmdTemp", Path.Combine(ws.Root, "tmp", "tstat.dbf")))
-            File.WriteAllLines("/tmp/seen.txt", seen)
             Assert.Equal(Path.Combine(ws.Root, "pcp", "rainga.dbf"), UiDriver.Find(Of TextBox)(f, "txtPcp").Text)
             seen.AddRange(Press(f, "cmdOK"))
             Assert.Equal({"MessageBoxForm|Weather data definition|Weather data definition successfully completed!"}, seen.Where(Function(s) s.StartsWith("MessageBoxForm")).ToArray())
