@@ -137,16 +137,16 @@ Public Class PlugIn
         Handled = True
 
         Select Case ItemName
-            ' The project forms and the subwatershed definition are dialogs (frmLUSoilsSlope also
-            ' shows the latter with ShowDialog); the steps stay open beside the map.
+            ' New Project and the subwatershed definition are dialogs (frmLUSoilsSlope also shows
+            ' the latter with ShowDialog); the forms that hide when closed stay open beside the map.
             Case "OpenSWAT_NewProject"
                 g_PrjSetup.ShowDialog()
             Case "OpenSWAT_CopyProject"
-                g_Prjcopy.ShowDialog()
+                ShowForm(g_Prjcopy)
             Case "OpenSWAT_DeleteProject"
-                g_PrjDelete.ShowDialog()
+                ShowForm(g_PrjDelete)
             Case "OpenSWAT_ProjectProperties"
-                g_PrjProp.ShowDialog()
+                ShowForm(g_PrjProp)
             Case "OpenSWAT_SubwatershedDefinition"
                 g_SubwatershedDefinition.ShowDialog()
             Case "OpenSWAT_LuSoilSlope"

@@ -19,6 +19,8 @@ Module Util
     ''' Returns the text after the last "\", or the whole string when there is none.
     ''' </summary>
     Public Function findDBOutName(ByVal aProjectPath As String) As String
+        ' A folder picked on this host comes with "/" separators.
+        aProjectPath = aProjectPath.Replace("/", "\")
         If aProjectPath.Contains("\") Then
             Return aProjectPath.Substring(aProjectPath.LastIndexOf("\") + 1)
         Else

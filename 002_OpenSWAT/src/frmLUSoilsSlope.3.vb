@@ -190,8 +190,6 @@ Partial Public Class frmLUSoilsSlope
             ' The name is set after the column is in the table, so the table checks it against the
             ' existing column names.
             col3.ColumnName = "Name"
-            ' Bound anew: Mono's DataGridView shows no column added to the table it already shows.
-            DataGridView2.DataSource = Nothing
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         End If
@@ -207,13 +205,11 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("Stmuid") = True Then
                 tblOldSoil.Columns.Remove("Stmuid")
             End If
-            If tblOldSoil.Columns.Contains("Seqn") = True Then tblOldSoil.Columns.Remove("Seqn")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "Name"
             tblOldSoil.Columns.Add(col4)
             col4.ColumnName = "Stmuid"
 
-            DataGridView2.DataSource = Nothing
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         End If
@@ -227,7 +223,6 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "S5id"
-            DataGridView2.DataSource = Nothing
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         End If
@@ -245,13 +240,16 @@ Partial Public Class frmLUSoilsSlope
 
                 tblOldSoil.Columns.Add(col3)
                 col3.ColumnName = "Stmuid"
+                ' Bound anew: Mono's DataGridView shows no column added to the table it
+                ' already shows.
                 DataGridView2.DataSource = Nothing
                 DataGridView2.DataSource = tblOldSoil
 
                 Dim k As Integer
                 ' The Stmuid option starts with each row's new value equal to its original value
-                ' in column 1, ready for the user to edit.
-                For k = 0 To DataGridView2.RowCount - 1
+                ' in column 1, ready for the user to edit. The grid's blank row for new entries
+                ' has no table row to take a value.
+                For k = 0 To tblOldSoil.Rows.Count - 1
                     DataGridView2.Item(2, k).Value = DataGridView2.Item(1, k).Value
                 Next
                 DataGridView2.Refresh()
@@ -269,16 +267,10 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "Stmuid"
-            ' The second column holds the sequence number; a second "Stmuid" would be a
-            ' duplicate name in the table. It goes again when another option is chosen, so that
-            ' the new values stay in column 2.
             tblOldSoil.Columns.Add(col4)
-            col4.ColumnName = "Seqn"
-            DataGridView2.DataSource = Nothing
+            col4.ColumnName = "Stmuid"
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
-        ElseIf tblOldSoil.Columns.Contains("Seqn") Then
-            tblOldSoil.Columns.Remove("Seqn")
         End If
     End Sub
 

@@ -42,17 +42,19 @@ Public Class frmSelLu
 
     Private Sub cmdOkOp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOkOp.Click
         pChosen = pCodes(lstCrops.SelectedIndex)
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub cmdCancelOp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancelOp.Click
         pChosen = ""
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub frmSelLu_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Other close reasons, like application exit, are not cancelled and close normally.
-        If e.CloseReason = CloseReason.UserClosing Then
+        ' Other close reasons, like application exit, are not cancelled and close normally. Shown as
+        ' a dialog (SelectLanduse) it closes too: under Mono a dialog ended by Hide leaves the other
+        ' forms disabled.
+        If e.CloseReason = CloseReason.UserClosing AndAlso Not Me.Modal Then
             e.Cancel = True
             Me.Hide()
         End If

@@ -52,6 +52,12 @@ Public Class ProjectTests
             Dim handled As Boolean = False
             Plugin.ItemClicked(item, handled)
             Assert.True(handled)
+            ' A form shown beside the map (not as a dialog) is answered while messages are pumped.
+            Dim until As Date = Now.AddSeconds(30)
+            While Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Visible) AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
             Return ui.Seen
         End Using
     End Function

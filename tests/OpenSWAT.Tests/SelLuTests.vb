@@ -69,6 +69,8 @@ Public Class SelLuTests
         names.Columns.Add("Name")
         names.Rows.Add("11", "URMD")
         names.Rows.Add("41", "NoData")
+        luss.Show()
+        Dim enabled As Boolean = luss.Enabled
         Try
             grid.DataSource = names
             Assert.Equal({"AGRL - Agricultural Land-Generic", "FRSD - Forest-Deciduous"}, DoubleClick(grid, 1, Nothing))
@@ -79,8 +81,11 @@ Public Class SelLuTests
             Assert.Equal("PAST", grid.Rows(1).Cells("Name").Value)
             Assert.Equal("PAST", names.Rows(1)("Name"))
             Assert.Equal("URMD", names.Rows(0)("Name"))
+            ' The dialog gone, the land use step takes clicks as before.
+            Assert.Equal(enabled, luss.Enabled)
         Finally
             grid.DataSource = Nothing
+            luss.Hide()
         End Try
     End Sub
 End Class

@@ -91,6 +91,9 @@ Friend Class WatershedWorkspace
 
     ''' <summary>Clicks the form's button of that name, its tab page brought up first.</summary>
     Public Function Click(ByVal f As Form, ByVal button As String, Optional ByVal file As String = Nothing) As List(Of String)
+        ' Under Mono a dialog that cancels its own close (to hide instead) leaves every other
+        ' window disabled, and a click on them does nothing.
+        Xunit.Assert.True(f.Enabled, f.Name & " is disabled: a dialog that cancelled its close left it so")
         Dim b As Button = UiDriver.Find(Of Button)(f, button)
         Dim p As Control = b.Parent
         While p IsNot Nothing
