@@ -27,10 +27,8 @@ Public Class LandCoverTests
                                          If f.GetType().Name = "LandCover" Then
                                              shown.Add(GridRows(f))
                                              f.Close()
-                                         ElseIf f.Text = "Save Land Cover Distribution" OrElse f.Text = "Open Land Cover Distribution" Then
-                                             GwlfeWorkspace.ChooseFiles(f, table)
                                          Else
-                                             UiDriver.Dismiss(f)
+                                             UiDriver.ChooseOrDismiss(f, "Save Land Cover Distribution|Open Land Cover Distribution", table)
                                          End If
                                      End Sub)
                 ws.Host.Layers.CurrentLayer = basins
@@ -62,24 +60,8 @@ Public Class LandCoverTests
             ws.AddBasins()
             ws.Save()
             Dim other As String = Path.Combine(ws.Root, "other.dbf")
-            Dim tbl As New MapWinGIS.Table
-            tbl.CreateNew(other)
-            tbl.EditInsertField(New MapWinGIS.Field With {.Name = "Value"}, 0)
-            tbl.EditInsertField(New MapWinGIS.Field With {.Name = "Landuse"}, 1)
-            For r As Integer = 0 To 13
-                tbl.EditInsertRow(r)
-                tbl.EditCellValue(0, r, r.ToString)
-                tbl.EditCellValue(1, r, "Class " & r)
-            Next
-            tbl.Save()
-            tbl.Close()
-            Using ui As New UiDriver(Sub(f)
-                                         If f.Text = "Open Land Cover Distribution" Then
-                                             GwlfeWorkspace.ChooseFiles(f, other)
-                                         Else
-                                             UiDriver.Dismiss(f)
-                                         End If
-                                     End Sub)
+            WriteDbf(other, {"Value", "Landuse"}, Enumerable.Range(0, 14).Select(Function(r) New Object() {r.ToString, "Class " & r}).ToArray())
+            Using ui As New UiDriver(Sub(f) UiDriver.ChooseOrDismiss(f, "Open Land Cover Distribution", other))
                 Assert.True(ws.Host.ClickItem("GWLF_MenuShowLandCover"))
                 Assert.Equal("MessageBoxForm|Not Land Cover File|This file does not appear to be a land cover file. Please check the file that was selected for correct data.", ui.Seen.Last())
                 Assert.DoesNotContain(ui.Seen, Function(s) s.StartsWith("LandCover|"))

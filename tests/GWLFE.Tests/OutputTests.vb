@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
@@ -24,10 +23,6 @@ Public Class OutputTests
         Return GwlfeWorkspace.ReadTable(Path.Combine(ws.Root, "basins.dbf")).Select(Function(r) r(column)).ToArray()
     End Function
 
-    Private Shared Function LayerNames(ByVal ws As GwlfeWorkspace) As String()
-        Return Enumerable.Range(0, ws.Host.Layers.NumLayers).Select(Function(i) ws.Host.Layers(i).Name).ToArray()
-    End Function
-
     <Fact>
     Public Sub LoadsGoIntoBasinsTableAndLegend()
         Using ws As New GwlfeWorkspace
@@ -36,13 +31,7 @@ Public Class OutputTests
             ' Basin 1 has 36 ha, basin 2 54 ha.
             Dim files() As String = {SumFile(ws.Root, 1, "12.5", "360", "18"), SumFile(ws.Root, 2, "27", "270", "54")}
             Dim picked() As String = {files(0)}
-            Using ui As New UiDriver(Sub(f)
-                                         If f.Text = "Select GWLF-E Output Files" Then
-                                             GwlfeWorkspace.ChooseFiles(f, picked)
-                                         Else
-                                             UiDriver.Dismiss(f)
-                                         End If
-                                     End Sub)
+            Using ui As New UiDriver(Sub(f) UiDriver.ChooseOrDismiss(f, "Select GWLF-E Output Files", picked))
                 ' One file is not enough to compare basins.
                 Assert.True(ws.Host.ClickItem("GWLF_MenuSediment"))
                 Assert.Equal("MessageBoxForm|Only One Output File Available|There is only one output file available. For displaying output results properly, more than one output file is required.", ui.Seen.Last())
@@ -51,17 +40,17 @@ Public Class OutputTests
                 picked = files
                 Assert.True(ws.Host.ClickItem("GWLF_MenuSediment"))
                 Assert.Equal({"12.5", "27"}, BasinsColumn(ws, 2))
-                Assert.Equal({"Tot Sed (Metric Tons)"}, LayerNames(ws))
+                Assert.Equal({"Tot Sed (Metric Tons)"}, LayerNames(ws.Host))
 
                 Assert.True(ws.Host.ClickItem("GWLF_MenuTotPHa"))
                 ' Only the load shown is kept: 18 kg / 36 ha and 54 kg / 54 ha.
                 Assert.Equal({"0.5", "1"}, BasinsColumn(ws, 7))
                 Assert.Equal({"0", "0"}, BasinsColumn(ws, 2))
-                Assert.Equal({"Tot p (Kg/ha)"}, LayerNames(ws))
+                Assert.Equal({"Tot p (Kg/ha)"}, LayerNames(ws.Host))
             End Using
 
             Assert.True(ws.Host.ClickItem("GWLF_MenuDefault"))
-            Assert.Equal({"Basins"}, LayerNames(ws))
+            Assert.Equal({"Basins"}, LayerNames(ws.Host))
         End Using
     End Sub
 

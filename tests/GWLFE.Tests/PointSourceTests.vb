@@ -113,10 +113,8 @@ Public Class PointSourceTests
                                          If f.GetType().Name = "ChangePtSrcData" Then
                                              shownPaths.Add(UiDriver.Find(Of TextBox)(f, "TxtbxPointSourceData").Text)
                                              If cancel Then f.Close() Else UiDriver.Click(f, "Change")
-                                         ElseIf f.Text = "Browse for Point Source Dbf files" Then
-                                             GwlfeWorkspace.ChooseFiles(f, chosen)
                                          Else
-                                             UiDriver.Dismiss(f)
+                                             UiDriver.ChooseOrDismiss(f, "Browse for Point Source Dbf files", chosen)
                                          End If
                                      End Sub)
                 Assert.True(ws.Host.ClickItem("GWLF_MenuResetPtSrcData"))

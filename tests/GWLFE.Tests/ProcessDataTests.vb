@@ -2,7 +2,6 @@ Imports System.Globalization
 Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
-Imports NetTopologySuite.Features
 Imports NetTopologySuite.Geometries
 Imports GW = GWLFE.PublicVariables
 
@@ -17,7 +16,6 @@ Public Class ProcessDataTests
     Private Const X0 As Double = 500000
     Private Const Y0 As Double = 4500000
     Private Const Utm18N As String = "PROJCS[""WGS_1984_UTM_Zone_18N"",GEOGCS[""GCS_WGS_1984"",DATUM[""D_WGS_1984"",SPHEROID[""WGS_1984"",6378137.0,298.257223563]],PRIMEM[""Greenwich"",0.0],UNIT[""Degree"",0.0174532925199433]],PROJECTION[""Transverse_Mercator""],PARAMETER[""False_Easting"",500000.0],PARAMETER[""False_Northing"",0.0],PARAMETER[""Central_Meridian"",-75.0],PARAMETER[""Scale_Factor"",0.9996],PARAMETER[""Latitude_Of_Origin"",0.0],UNIT[""Meter"",1.0]]"
-    Private Shared ReadOnly Geo As New GeometryFactory()
     Private Shared ReadOnly Months() As String = {"jan", "feb", "mar", "apr", "may", "jun", "jul", "aug", "sep", "oct", "nov", "dec"}
 
     ' Land use by column of the 15 x 6 grid: basin 1 hay (4) and forest (7), basin 2 row crops
@@ -30,25 +28,24 @@ Public Class ProcessDataTests
     ''' </summary>
     Private Shared Function MakeProject(ByVal ws As GwlfeWorkspace, ByVal wdmFile As Boolean) As Integer
         Dim basins As String = Path.Combine(ws.Root, "basins.shp")
-        WriteShapes(basins, {Box(0, 0, 600, 600), Box(600, 0, 1500, 600)}, {"ID", "NAME"}, {New Object() {1, "Upper"}, New Object() {2, "Lower"}})
+        WriteShapes(basins, "ID:N,NAME:C", {Box(0, 0, 600, 600), Box(600, 0, 1500, 600)}, "1|Upper", "2|Lower")
         File.WriteAllText(Path.ChangeExtension(basins, ".prj"), Utm18N)
         Dim handle As Integer = ws.Host.AddLayer(basins, "Basins").Handle
 
         Dim streams As String = Path.Combine(ws.Root, "streams.shp")
-        WriteShapes(streams, {Geo.CreateLineString({New Coordinate(X0 + 50, Y0 + 300), New Coordinate(X0 + 1450, Y0 + 300)})}, {"STRMID"}, {New Object() {1}})
+        WriteShapes(streams, "STRMID:N", {Line(X0 + 50, Y0 + 300, X0 + 1450, Y0 + 300)}, "1")
         ws.Host.AddLayer(streams, "Streams")
 
         Dim soils As String = Path.Combine(ws.Root, "soils.shp")
-        WriteShapes(soils, {Box(0, 0, 800, 600), Box(800, 0, 1500, 600)}, {"MU_AWC", "MU_KF", "MUHSG_DOM", "MUHYG_NUM"},
-                    {New Object() {12.5, 0.28, "B", 0}, New Object() {8.0, 0.37, "C", 0}})
+        WriteShapes(soils, "MU_AWC:D,MU_KF:D,MUHSG_DOM:C,MUHYG_NUM:N", {Box(0, 0, 800, 600), Box(800, 0, 1500, 600)}, "12.5|0.28|B|0", "8.0|0.37|C|0")
         ws.Host.AddLayer(soils, "Soils")
 
         Dim provinces As String = Path.Combine(ws.Root, "physprov.shp")
-        WriteShapes(provinces, {Box(-100, -100, 1600, 700)}, {"GWRECESS", "RAIN_COOL", "RAIN_WARM"}, {New Object() {0.1, 0.2, 0.3}})
+        WriteShapes(provinces, "GWRECESS:D,RAIN_COOL:D,RAIN_WARM:D", {Box(-100, -100, 1600, 700)}, "0.1|0.2|0.3")
         ws.Host.AddLayer(provinces, "Physiographic Provinces")
 
-        ws.Host.AddLayer(WriteGrid(ws.Root, "landuse.tif", MapWinGIS.GridDataType.LongDataType, Function(c, r) LanduseByColumn(c)), "Landuse")
-        ws.Host.AddLayer(WriteGrid(ws.Root, "dem.tif", MapWinGIS.GridDataType.FloatDataType, Function(c, r) 300 - 2 * c - r), "DEM")
+        ws.Host.AddLayer(WriteGrid(Path.Combine(ws.Root, "landuse.tif"), 15, 6, 100, X0 + 50, Y0 + 50, Function(c, r) LanduseByColumn(c)), "Landuse")
+        ws.Host.AddLayer(WriteGrid(Path.Combine(ws.Root, "dem.tif"), 15, 6, 100, X0 + 50, Y0 + 50, Function(c, r) 300 - 2 * c - r, MapWinGIS.GridDataType.FloatDataType), "DEM")
 
         Dim weather As String
         If wdmFile Then
@@ -63,8 +60,7 @@ Public Class ProcessDataTests
             File.WriteAllLines(weather, rows)
         Else
             Dim stations As String = Path.Combine(ws.Root, "wxsta.shp")
-            WriteShapes(stations, {Geo.CreatePoint(New Coordinate(X0 + 100, Y0 + 300)), Geo.CreatePoint(New Coordinate(X0 + 1450, Y0 + 300))},
-                        {"STA_ID", "BEGYEAR", "ENDYEAR"}, {New Object() {101, 2001, 2003}, New Object() {102, 2001, 2003}})
+            WriteShapes(stations, "STA_ID:N,BEGYEAR:N,ENDYEAR:N", {Pt(X0 + 100, Y0 + 300), Pt(X0 + 1450, Y0 + 300)}, "101|2001|2003", "102|2001|2003")
             ws.Host.AddLayer(stations, "Weather")
             weather = Path.Combine(ws.Root, "wx") & "/"
             Directory.CreateDirectory(weather)
@@ -72,7 +68,7 @@ Public Class ProcessDataTests
             WriteStationFile(Path.Combine(weather, "Sta102.csv"), 102, 10)
         End If
         ws.Save()
-        File.WriteAllLines(Path.ChangeExtension(ws.ProjectFile, ".mwdat"), {"[WeatherFiles] = " & weather, "[PointSourceDataDBFFile] = ", "[UrbanLuCount] = 6", "[SoilTestP] = True"})
+        ws.WriteMwdat(weather)
         Return handle
     End Function
 
@@ -169,59 +165,44 @@ Public Class ProcessDataTests
         Return rows.Where(Function(r) Num(r(1)) <> 0).Select(Function(r) r(0) & "=" & r(1)).ToArray()
     End Function
 
-    Private Shared Sub ResetGlobals()
-        GW.AggregFlag = False
-        GW.BasinAggId = 0
-        GW.WDMFile = Nothing
-        GW.WxDirPath = Nothing
-        GW.WxDataList.Clear()
-        GW.InputFileName = Nothing
-        GW.StopGWLFE = False
-        GW.CancelProcess = False
-    End Sub
-
     <Fact>
     Public Sub WritesOneRunFilePerBasinWithNearestStationWeather()
         Using ws As New GwlfeWorkspace
-            Try
-                Dim basins As Integer = MakeProject(ws, wdmFile:=False)
-                ' Two adjacent years are two run years.
-                Dim seen As List(Of String) = RunCreateInput(ws, basins, {2002, 2003}, aggregate:=False)
-                Assert.Equal("MessageBoxForm|Preprocessing Complete", String.Join("|", seen.Last().Split("|"c).Take(2)))
+            Dim basins As Integer = MakeProject(ws, wdmFile:=False)
+            ' Two adjacent years are two run years.
+            Dim seen As List(Of String) = RunCreateInput(ws, basins, {2002, 2003}, aggregate:=False)
+            Assert.Equal("MessageBoxForm|Preprocessing Complete", String.Join("|", seen.Last().Split("|"c).Take(2)))
 
-                Dim total As Double
-                Dim gms1() As String = RunFile(ws, "1")
-                Assert.Equal({"1.0.0,run,1," & Now.ToString("MMyyyy"), "2,2002,2003", "4,10,3,5,9,11"}, gms1.Take(3).ToArray())
-                Assert.Equal({"Hay/Past=18", "Forest=18"}, LanduseAreas(gms1, total))
-                Assert.Equal(36, total)
-                Dim gms2() As String = RunFile(ws, "2")
-                Assert.Equal({"Cropland=18", "Wetland=18", "Ld_Mixed=18"}, LanduseAreas(gms2, total))
-                Assert.Equal(54, total)
+            Dim total As Double
+            Dim gms1() As String = RunFile(ws, "1")
+            Assert.Equal({"1.0.0,run,1," & Now.ToString("MMyyyy"), "2,2002,2003", "4,10,3,5,9,11"}, gms1.Take(3).ToArray())
+            Assert.Equal({"Hay/Past=18", "Forest=18"}, LanduseAreas(gms1, total))
+            Assert.Equal(36, total)
+            Dim gms2() As String = RunFile(ws, "2")
+            Assert.Equal({"Cropland=18", "Wetland=18", "Ld_Mixed=18"}, LanduseAreas(gms2, total))
+            Assert.Equal(54, total)
 
-                ' Basin values: area and latitude of the centroid; soils B (2) and C (3) by area.
-                Dim basin() As String = gms1(20).Split(","c)
-                Assert.Equal(36, Num(basin(0)))
-                Assert.InRange(Num(basin(1)), 40.6, 40.7)
-                Assert.Equal(2, Num(basin(4)))
-                Assert.Equal("3", gms2(20).Split(","c)(4))
-                ' Daylight hours of the month lines at 40.6 degrees north: June 15, December 9.3.
-                Dim dayHrs = gms1.Skip(25).Take(12).Select(Function(l) Num(l.Split(","c)(2))).ToArray()
-                Assert.Equal("Jun", gms1(30).Split(","c)(0))
-                Assert.InRange(dayHrs(5), 14.7, 15.3)
-                Assert.InRange(dayHrs(11), 9.0, 9.6)
-                ' Recession and rain coefficients of the province; the warm one is the erosion
-                ' coefficient of March to September, a month before the growing season.
-                Assert.Equal("0.1,0.2,0.3", gms1(21))
-                Assert.Equal({"0.2", "0.3", "0.3", "0.2"}, {26, 27, 33, 34}.Select(Function(i) gms1(i).Split(","c)(4)).ToArray())
-                Assert.Equal("0,0,0", gms1(37))
+            ' Basin values: area and latitude of the centroid; soils B (2) and C (3) by area.
+            Dim basin() As String = gms1(20).Split(","c)
+            Assert.Equal(36, Num(basin(0)))
+            Assert.InRange(Num(basin(1)), 40.6, 40.7)
+            Assert.Equal(2, Num(basin(4)))
+            Assert.Equal("3", gms2(20).Split(","c)(4))
+            ' Daylight hours of the month lines at 40.6 degrees north: June 15, December 9.3.
+            Dim dayHrs = gms1.Skip(25).Take(12).Select(Function(l) Num(l.Split(","c)(2))).ToArray()
+            Assert.Equal("Jun", gms1(30).Split(","c)(0))
+            Assert.InRange(dayHrs(5), 14.7, 15.3)
+            Assert.InRange(dayHrs(11), 9.0, 9.6)
+            ' Recession and rain coefficients of the province; the warm one is the erosion
+            ' coefficient of March to September, a month before the growing season.
+            Assert.Equal("0.1,0.2,0.3", gms1(21))
+            Assert.Equal({"0.2", "0.3", "0.3", "0.2"}, {26, 27, 33, 34}.Select(Function(i) gms1(i).Split(","c)(4)).ToArray())
+            Assert.Equal("0,0,0", gms1(37))
 
-                ' The weather of each basin is its own station's, day by day.
-                Assert.Equal(StationLines(0, 2002, 2003), gms1.Skip(gms1.Length - 754).ToList())
-                Assert.Equal(StationLines(10, 2002, 2003), gms2.Skip(gms2.Length - 754).ToList())
-                Assert.Empty(Directory.GetFiles(GW.ClipPath))
-            Finally
-                ResetGlobals()
-            End Try
+            ' The weather of each basin is its own station's, day by day.
+            Assert.Equal(StationLines(0, 2002, 2003), gms1.Skip(gms1.Length - 754).ToList())
+            Assert.Equal(StationLines(10, 2002, 2003), gms2.Skip(gms2.Length - 754).ToList())
+            Assert.Empty(Directory.GetFiles(GW.ClipPath))
         End Using
     End Sub
 
@@ -230,81 +211,43 @@ Public Class ProcessDataTests
     <Fact>
     Public Sub AggregatedBasinsWithWdmWeatherGiveOneMergedRunFile()
         Using ws As New GwlfeWorkspace
-            Try
-                Dim basins As Integer = MakeProject(ws, wdmFile:=True)
-                Dim seen As List(Of String) = RunCreateInput(ws, basins, {}, aggregate:=True, wdm:=True, saveClips:=True)
-                Assert.Contains(seen, Function(s) s.StartsWith("frmTimeSeriesSelector|"))
-                Assert.Equal("MessageBoxForm|Preprocessing Complete", String.Join("|", seen.Last().Split("|"c).Take(2)))
+            Dim basins As Integer = MakeProject(ws, wdmFile:=True)
+            Dim seen As List(Of String) = RunCreateInput(ws, basins, {}, aggregate:=True, wdm:=True, saveClips:=True)
+            Assert.Contains(seen, Function(s) s.StartsWith("frmTimeSeriesSelector|"))
+            Assert.Equal("MessageBoxForm|Preprocessing Complete", String.Join("|", seen.Last().Split("|"c).Take(2)))
 
-                Dim runDir As String = Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "run")
-                Assert.Equal({"run_0.gms"}, Directory.GetFiles(runDir).Select(Function(f) Path.GetFileName(f)).ToArray())
-                Dim gms() As String = RunFile(ws, "0")
-                Dim total As Double
-                LanduseAreas(gms, total)
-                Assert.Equal(90, total)
-                Assert.Equal("2,2001,2002", gms(1))
-                ' 10 C + 1 C a month, 0.1 inch a day.
-                Dim wx As List(Of String) = gms.Skip(gms.Length - 754).ToList()
-                Assert.Equal({"31,Jan,2001", "11,0.25"}, wx.Take(2).ToArray())
-                Dim dec As Integer = wx.IndexOf("31,Dec,2001")
-                Assert.Equal(11 + 334, dec)
-                Assert.Equal({"22,0.25", "31,Jan,2002", "11,0.25"}, wx.Skip(dec + 31).Take(3).ToArray())
-                Dim copies As String = Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "ClipCopy")
-                Assert.Equal({"Grids/lu0.bgd", "Grids/slope0.tif", "physprovclip0.dbf", "physprovclip0.shp", "physprovclip0.shx", "soilsclip0.dbf", "soilsclip0.shp", "soilsclip0.shx"},
-                             Directory.GetFiles(copies, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(copies.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray())
-            Finally
-                ResetGlobals()
-            End Try
+            Dim runDir As String = Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "run")
+            Assert.Equal({"run_0.gms"}, Directory.GetFiles(runDir).Select(Function(f) Path.GetFileName(f)).ToArray())
+            Dim gms() As String = RunFile(ws, "0")
+            Dim total As Double
+            LanduseAreas(gms, total)
+            Assert.Equal(90, total)
+            Assert.Equal("2,2001,2002", gms(1))
+            ' 10 C + 1 C a month, 0.1 inch a day.
+            Dim wx As List(Of String) = gms.Skip(gms.Length - 754).ToList()
+            Assert.Equal({"31,Jan,2001", "11,0.25"}, wx.Take(2).ToArray())
+            Dim dec As Integer = wx.IndexOf("31,Dec,2001")
+            Assert.Equal(11 + 334, dec)
+            Assert.Equal({"22,0.25", "31,Jan,2002", "11,0.25"}, wx.Skip(dec + 31).Take(3).ToArray())
+            Dim copies As String = Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "ClipCopy")
+            Assert.Equal({"Grids/lu0.bgd", "Grids/slope0.tif", "physprovclip0.dbf", "physprovclip0.shp", "physprovclip0.shx", "soilsclip0.dbf", "soilsclip0.shp", "soilsclip0.shx"},
+                         Directory.GetFiles(copies, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(copies.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray())
         End Using
     End Sub
 
     <Fact>
     Public Sub CancelWritesNothing()
         Using ws As New GwlfeWorkspace
-            Try
-                Dim basins As Integer = MakeProject(ws, wdmFile:=False)
-                Dim seen As List(Of String) = RunCreateInput(ws, basins, {2001, 2003}, aggregate:=False, cancel:=True)
-                Assert.Equal({"frmPreProcessData|GWLF Input Parameters|"}, seen.ToArray())
-                Assert.False(Directory.Exists(Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "run")))
-                Assert.Empty(Directory.GetFiles(GW.ClipPath))
-            Finally
-                ResetGlobals()
-            End Try
+            Dim basins As Integer = MakeProject(ws, wdmFile:=False)
+            Dim seen As List(Of String) = RunCreateInput(ws, basins, {2001, 2003}, aggregate:=False, cancel:=True)
+            Assert.Equal({"frmPreProcessData|GWLF Input Parameters|"}, seen.ToArray())
+            Assert.False(Directory.Exists(Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "run")))
+            Assert.Empty(Directory.GetFiles(GW.ClipPath))
         End Using
     End Sub
 
-    Private Shared Function WriteGrid(ByVal folder As String, ByVal name As String, ByVal type As MapWinGIS.GridDataType, ByVal value As Func(Of Integer, Integer, Double)) As String
-        Dim file As String = Path.Combine(folder, name)
-        Dim hdr As New MapWinGIS.GridHeader With {.NumberCols = 15, .NumberRows = 6, .dX = 100, .dY = 100, .XllCenter = X0 + 50, .YllCenter = Y0 + 50}
-        hdr.NodataValue = -9999
-        Dim g As New MapWinGIS.Grid
-        g.CreateNew(file, hdr, type, 0)
-        For r As Integer = 0 To 5
-            For c As Integer = 0 To 14
-                g.Value(c, r) = value(c, r)
-            Next
-        Next
-        g.Save(file)
-        g.Close()
-        Return file
-    End Function
-
     Private Shared Function Box(ByVal x0 As Double, ByVal y0 As Double, ByVal x1 As Double, ByVal y1 As Double) As Geometry
-        Return Geo.CreatePolygon({New Coordinate(ProcessDataTests.X0 + x0, ProcessDataTests.Y0 + y0), New Coordinate(ProcessDataTests.X0 + x0, ProcessDataTests.Y0 + y1),
-                                  New Coordinate(ProcessDataTests.X0 + x1, ProcessDataTests.Y0 + y1), New Coordinate(ProcessDataTests.X0 + x1, ProcessDataTests.Y0 + y0),
-                                  New Coordinate(ProcessDataTests.X0 + x0, ProcessDataTests.Y0 + y0)})
+        Return TestData.Box(ProcessDataTests.X0 + x0, ProcessDataTests.Y0 + y0, ProcessDataTests.X0 + x1, ProcessDataTests.Y0 + y1)
     End Function
-
-    Private Shared Sub WriteShapes(ByVal file As String, ByVal shapes() As Geometry, ByVal fields() As String, ByVal values()() As Object)
-        Dim features As New List(Of IFeature)
-        For i As Integer = 0 To shapes.Length - 1
-            Dim attrs As New AttributesTable
-            For f As Integer = 0 To fields.Length - 1
-                attrs.Add(fields(f), values(i)(f))
-            Next
-            features.Add(New Feature(shapes(i), attrs))
-        Next
-        NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures(features, file)
-    End Sub
 
 End Class

@@ -15,12 +15,7 @@ Public Class ReclassifyTests
             ws.AddBasins()
             ws.AddLanduse()
             Dim smallFile As String = Path.Combine(ws.Root, "small.tif")
-            Dim small As New MapWinGIS.Grid
-            small.CreateNew(smallFile, New MapWinGIS.GridHeader With {.NumberCols = 3, .NumberRows = 2, .dX = 30, .dY = 30, .XllCenter = 15, .YllCenter = 15}, MapWinGIS.GridDataType.LongDataType, 4)
-            small.Value(2, 1) = 7
-            small.Save(smallFile)
-            small.Close()
-            ws.Host.AddLayer(smallFile, "Small Grid")
+            ws.Host.AddLayer(WriteGrid(smallFile, 3, 2, 30, 15, 15, Function(c, r) If(c = 2 AndAlso r = 1, 7, 4)), "Small Grid")
             ws.Save()
 
             Dim layer As String = "Small Grid"
@@ -39,10 +34,8 @@ Public Class ReclassifyTests
                                                  UiDriver.Find(Of TextBox)(f, "NewLu5").Text = "8"
                                              End If
                                              UiDriver.Click(f, "OK")
-                                         ElseIf f.Text = "Save GeoTif grid" Then
-                                             GwlfeWorkspace.ChooseFiles(f, outFile)
                                          Else
-                                             UiDriver.Dismiss(f)
+                                             UiDriver.ChooseOrDismiss(f, "Save GeoTif grid", outFile)
                                          End If
                                      End Sub)
                 Assert.True(ws.Host.ClickItem("GWLF_MenuReclassifyLu"))

@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml
-Imports MapWindowHost
 Imports Xunit
 
 ''' <summary>
@@ -10,30 +9,16 @@ Imports Xunit
 ''' SwatEditor.exe) is started with it.
 ''' </summary>
 Public Class EditorLaunchTests
-    Implements IDisposable
-
-    Private ReadOnly Host As New MainForm
-    Private ReadOnly Plugin As New Global.OpenSWAT.PlugIn
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "EditorLaunchTests_" & Guid.NewGuid().ToString("N"))
+    Inherits WorkspaceTests
 
     Public Sub New()
-        Directory.CreateDirectory(Dir)
-        Host.LoadPlugin(Plugin)
         Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig With {.SwatProjectName = "Test.mdb", .SwatProjectFolder = Dir, .Swat2005ParamDbPath = Path.Combine(Dir, "SWAT2005.mdb")}
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Global.OpenSWAT.g_PrjOpenSWATEditor.Hide()
-        Host.UnloadPlugins()
-        Host.Dispose()
-        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig
-        Directory.Delete(Dir, True)
     End Sub
 
     ''' <summary>Opens the form from the menu and clicks Launch; message boxes get OK.</summary>
     Private Function Launch(ByVal editor As String) As List(Of String)
         Dim handled As Boolean = False
-        Plugin.ItemClicked("OpenSWAT_SwatEditor", handled)
+        Ws.Plugin.ItemClicked("OpenSWAT_SwatEditor", handled)
         Dim f As Form = Global.OpenSWAT.g_PrjOpenSWATEditor
         Assert.True(f.Visible)
         If editor IsNot Nothing Then UiDriver.Find(Of TextBox)(f, "txtEditorExe").Text = editor

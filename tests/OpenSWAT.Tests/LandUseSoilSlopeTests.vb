@@ -86,7 +86,7 @@ Public Class LandUseSoilSlopeTests
             Assert.Equal(1200, areas.Where(Function(a) a.Key.StartsWith("1|")).Sum(Function(a) a.Value))
             Assert.Equal(1200, areas.Where(Function(a) a.Key.StartsWith("2|")).Sum(Function(a) a.Value))
 
-            Dim names As List(Of String) = ws.LayerNames()
+            Dim names As List(Of String) = LayerNames(ws.Host)
             For Each layer As String In {"LUAfterClip", "LU ARCls", "SoilAfterClip", "Soil ARCls", "Slope Reclass", "Full HRUs"}
                 Assert.Contains(layer, names)
             Next
@@ -105,9 +105,7 @@ Public Class LandUseSoilSlopeTests
         Using ws As New WatershedWorkspace
             ' The north 10 m of the subbasins is map unit PA001, the rest PA002 (MUID third field).
             Dim statsgo As String = Path.Combine(ws.Root, "statsgo.shp")
-            Dim geo As New NetTopologySuite.Geometries.GeometryFactory
-            Dim box = Function(y0 As Double, y1 As Double) geo.CreatePolygon({New NetTopologySuite.Geometries.Coordinate(-10, y0), New NetTopologySuite.Geometries.Coordinate(-10, y1), New NetTopologySuite.Geometries.Coordinate(70, y1), New NetTopologySuite.Geometries.Coordinate(70, y0), New NetTopologySuite.Geometries.Coordinate(-10, y0)})
-            WatershedWorkspace.WriteShapes(statsgo, {box(30, 50), box(-10, 30)}, {"AREA", "STATE", "MUID"}, {New Object() {1600.0, "PA", "PA001"}, New Object() {3200.0, "PA", "PA002"}})
+            WriteShapes(statsgo, "AREA:D,STATE:C,MUID:C", {Box(-10, 30, 70, 50), Box(-10, -10, 70, 30)}, "1600.0|PA|PA001", "3200.0|PA|PA002")
 
             Dim f As Form = OpenStep(ws)
             ReclassifyLandUseAndSlope(ws, f)

@@ -1,7 +1,5 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Windows.Forms
-Imports MapWindowHost
 Imports Xunit
 
 ''' <summary>
@@ -9,32 +7,7 @@ Imports Xunit
 ''' g_OSCfg kept with the host project.
 ''' </summary>
 Public Class ProjectTests
-    Implements IDisposable
-
-    Private ReadOnly Host As New MainForm
-    Private ReadOnly Plugin As New Global.OpenSWAT.PlugIn
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "ProjectTests_" & Guid.NewGuid().ToString("N"))
-    ' Globals.g_OSCfg is Friend: reached by reflection, its fields late bound.
-    Private Shared ReadOnly CfgField As FieldInfo = GetType(Global.OpenSWAT.PlugIn).Assembly.GetType("OpenSWAT.Globals").GetField("g_OSCfg", BindingFlags.NonPublic Or BindingFlags.Static)
-
-    Public Sub New()
-        Directory.CreateDirectory(Dir)
-        Host.LoadPlugin(Plugin)
-        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.UnloadPlugins()
-        Host.Dispose()
-        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
-        If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
-    End Sub
-
-    Private Shared ReadOnly Property Cfg As Object
-        Get
-            Return CfgField.GetValue(Nothing)
-        End Get
-    End Property
+    Inherits WorkspaceTests
 
     ''' <summary>
     ''' Clicks the menu item: its form gets fill (and is closed if it stays open), each message box
@@ -50,7 +23,7 @@ Public Class ProjectTests
                                      End If
                                  End Sub)
             Dim handled As Boolean = False
-            Plugin.ItemClicked(item, handled)
+            Ws.Plugin.ItemClicked(item, handled)
             Assert.True(handled)
             ' A form shown beside the map (not as a dialog) is answered while messages are pumped.
             Dim until As Date = Now.AddSeconds(30)
@@ -95,8 +68,8 @@ Public Class ProjectTests
         Dim connection As String = File.ReadAllLines(Path.Combine(Dir, "prjDBConfig.txt"))(0)
         Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Dir & "\Test.mdb", connection)
         Assert.Equal(0, TableCount(connection))
-        Assert.Equal(Path.Combine(Path.GetDirectoryName(CStr(Cfg.Swat2005ParamDbPath)), "SWAT_US_Soils.mdb").Replace("/", "\"), CStr(Cfg.US_SoilsDatabasePath).Replace("/", "\"))
-        Assert.True(File.Exists(CStr(Cfg.US_SoilsDatabasePath)))
+        Assert.Equal(Path.Combine(Path.GetDirectoryName(CStr(Ws.Cfg.Swat2005ParamDbPath)), "SWAT_US_Soils.mdb").Replace("/", "\"), CStr(Ws.Cfg.US_SoilsDatabasePath).Replace("/", "\"))
+        Assert.True(File.Exists(CStr(Ws.Cfg.US_SoilsDatabasePath)))
     End Sub
 
     <Fact>
@@ -133,9 +106,9 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub ProjectPropertiesShowsTheProjectsValues()
-        Cfg.SwatProjectName = "Test.mdb"
-        Cfg.SwatProjectFolder = Dir
-        Cfg.Swat2005ParamDbPath = "/data/SWAT2005.mdb"
+        Ws.Cfg.SwatProjectName = "Test.mdb"
+        Ws.Cfg.SwatProjectFolder = Dir
+        Ws.Cfg.Swat2005ParamDbPath = "/data/SWAT2005.mdb"
         Dim shown As New List(Of String)
         Run("OpenSWAT_ProjectProperties", Sub(f)
                                               For Each name As String In {"lblProjectDatabaseName", "lblProjectFolder", "lblParameterDatabase"}
@@ -147,24 +120,24 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub HostProjectSavedAndReopenedBringsBackTheProjectState()
-        Cfg.SwatProjectName = "Test.mdb"
-        Cfg.SwatProjectFolder = Dir
-        Cfg.SubWatershedIdFieldIndex = 2
-        Cfg.LUReclassified = True
+        Ws.Cfg.SwatProjectName = "Test.mdb"
+        Ws.Cfg.SwatProjectFolder = Dir
+        Ws.Cfg.SubWatershedIdFieldIndex = 2
+        Ws.Cfg.LUReclassified = True
         Dim hostProject As String = Path.Combine(Dir, "host.mwprj")
-        Host.Save(hostProject)
-        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
+        Ws.Host.Save(hostProject)
+        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig
 
-        Host.OpenProject(hostProject)
-        Assert.Equal("Test.mdb", CStr(Cfg.SwatProjectName))
-        Assert.Equal(Dir, CStr(Cfg.SwatProjectFolder))
-        Assert.Equal(2, CInt(Cfg.SubWatershedIdFieldIndex))
-        Assert.True(CBool(Cfg.LUReclassified))
+        Ws.Host.OpenProject(hostProject)
+        Assert.Equal("Test.mdb", CStr(Ws.Cfg.SwatProjectName))
+        Assert.Equal(Dir, CStr(Ws.Cfg.SwatProjectFolder))
+        Assert.Equal(2, CInt(Ws.Cfg.SubWatershedIdFieldIndex))
+        Assert.True(CBool(Ws.Cfg.LUReclassified))
         ' The state read back is saved again in the same file.
-        Cfg.HruDefKey = True
-        Host.Save(hostProject)
-        Host.OpenProject(hostProject)
-        Assert.True(CBool(Cfg.HruDefKey))
+        Ws.Cfg.HruDefKey = True
+        Ws.Host.Save(hostProject)
+        Ws.Host.OpenProject(hostProject)
+        Assert.True(CBool(Ws.Cfg.HruDefKey))
     End Sub
 
 End Class

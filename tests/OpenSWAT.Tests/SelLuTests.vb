@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports MapWindowHost
 Imports Xunit
 
 ''' <summary>
@@ -10,24 +9,11 @@ Imports Xunit
 ''' table; Cancel leaves the row's name, OK puts the chosen land use there.
 ''' </summary>
 Public Class SelLuTests
-    Implements IDisposable
-
-    Private ReadOnly Host As New MainForm
-    Private ReadOnly Plugin As New Global.OpenSWAT.PlugIn
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "SelLuTests_" & Guid.NewGuid().ToString("N"))
+    Inherits WorkspaceTests
 
     Public Sub New()
-        Directory.CreateDirectory(Dir)
-        Host.LoadPlugin(Plugin)
         Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig With {.SwatProjectName = "Test.mdb", .SwatProjectFolder = Dir, .Swat2005ParamDbPath = Path.Combine(Dir, "SWAT2005.mdb")}
         CropTable(Path.Combine(Dir, "SWAT2005.mdb"), "('FRSD', 'Forest-Deciduous'), ('AGRL', 'Agricultural Land-Generic')")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.UnloadPlugins()
-        Host.Dispose()
-        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig
-        Directory.Delete(Dir, True)
     End Sub
 
     ' A new database (an empty file for the database stand-in) with a crop table of these rows.

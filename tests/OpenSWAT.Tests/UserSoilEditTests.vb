@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Windows.Forms
-Imports MapWindowHost
 Imports Xunit
 
 ''' <summary>
@@ -9,29 +8,17 @@ Imports Xunit
 ''' deleted one is gone.
 ''' </summary>
 Public Class UserSoilEditTests
-    Implements IDisposable
+    Inherits WorkspaceTests
 
-    Private ReadOnly Host As New MainForm
-    Private ReadOnly Plugin As New Global.OpenSWAT.PlugIn
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "UserSoilEditTests_" & Guid.NewGuid().ToString("N"))
     Private ReadOnly ParamDb As String = Path.Combine(Dir, "SWAT2005.mdb")
 
     Public Sub New()
-        Directory.CreateDirectory(Dir)
         ' An empty file is an empty database for the database stand-in.
         File.WriteAllBytes(ParamDb, {})
         Dim layerColumns As IEnumerable(Of String) = From layer In Enumerable.Range(1, 10), name In {"SOL_Z", "SOL_BD", "SOL_AWC", "SOL_K", "SOL_CBN", "CLAY", "SILT", "SAND", "ROCK", "SOL_ALB", "USLE_K", "SOL_EC"} Select name & layer & " DOUBLE DEFAULT 0"
         Exec("CREATE TABLE usersoil (OBJECTID INTEGER PRIMARY KEY AUTOINCREMENT, SNAM VARCHAR(30), NLAYERS INT, HYDGRP VARCHAR(1), SOL_ZMX REAL, ANION_EXCL REAL, SOL_CRK REAL, TEXTURE VARCHAR(80), " & String.Join(", ", layerColumns) & ")")
         Exec("INSERT INTO usersoil (SNAM, NLAYERS, HYDGRP, SOL_Z1, SOL_BD1, SOL_Z2, SOL_BD2) VALUES ('MURRILL', 2, 'B', 250, 1.4, 1650, 1.5), ('DUFFIELD', 2, 'B', 330, 1.35, 1520, 1.45)")
-        Host.LoadPlugin(Plugin)
-        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig With {.Swat2005ParamDbPath = ParamDb}
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.UnloadPlugins()
-        Host.Dispose()
-        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig
-        Directory.Delete(Dir, True)
+        Ws.Cfg.Swat2005ParamDbPath = ParamDb
     End Sub
 
     Private Sub Exec(ByVal sql As String)
@@ -49,7 +36,7 @@ Public Class UserSoilEditTests
     <Fact>
     Public Sub SoilsAreEditedAddedAndDeleted()
         Dim handled As Boolean = False
-        Plugin.ItemClicked("OpenSWAT_UsrSoilEdit", handled)
+        Ws.Plugin.ItemClicked("OpenSWAT_UsrSoilEdit", handled)
         Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.Name = "frmUsrSoilEdit")
         Dim text As Func(Of String, TextBox) = Function(name) UiDriver.Find(Of TextBox)(f, name)
         Dim soils As ListBox = UiDriver.Find(Of ListBox)(f, "lstSoils")

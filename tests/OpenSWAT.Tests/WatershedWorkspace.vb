@@ -2,8 +2,6 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports MapWindowHost
-Imports NetTopologySuite.Features
-Imports NetTopologySuite.Geometries
 
 ''' <summary>
 ''' A small watershed in a temp folder, opened in the host stand-in with OpenSWAT loaded: two
@@ -12,7 +10,8 @@ Imports NetTopologySuite.Geometries
 ''' NLCD 2001 codes (41 in the two west columns, 71 in the middle two, 82 in the east two, 11 on
 ''' the border), soil with STMUIDs (42001 in the north row, 42002 below, 42003 on the border) and
 ''' a DEM whose north two rows slope 2 % and south two rows 20 %. Beside them a SWAT project
-''' database, an empty one, and a small parameter database.
+''' database, an empty one, and a small parameter database. Without the watershed only the folder
+''' is made, the plug-in loaded and g_OSCfg new.
 ''' </summary>
 Friend Class WatershedWorkspace
     Implements IDisposable
@@ -21,35 +20,33 @@ Friend Class WatershedWorkspace
     Public ReadOnly Host As New MainForm
     Public ReadOnly Plugin As New Global.OpenSWAT.PlugIn
     Public ReadOnly ProjectFolder As String = Path.Combine(Root, "project")
-    Private Shared ReadOnly Geo As New GeometryFactory()
     Private Shared ReadOnly GlobalsType As Type = GetType(Global.OpenSWAT.PlugIn).Assembly.GetType("OpenSWAT.Globals")
-    Private Shared ReadOnly CfgField As FieldInfo = GlobalsType.GetField("g_OSCfg", BindingFlags.NonPublic Or BindingFlags.Static)
 
-    Public Sub New()
+    Public Sub New(Optional ByVal watershed As Boolean = True)
         Directory.CreateDirectory(Path.Combine(ProjectFolder, "Watershed", "text"))
         Host.LoadPlugin(Plugin)
-        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
+        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig
+        If Not watershed Then Return
         Dim catalog As New ADOX.Catalog
         CType(catalog.Create("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(ProjectFolder, "Test.mdb")), ADODB.Connection).Close()
         Cfg.SwatProjectFolder = ProjectFolder
         Cfg.SwatProjectName = "Test.mdb"
         Cfg.Swat2005ParamDbPath = WriteParameterDatabase()
 
-        WriteShapes(Path.Combine(Root, "subbasins.shp"), {Box(0, 0, 30, 40), Box(30, 0, 60, 40)}, {"NAME", "SUBID"}, {New Object() {"West", 1}, New Object() {"East", 2}})
-        Host.AddLayer(Path.Combine(Root, "subbasins.shp"), "Subbasins")
-        WriteShapes(Path.Combine(Root, "streams.shp"), {Geo.CreateLineString({New Coordinate(45, 40), New Coordinate(30, 20), New Coordinate(15, 0)})}, {"ID"}, {New Object() {1}})
-        Host.AddLayer(Path.Combine(Root, "streams.shp"), "Streams")
-        WriteGrid("lu.tif", MapWinGIS.GridDataType.LongDataType, Function(c, r) If(Outside(c, r), 11, {41, 41, 71, 71, 82, 82}(c - 1)))
-        WriteGrid("soil.tif", MapWinGIS.GridDataType.LongDataType, Function(c, r) If(Outside(c, r), 42003, If(r = 1, 42001, 42002)))
+        Host.AddLayer(WriteShapes(Path.Combine(Root, "subbasins.shp"), "NAME:C,SUBID:N", {Box(0, 0, 30, 40), Box(30, 0, 60, 40)}, "West|1", "East|2"), "Subbasins")
+        Host.AddLayer(WriteShapes(Path.Combine(Root, "streams.shp"), "ID:N", {Line(45, 40, 30, 20, 15, 0)}, "1"), "Streams")
+        ' 8 x 6 cells of 10 m from (-10, -10), added under their files' names.
+        Host.AddLayer(WriteGrid(Path.Combine(Root, "lu.tif"), 8, 6, 10, -5, -5, Function(c, r) If(Outside(c, r), 11, {41, 41, 71, 71, 82, 82}(c - 1))))
+        Host.AddLayer(WriteGrid(Path.Combine(Root, "soil.tif"), 8, 6, 10, -5, -5, Function(c, r) If(Outside(c, r), 42003, If(r = 1, 42001, 42002))))
         ' Rows from the north: Horn's slope of a row is 5 % per metre between the rows beside it.
-        WriteGrid("dem.tif", MapWinGIS.GridDataType.FloatDataType, Function(c, r) {10.4, 9.4, 10, 9, 6, 5}(r))
+        Host.AddLayer(WriteGrid(Path.Combine(Root, "dem.tif"), 8, 6, 10, -5, -5, Function(c, r) {10.4, 9.4, 10, 9, 6, 5}(r), MapWinGIS.GridDataType.FloatDataType))
         File.WriteAllLines(Path.Combine(Root, "reclass.txt"), {"STMUID,STMUID", "42001,42001", "42002,42002"})
     End Sub
 
-    ''' <summary>g_OSCfg, late bound (Globals is Friend in the plug-in).</summary>
+    ''' <summary>g_OSCfg, late bound.</summary>
     Public ReadOnly Property Cfg As Object
         Get
-            Return CfgField.GetValue(Nothing)
+            Return Global.OpenSWAT.g_OSCfg
         End Get
     End Property
 
@@ -70,14 +67,7 @@ Friend Class WatershedWorkspace
                                          UiDriver.Dismiss(f)
                                      ElseIf open.Contains(f) Then
                                      ElseIf file IsNot Nothing Then
-                                         ' The toolkit's dialog may start in a folder that is gone: it goes
-                                         ' to the file's folder first.
-                                         Dim nameBox As ComboBox = UiDriver.Controls(Of ComboBox)(f).Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()(1)
-                                         Dim openButton As Button = UiDriver.Controls(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "Open")
-                                         nameBox.Text = Path.GetDirectoryName(file)
-                                         openButton.PerformClick()
-                                         nameBox.Text = file
-                                         openButton.PerformClick()
+                                         UiDriver.ChooseFiles(f, file)
                                      ElseIf answer IsNot Nothing Then
                                          answer(f)
                                      Else
@@ -120,14 +110,6 @@ Friend Class WatershedWorkspace
         Return result
     End Function
 
-    Public Function LayerNames() As List(Of String)
-        Dim names As New List(Of String)
-        For i As Integer = 0 To Host.Layers.NumLayers - 1
-            names.Add(Host.Layers(i).Name)
-        Next
-        Return names
-    End Function
-
     ''' <summary>
     ''' The land-use lookups (nlcd2001_lu's VALUE_ a Double, usgs's an Integer, the types the
     ''' lookup form compares with), the STMUIDs' map units and the names of the crops.
@@ -157,55 +139,29 @@ Friend Class WatershedWorkspace
         Return c = 0 OrElse c = 7 OrElse r = 0 OrElse r = 5
     End Function
 
-    ''' <summary>8 x 6 cells of 10 m from (-10, -10), added to the map under its file's name.</summary>
-    Private Sub WriteGrid(ByVal name As String, ByVal type As MapWinGIS.GridDataType, ByVal value As Func(Of Integer, Integer, Double))
-        Dim file As String = Path.Combine(Root, name)
-        Dim hdr As New MapWinGIS.GridHeader With {.NumberCols = 8, .NumberRows = 6, .dX = 10, .dY = 10, .XllCenter = -5, .YllCenter = -5}
-        hdr.NodataValue = -9999
-        Dim g As New MapWinGIS.Grid
-        g.CreateNew(file, hdr, type, 0)
-        For r As Integer = 0 To 5
-            For c As Integer = 0 To 7
-                g.Value(c, r) = value(c, r)
-            Next
-        Next
-        g.Save(file)
-        g.Close()
-        Host.AddLayer(file)
-    End Sub
-
-    Private Shared Function Box(ByVal x0 As Double, ByVal y0 As Double, ByVal x1 As Double, ByVal y1 As Double) As Geometry
-        Return Geo.CreatePolygon({New Coordinate(x0, y0), New Coordinate(x0, y1), New Coordinate(x1, y1), New Coordinate(x1, y0), New Coordinate(x0, y0)})
-    End Function
-
-    Public Shared Sub WriteShapes(ByVal file As String, ByVal shapes() As Geometry, ByVal fields() As String, ByVal values()() As Object)
-        Dim features As New List(Of IFeature)
-        For i As Integer = 0 To shapes.Length - 1
-            Dim attrs As New AttributesTable
-            For f As Integer = 0 To fields.Length - 1
-                attrs.Add(fields(f), values(i)(f))
-            Next
-            features.Add(New Feature(shapes(i), attrs))
-        Next
-        NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures(features, file)
-    End Sub
-
     ''' <summary>Hides the step forms, puts back the state the jobs set and deletes the folder.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each name As String In {"g_PrjLuSoilSlope", "g_PrjLULCLookupTable", "g_SubwatershedDefinition"}
+        For Each name As String In {"g_PrjLuSoilSlope", "g_PrjLULCLookupTable", "g_SubwatershedDefinition", "g_PrjOpenSWATEditor"}
             GlobalForm(name).Hide()
         Next
         ' The land use step keeps the grids and shapefiles it has seen, by name or path.
         For Each fld As FieldInfo In GetType(Global.OpenSWAT.frmLUSoilsSlope).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(Hashtable))
             CType(fld.GetValue(GlobalForm("g_PrjLuSoilSlope")), Hashtable).Clear()
         Next
-        CType(GlobalsType.GetField("g_htSTMUID_MUID", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable).Clear()
-        Host.UnloadPlugins()
-        Host.Dispose()
-        CfgField.SetValue(Nothing, Activator.CreateInstance(CfgField.FieldType, True))
-        Try
-            Directory.Delete(Root, True)
-        Catch ex As IOException
-        End Try
+        Global.OpenSWAT.g_htSTMUID_MUID.Clear()
+        CloseHost(Host, Root)
+        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig
+    End Sub
+End Class
+
+''' <summary>Test classes whose every test gets a workspace without the watershed, in folder Dir.</summary>
+Public MustInherit Class WorkspaceTests
+    Implements IDisposable
+
+    Friend ReadOnly Ws As New WatershedWorkspace(False)
+    Protected ReadOnly Dir As String = Ws.Root
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ws.Dispose()
     End Sub
 End Class

@@ -1,7 +1,5 @@
 Imports System.IO
 Imports System.Windows.Forms
-Imports NetTopologySuite.IO.Esri.Dbf
-Imports NetTopologySuite.IO.Esri.Dbf.Fields
 Imports Xunit
 
 ''' <summary>
@@ -11,51 +9,10 @@ Imports Xunit
 ''' </summary>
 Public Class WeatherDefinitionTests
 
-    Private Shared Sub WriteDbf(ByVal file As String, ByVal fields As String(), ByVal ParamArray rows As Object()())
-        Dim defs As New List(Of DbfField)
-        For i As Integer = 0 To fields.Length - 1
-            defs.Add(DbfField.Create(fields(i), rows(0)(i).GetType()))
-        Next
-        Using w As New DbfWriter(file, defs, System.Text.Encoding.ASCII)
-            For Each r As Object() In rows
-                Dim values As New Dictionary(Of String, Object)
-                For i As Integer = 0 To fields.Length - 1
-                    values(fields(i)) = r(i)
-                Next
-                w.Write(values)
-            Next
-        End Using
-    End Sub
-
     ''' <summary>A station's daily values from 1 January 2005.</summary>
     Private Shared Sub WriteDaily(ByVal file As String, ByVal fields As String(), ByVal ParamArray values As Double()())
         WriteDbf(file, {"DATE"}.Concat(fields).ToArray(), values.Select(Function(v, d) {CObj(New DateTime(2005, 1, 1).AddDays(d))}.Concat(v.Cast(Of Object)()).ToArray()).ToArray())
     End Sub
-
-    ''' <summary>
-    ''' Clicks the form's button, its tab page brought up first: the file dialog it opens is taken
-    ''' to the file's folder, then given the file; message boxes get their first button. Returns
-    ''' every window seen.
-    ''' </summary>
-    Private Shared Function Press(ByVal f As Form, ByVal button As String, Optional ByVal file As String = Nothing) As List(Of String)
-        Dim b As Button = UiDriver.Find(Of Button)(f, button)
-        Dim page As TabPage = TryCast(b.Parent, TabPage)
-        If page IsNot Nothing Then CType(page.Parent, TabControl).SelectedTab = page
-        Using ui As New UiDriver(Sub(w)
-                                     If UiDriver.MessageText(w) = "" AndAlso w.GetType().Name = "DialogForm" Then
-                                         Dim box As ComboBox = UiDriver.Controls(Of ComboBox)(w).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                                         box.Text = Path.GetDirectoryName(file)
-                                         UiDriver.Click(w, "Open")
-                                         box.Text = Path.GetFileName(file)
-                                         UiDriver.Click(w, "Open")
-                                     ElseIf w IsNot f Then
-                                         UiDriver.Dismiss(w)
-                                     End If
-                                 End Sub)
-            b.PerformClick()
-            Return ui.Seen
-        End Using
-    End Function
 
     <Fact>
     Public Sub EachSubbasinGetsItsNearestStationsAndThePcpAndTmpFilesHoldTheirDays()
@@ -84,11 +41,11 @@ Public Class WeatherDefinitionTests
             ws.Plugin.ItemClicked("OpenSWAT_WeatherData", handled)
             Dim f As Form = WatershedWorkspace.GlobalForm("g_PrjWeatherDataDefinition")
             Dim seen As New List(Of String)
-            seen.AddRange(Press(f, "cmdUSD"))
-            seen.AddRange(Press(f, "cmdRain", Path.Combine(ws.Root, "pcp", "raingauges.dbf")))
-            seen.AddRange(Press(f, "cmdTemp", Path.Combine(ws.Root, "tmp", "tstat.dbf")))
+            seen.AddRange(ws.Click(f, "cmdUSD"))
+            seen.AddRange(ws.Click(f, "cmdRain", Path.Combine(ws.Root, "pcp", "raingauges.dbf")))
+            seen.AddRange(ws.Click(f, "cmdTemp", Path.Combine(ws.Root, "tmp", "tstat.dbf")))
             Assert.Equal(Path.Combine(ws.Root, "pcp", "rainga.dbf"), UiDriver.Find(Of TextBox)(f, "txtPcp").Text)
-            seen.AddRange(Press(f, "cmdOK"))
+            seen.AddRange(ws.Click(f, "cmdOK"))
             Assert.Equal({"MessageBoxForm|Weather data definition|Weather data definition successfully completed!"}, seen.Where(Function(s) s.StartsWith("MessageBoxForm")).ToArray())
             Assert.True(CBool(ws.Cfg.WeatherStationKey))
             Assert.False(f.Visible)

@@ -1,9 +1,6 @@
 Imports System.Globalization
 Imports System.IO
 Imports System.Windows.Forms
-Imports MapWindowHost
-Imports NetTopologySuite.Features
-Imports NetTopologySuite.Geometries
 Imports OpenSWAT
 Imports Xunit
 
@@ -14,20 +11,15 @@ Imports Xunit
 ''' the earlier steps (hrus, SubWgn, SubPcp, pcp1.pcp) are made with their own routines.
 ''' </summary>
 Public Class WriteTablesTests
-    Implements IDisposable
+    Inherits WorkspaceTests
 
     Private Const X0 As Double = 340000
     Private Const Y0 As Double = 4453000
-    Private ReadOnly Host As New MainForm
-    Private ReadOnly Plugin As New PlugIn
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "WriteTablesTests_" & Guid.NewGuid().ToString("N"))
     Private ReadOnly Connection As String
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(Dir, "Scenarios", "Default", "TxtInOut"))
-        Host.LoadPlugin(Plugin)
-        Dim cfg As New clsOpenSwatConfig
-        g_OSCfg = cfg
+        Dim cfg As clsOpenSwatConfig = g_OSCfg
         Dim databases As String = Path.Combine(Path.GetDirectoryName(GetType(PlugIn).Assembly.Location), "Databases")
         cfg.SwatProjectName = "Test.mdb"
         cfg.SwatProjectFolder = Dir
@@ -39,21 +31,10 @@ Public Class WriteTablesTests
         cfg.StreamFileName = Path.Combine(Dir, "streams.shp")
         cfg.DEMFolderPath = Path.Combine(Dir, "dem.tif")
 
-        Dim geo As New GeometryFactory()
-        WriteShapes(cfg.SubWatershedFileName, "SUBBASIN", geo.ToGeometry(New Envelope(X0, X0 + 1000, Y0, Y0 + 1000)), geo.ToGeometry(New Envelope(X0 + 1000, X0 + 2000, Y0, Y0 + 1000)))
+        WriteShapes(cfg.SubWatershedFileName, "SUBBASIN:N", {Box(X0, Y0, X0 + 1000, Y0 + 1000), Box(X0 + 1000, Y0, X0 + 2000, Y0 + 1000)}, "1", "2")
         File.WriteAllText(Path.Combine(Dir, "subs.prj"), "+proj=utm +zone=18 +datum=WGS84 +units=m +no_defs")
-        WriteShapes(cfg.StreamFileName, "ID", geo.CreateLineString({New Coordinate(X0 + 25, Y0 + 500), New Coordinate(X0 + 1000, Y0 + 500)}),
-                    geo.CreateLineString({New Coordinate(X0 + 1975, Y0 + 500), New Coordinate(X0 + 1000, Y0 + 500)}))
-        Dim hdr As New MapWinGIS.GridHeader With {.NumberCols = 40, .NumberRows = 20, .dX = 50, .dY = 50, .XllCenter = X0 + 25, .YllCenter = Y0 + 25}
-        hdr.NodataValue = -9999
-        Dim dem As New MapWinGIS.Grid
-        dem.CreateNew(cfg.DEMFolderPath, hdr, MapWinGIS.GridDataType.FloatDataType, 0)
-        For c As Integer = 0 To 39
-            For r As Integer = 0 To 19
-                dem.Value(c, r) = 300 - 0.02 * (25 + 50 * c)
-            Next
-        Next
-        dem.Save(cfg.DEMFolderPath)
+        WriteShapes(cfg.StreamFileName, "ID:N", {Line(X0 + 25, Y0 + 500, X0 + 1000, Y0 + 500), Line(X0 + 1975, Y0 + 500, X0 + 1000, Y0 + 500)}, "1", "2")
+        WriteGrid(cfg.DEMFolderPath, 40, 20, 50, X0 + 25, Y0 + 25, Function(c, r) 300 - 0.02 * (25 + 50 * c), MapWinGIS.GridDataType.FloatDataType)
 
         Connection = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Dir, "Test.mdb")
         CType(New ADOX.Catalog().Create(Connection), ADODB.Connection).Close()
@@ -70,23 +51,6 @@ Public Class WriteTablesTests
         File.WriteAllLines(Path.Combine(Dir, "Scenarios", "Default", "TxtInOut", "pcp1.pcp"), {"Precipitation Input File", "Lati   40.2140.21", "Long   -76.8-76.8", "Elev     100  100  ", "2001001000.0001.5", "2002365002.0000.0"})
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.UnloadPlugins()
-        Host.Dispose()
-        g_OSCfg = New clsOpenSwatConfig
-        If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
-    End Sub
-
-    Private Shared Sub WriteShapes(ByVal file As String, ByVal field As String, ByVal ParamArray shapes() As Geometry)
-        Dim features As New List(Of IFeature)
-        For i As Integer = 0 To shapes.Length - 1
-            Dim attributes As New AttributesTable
-            attributes.Add(field, i + 1)
-            features.Add(New Feature(shapes(i), attributes))
-        Next
-        NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures(features, file)
-    End Sub
-
     Private Function Rows(ByVal sql As String, Optional ByVal db As String = Nothing) As DataRowCollection
         Dim table As New DataTable
         Using cn As New OleDbStandIn.OleDbConnection(If(db, Connection))
@@ -99,7 +63,7 @@ Public Class WriteTablesTests
     ''' <summary>Opens Write Input Tables, ticks the boxes named and clicks Write; returns the windows seen.</summary>
     Private Function WriteTables(ByVal ParamArray boxes() As String) As List(Of String)
         Dim handled As Boolean
-        Plugin.ItemClicked("OpenSWAT_WriteTables", handled)
+        Ws.Plugin.ItemClicked("OpenSWAT_WriteTables", handled)
         Dim f As Form = g_WriteTables
         UiDriver.Click(f, "Clear All Selections")
         For Each box As String In boxes

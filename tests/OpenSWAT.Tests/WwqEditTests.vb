@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Windows.Forms
-Imports MapWindowHost
 Imports Xunit
 
 ''' <summary>
@@ -9,14 +8,9 @@ Imports Xunit
 ''' back what is saved.
 ''' </summary>
 Public Class WwqEditTests
-    Implements IDisposable
-
-    Private ReadOnly Host As New MainForm
-    Private ReadOnly Plugin As New Global.OpenSWAT.PlugIn
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "WwqEditTests_" & Guid.NewGuid().ToString("N"))
+    Inherits WorkspaceTests
 
     Public Sub New()
-        Directory.CreateDirectory(Dir)
         Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig With {.SwatProjectName = "Test.mdb", .SwatProjectFolder = Dir}
         ' An empty file is an empty database for the database stand-in.
         File.WriteAllBytes(Path.Combine(Dir, "Test.mdb"), {})
@@ -27,14 +21,6 @@ Public Class WwqEditTests
             Call New OleDbStandIn.OleDbCommand("INSERT INTO wwq (Lao, Igropt, Ai0, Ai1, Ai2, Ai3, Ai4, Ai5, Ai6, Mumax, Rhoq, Tfact, K_l, K_n, K_p, Lambda0, Lambda1, Lambda2, P_n) " &
                                                "VALUES (2, 2, 50, 0.08, 0.015, 1.6, 2, 3.5, 1.07, 2, 2.5, 0.3, 0.75, 0.02, 0.025, 1, 0.03, 0.054, 0.5)", connection).ExecuteNonQuery()
         End Using
-        Host.LoadPlugin(Plugin)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.UnloadPlugins()
-        Host.Dispose()
-        Global.OpenSWAT.g_OSCfg = New Global.OpenSWAT.clsOpenSwatConfig
-        Directory.Delete(Dir, True)
     End Sub
 
     Private Shared Function Wwq() As DataRow
@@ -44,7 +30,7 @@ Public Class WwqEditTests
     <Fact>
     Public Sub SavedValuesReadBackAndCancelBringsBackTheSavedOnes()
         Dim handled As Boolean = False
-        Plugin.ItemClicked("OpenSWAT_WwqEdit", handled)
+        Ws.Plugin.ItemClicked("OpenSWAT_WwqEdit", handled)
         Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.Name = "frmWwqEdit")
         Dim mumax As TextBox = UiDriver.Find(Of TextBox)(f, "txtMUMAX")
         Dim group As GroupBox = UiDriver.Find(Of GroupBox)(f, "grpWQ")

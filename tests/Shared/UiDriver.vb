@@ -74,6 +74,24 @@ Public Class UiDriver
         End If
     End Sub
 
+    ''' <summary>
+    ''' Answers a file dialog of the toolkit with these files (several are given quoted). It goes
+    ''' to their folder first: the dialog may start in one that is gone.
+    ''' </summary>
+    Public Shared Sub ChooseFiles(ByVal f As Form, ByVal ParamArray files() As String)
+        Dim box As ComboBox = Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+        Dim ok As Button = Controls(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
+        box.Text = IO.Path.GetDirectoryName(files(0))
+        ok.PerformClick()
+        box.Text = If(files.Length = 1, files(0), String.Join(" ", files.Select(Function(p) """" & p & """")))
+        ok.PerformClick()
+    End Sub
+
+    ''' <summary>A window of one of these titles ("|" between them) gets the files; any other is dismissed.</summary>
+    Public Shared Sub ChooseOrDismiss(ByVal f As Form, ByVal titles As String, ByVal ParamArray files() As String)
+        If titles.Split("|"c).Contains(f.Text) Then ChooseFiles(f, files) Else Dismiss(f)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Clock.Stop()
         Clock.Dispose()
