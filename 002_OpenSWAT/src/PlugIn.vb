@@ -4,8 +4,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The plug-in the host loads. Initialize adds the OpenSWAT menu and toolbar, whose items open the
-''' forms Globals holds; the project state g_OSCfg goes into the project folder when the host saves
-''' its project and comes back when the host opens it.
+''' forms Globals holds; the project state g_OSCfg goes into the project folder when a step's form closes
+''' or the host saves its project, and comes back when the host opens it.
 ''' </summary>
 Public Class PlugIn
     Implements MapWindow.Interfaces.IPlugin
@@ -141,6 +141,7 @@ Public Class PlugIn
             ' the latter with ShowDialog); the forms that hide when closed stay open beside the map.
             Case "OpenSWAT_NewProject"
                 g_PrjSetup.ShowDialog()
+                SaveConfig()
             Case "OpenSWAT_CopyProject"
                 ShowForm(g_Prjcopy)
             Case "OpenSWAT_DeleteProject"
@@ -149,6 +150,7 @@ Public Class PlugIn
                 ShowForm(g_PrjProp)
             Case "OpenSWAT_SubwatershedDefinition"
                 g_SubwatershedDefinition.ShowDialog()
+                SaveConfig()
             Case "OpenSWAT_LuSoilSlope"
                 ' LoadState fills the form from the map's layers; it returns False when there is
                 ' no subwatershed shape to work in.
@@ -238,10 +240,8 @@ Public Class PlugIn
     ''' has been set up (New Project).
     ''' </summary>
     Public Sub ProjectSaving(ByVal ProjectFile As String, ByRef SettingsString As String) Implements MapWindow.Interfaces.IPlugin.ProjectSaving
-        If g_OSCfg.SwatProjectFolder.Length > 0 AndAlso Directory.Exists(g_OSCfg.SwatProjectFolder) Then
-            SettingsString = g_OSCfg.SwatProjectFolder & "\" & pConfigFileName
-            g_OSCfg.Save(SettingsString)
-        End If
+        Dim lConfigFile As String = SaveConfig()
+        If lConfigFile IsNot Nothing Then SettingsString = lConfigFile
     End Sub
 #End Region
 
@@ -265,7 +265,24 @@ Public Class PlugIn
         pAddedButtons.Push(aName)
     End Sub
 
+    ''' <summary>
+    ''' Saves g_OSCfg in the project folder once a project has been set up; returns the file, or
+    ''' Nothing before then. Called when the host saves and when a step's form closes.
+    ''' </summary>
+    Private Function SaveConfig() As String
+        If g_OSCfg.SwatProjectFolder.Length = 0 OrElse Not Directory.Exists(g_OSCfg.SwatProjectFolder) Then Return Nothing
+        Dim lConfigFile As String = g_OSCfg.SwatProjectFolder & "\" & pConfigFileName
+        g_OSCfg.Save(lConfigFile)
+        Return lConfigFile
+    End Function
+
+    Private Sub StepFormVisibleChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Not CType(sender, Form).Visible Then SaveConfig()
+    End Sub
+
     Private Sub ShowForm(ByVal aForm As Form)
+        RemoveHandler aForm.VisibleChanged, AddressOf StepFormVisibleChanged
+        AddHandler aForm.VisibleChanged, AddressOf StepFormVisibleChanged
         aForm.Show()
         aForm.BringToFront()
     End Sub

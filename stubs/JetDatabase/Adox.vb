@@ -172,7 +172,7 @@ Namespace ADOX
     Public Class Column
         Public Property Name As String = ""
         Public Property Type As DataTypeEnum = DataTypeEnum.adVarWChar
-        Public Property DefinedSize As Integer
+        Friend Property DefinedSize As Integer
         Public Property ParentCatalog As Catalog
         Public ReadOnly Property Properties As New Properties
 

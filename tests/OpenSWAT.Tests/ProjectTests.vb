@@ -70,6 +70,8 @@ Public Class ProjectTests
         Assert.Equal(0, TableCount(connection))
         Assert.Equal(Path.Combine(Path.GetDirectoryName(CStr(Ws.Cfg.Swat2005ParamDbPath)), "SWAT_US_Soils.mdb").Replace("/", "\"), CStr(Ws.Cfg.US_SoilsDatabasePath).Replace("/", "\"))
         Assert.True(File.Exists(CStr(Ws.Cfg.US_SoilsDatabasePath)))
+        ' The step's state is kept in the project folder as soon as the step ends.
+        Assert.Contains("SwatProjectName" & vbTab & """Test.mdb""", File.ReadAllLines(Path.Combine(Dir, "OpenSwatConfig.txt")))
     End Sub
 
     <Fact>
