@@ -90,6 +90,8 @@ Public Class HostToolbar
     Implements MapWindow.Interfaces.Toolbar
 
     Private ReadOnly mHost As MainForm
+    ' The drop-down of each button that has buttons under it.
+    Private ReadOnly mDropDowns As New Dictionary(Of ToolStripButton, ToolStripDropDown)
 
     Friend Sub New(ByVal host As MainForm)
         mHost = host
@@ -110,8 +112,8 @@ Public Class HostToolbar
         Return True
     End Function
 
-    ' The button goes at the end of the toolbar (made when missing); the callers' parent and
-    ' after-button names are always "".
+    ' The button goes at the end of the toolbar (made when missing), or into the drop-down of its
+    ' parent button; the callers' after-button names are always "".
     Public Function AddButton(ByVal Name As String, ByVal Toolbar As String, ByVal ParentButton As String, ByVal AfterButton As String) As MapWindow.Interfaces.ToolbarButton Implements MapWindow.Interfaces.Toolbar.AddButton
         AddToolbar(Toolbar)
         Dim button As New ToolStripButton(Name) With {.Name = Name}
@@ -119,12 +121,12 @@ Public Class HostToolbar
         If ParentButton <> "" AndAlso mHost.ButtonsByName.ContainsKey(ParentButton) Then
             ' A button under a parent goes into the parent's drop-down, which the parent's click opens.
             Dim parent As ToolStripButton = mHost.ButtonsByName(ParentButton)
-            If parent.Tag Is Nothing Then
+            If Not mDropDowns.ContainsKey(parent) Then
                 Dim menu As New ToolStripDropDown
-                parent.Tag = menu
+                mDropDowns(parent) = menu
                 AddHandler parent.Click, Sub() menu.Show(parent.Owner, parent.Bounds.Left, parent.Bounds.Bottom)
             End If
-            CType(parent.Tag, ToolStripDropDown).Items.Add(button)
+            mDropDowns(parent).Items.Add(button)
         Else
             mHost.Toolbars(Toolbar).Items.Add(button)
         End If
