@@ -10,8 +10,7 @@ Partial Module GWLFUtilities
     ''' shown and every later step is skipped, although AvgSlope is already set if the DEM or any
     ''' later grid fails. All per-class sums such as LuSlp4, Awc4, Hyg4 and Kf4 are module values
     ''' that are added to here, as are AgLength, RurLength, UrbLength and UrbArea. They must be zero
-    ''' before each call, or results from an earlier basin carry over: ReInitVariables clears most
-    ''' of them, and the start of this routine clears the rest.
+    ''' before each call, or results from an earlier basin carry over: ReInitVariables clears them.
     ''' </summary>
     Private Sub LuGridAnalysis(ByVal LuGrPath As String, ByVal SlopeGrPath As String, ByVal StrmGrPath As String, _
                                  ByVal AwcGrPath As String, ByVal KfGrPath As String, ByVal HygGrPath As String, ByVal DEMGrPath As String)
@@ -32,16 +31,6 @@ Partial Module GWLFUtilities
         ' and its Header.
         Dim SlopeLyr As MapWinGIS.Grid = SlopeGrid
         Dim DEMLyr As MapWinGIS.Grid, StrmLyr As MapWinGIS.Grid, AwcLyr As MapWinGIS.Grid, KfLyr As MapWinGIS.Grid, HygLyr As MapWinGIS.Grid, LuLyr As MapWinGIS.Grid
-
-        ' Class values that ReInitVariables leaves alone start again for this basin.
-        LuSlp17 = 0 : LuSlp18 = 0 : LuSlp19 = 0 : LuSlp20 = 0
-        Awc17 = 0 : Awc18 = 0 : Awc19 = 0 : Awc20 = 0
-        Hyg17 = 0 : Hyg18 = 0 : Hyg19 = 0 : Hyg20 = 0
-        Kf11 = 0 : Kf17 = 0 : Kf18 = 0 : Kf19 = 0 : Kf20 = 0
-        LuArea17 = 0 : LuArea18 = 0 : LuArea19 = 0 : LuArea20 = 0
-        Lu17 = 0 : Lu18 = 0 : Lu19 = 0 : Lu20 = 0
-        CN11 = 0 : CN21 = 0 : LS11 = 0 : C21 = 0 : C22 = 0 : P21 = 0 : P22 = 0
-        RurLength = 0 : UrbLength = 0 : AgAreaSlpGt3 = 0 : AgAreaSlp3to8 = 0
 
 
         'Open Clipped grids and get properties through use of lu header.  
