@@ -92,7 +92,7 @@ Partial Module GWLFUtilities
                     Dim TempFiles As String()
                     ' Only files matching "sta*.csv", in any letter case, count as station data. A
                     ' directory holding only other files is reported as empty.
-                    TempFiles = Array.FindAll(System.IO.Directory.GetFiles(PublicVariables.WxDirPath, "*.csv"), Function(f) System.IO.Path.GetFileName(f).ToLower.StartsWith("sta"))
+                    TempFiles = StationFiles(PublicVariables.WxDirPath)
                     If TempFiles.GetLength(0) = 0 Then
                         PublicVariables.ErrorList.Add("Major Problem Encountered: The Weather directory is empty. No weather data files were found. GWLF-E will not run.")
                         PublicVariables.MajorErrs = True

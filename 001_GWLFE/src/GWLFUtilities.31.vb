@@ -119,15 +119,13 @@ Partial Module GWLFUtilities
         End If
 
         ' Rows of the listed stations, keyed "id,parameter,year,month" in lower case.
-        For Each StaFile As String In System.IO.Directory.GetFiles(WxDirPath, "*.csv")
-            If System.IO.Path.GetFileName(StaFile).ToLower.StartsWith("sta") Then
-                For Each Line As String In System.IO.File.ReadAllLines(StaFile)
-                    Fields = Split(Line, ",")
-                    If Fields.Length > 4 AndAlso WxIdList.Contains(Trim(Fields(0))) Then
-                        Rows(Trim(Fields(0)) & "," & Trim(Fields(1)).ToLower & "," & Trim(Fields(2)) & "," & Trim(Fields(3)).ToLower) = Fields
-                    End If
-                Next
-            End If
+        For Each StaFile As String In StationFiles(WxDirPath)
+            For Each Line As String In System.IO.File.ReadAllLines(StaFile)
+                Fields = Split(Line, ",")
+                If Fields.Length > 4 AndAlso WxIdList.Contains(Trim(Fields(0))) Then
+                    Rows(Trim(Fields(0)) & "," & Trim(Fields(1)).ToLower & "," & Trim(Fields(2)) & "," & Trim(Fields(3)).ToLower) = Fields
+                End If
+            Next
         Next
 
         For Yr = WxBegYr To WxEndYr
@@ -176,6 +174,11 @@ Partial Module GWLFUtilities
             DayHrs(m) = Math.Round(24 / Math.PI * Math.Acos(CosH), 1)
         Next
     End Sub
+
+    ''' <summary>The weather station files of a folder: "sta*.csv" in any letter case.</summary>
+    Private Function StationFiles(ByVal Folder As String) As String()
+        Return Array.FindAll(System.IO.Directory.GetFiles(Folder, "*.csv"), Function(f) System.IO.Path.GetFileName(f).ToLower.StartsWith("sta"))
+    End Function
 
     ''' <summary>
     ''' Writes the basin's run file SaveDirPath\InputFileName_BasinID.gms from the values the basin
