@@ -42,6 +42,17 @@ Module Setup
         End Try
     End Function
 
+    ''' <summary>
+    ''' The shapefile of the whole watershed: "C:\w\subs.Merge.shp" for "C:\w\subs.shp", which
+    ''' Util.WholeWatershedShape writes only for more than one subbasin; a single subbasin is
+    ''' itself the whole shape.
+    ''' </summary>
+    Private Function WholeShapeFileName() As String
+        Dim lMergeFileName As String = IO.Path.ChangeExtension(g_OSCfg.SubWatershedFileName, "Merge.shp")
+        If IO.File.Exists(lMergeFileName) Then Return lMergeFileName
+        Return g_OSCfg.SubWatershedFileName
+    End Function
+
     Public Function CreateFolder(ByVal strPath As String) As Boolean
         Dim dir As New System.IO.DirectoryInfo(strPath)
         Try
@@ -218,12 +229,7 @@ Module Setup
                 Dim noData As String = g_StudyAreaLUGrid.Header.NodataValue.ToString()
                 Dim cellValue As String = ""
                 Dim shpf As MapWinGIS.Shapefile = New MapWinGIS.Shapefile
-                ' ChangeExtension swaps the extension, so "C:\w\subs.shp" gives
-                ' "C:\w\subs.Merge.shp". Util.WholeWatershedShape writes it only for more than one
-                ' subbasin; a single subbasin is itself the whole shape.
-                Dim WholeShapeFileName As String = IO.Path.ChangeExtension(g_OSCfg.SubWatershedFileName, "Merge.shp")
-                If Not IO.File.Exists(WholeShapeFileName) Then WholeShapeFileName = g_OSCfg.SubWatershedFileName
-                shpf.Open(WholeShapeFileName)
+                shpf.Open(WholeShapeFileName())
                 ' BeginPointInShapefile comes before the PointInShape calls, and
                 ' EndPointInShapefile runs after the loop.
                 shpf.BeginPointInShapefile()
@@ -358,10 +364,7 @@ Module Setup
             Dim noData As String = g_StudyAreaSoilGrid.Header.NodataValue.ToString()
             Dim cellValue As String = ""
             Dim shpf As MapWinGIS.Shapefile = New MapWinGIS.Shapefile
-            Dim WholeShapeFileName As String = IO.Path.ChangeExtension(g_OSCfg.SubWatershedFileName, "Merge.shp")
-            ' One subbasin has no Merge file: it is itself the whole shape.
-            If Not IO.File.Exists(WholeShapeFileName) Then WholeShapeFileName = g_OSCfg.SubWatershedFileName
-            shpf.Open(WholeShapeFileName)
+            shpf.Open(WholeShapeFileName())
             shpf.BeginPointInShapefile()
             Dim g_ShapeFile As MapWinGIS.Shapefile = New MapWinGIS.Shapefile
             ' numOfRows and numOfCols are the last cell indexes.
