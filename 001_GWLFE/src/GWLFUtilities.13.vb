@@ -33,7 +33,8 @@ Partial Module GWLFUtilities
         MapWinGeoProc.Hydrology.D8(PtFillPath, D8Path, SD8Path, 8, True)
 
         ''' Create AreaD8 grid
-        MapWinGeoProc.Hydrology.AreaD8(D8Path, "", AD8Path, False, True, 8, True)
+        ' No edge check: the DEM is clipped to the basin, so every flow path reaches its edge.
+        MapWinGeoProc.Hydrology.AreaD8(D8Path, "", AD8Path, False, False, 8, True)
     End Sub
     
     ''' <summary>

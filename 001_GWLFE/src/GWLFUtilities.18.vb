@@ -16,10 +16,14 @@ Partial Module GWLFUtilities
         FileFilterString = "Point Sources"
 
         ' The form starts from the current point-source path and returns the user's choice through
-        ' PtSrcDbfPath, which then replaces the global. A cancelled form returns its "Canceled"
-        ' default, which keeps the current path.
+        ' PtSrcDbfPath, which then replaces the global and FullDbfFilePath, the table the point
+        ' source jobs read. A cancelled form returns its "Canceled" default, which keeps the
+        ' current path.
         MyForm.OpenChangeForm(PublicVariables.PtSrcDbfPath)
-        If MyForm.PtSrcDbfPath <> "Canceled" Then PublicVariables.PtSrcDbfPath = MyForm.PtSrcDbfPath
+        If MyForm.PtSrcDbfPath <> "Canceled" Then
+            PublicVariables.PtSrcDbfPath = MyForm.PtSrcDbfPath
+            PublicVariables.FullDbfFilePath = MyForm.PtSrcDbfPath
+        End If
         ' The settings file is rewritten only when the chosen file exists. A cancelled or invalid
         ' choice leaves the earlier settings file untouched.
         If System.IO.File.Exists(PublicVariables.PtSrcDbfPath) = True Then

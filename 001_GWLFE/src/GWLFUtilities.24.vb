@@ -205,8 +205,9 @@ Partial Module GWLFUtilities
                 ' Removing and re-adding the layer makes the map show the edited dbf. Exit For is
                 ' needed because Remove shifts the indices of later layers.
                 If locFN = g_MapWin.Layers(ind).FileName Then
+                    Dim lyrName As String = g_MapWin.Layers(ind).Name
                     g_MapWin.Layers.Remove(ind)
-                    g_MapWin.Layers.Add(locFN)
+                    g_MapWin.Layers.Add(locFN, lyrName)
                     Exit For
                 End If
             Next

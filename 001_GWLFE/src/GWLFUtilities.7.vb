@@ -263,9 +263,9 @@ Partial Module GWLFUtilities
 
         Else
 
-            ' This branch divides the raw area by the raw length. Example: LuArea 100 and
-            ' LuStrmLength 1 give MetaTemp 50.
-            MetaTemp = 0.5 * LuArea / LuStrmLength
+            ' Metres as in the branch above. Example: LuArea 100 and LuStrmLength 1 give
+            ' MetaTemp 0.5*100*10000/1000 = 500.
+            MetaTemp = 0.5 * LuArea * 10000 / Temp
 
         End If
 

@@ -582,9 +582,9 @@ Public Class PlugIn
                 ResetMenuSettings()
             End If
             For I = 0 To g_MapWin.Layers.NumLayers - 1
-                ' LayerType names are compared as strings. Labels are cleared only on polygon and
+                ' LayerType names are compared as strings. Labels are cleared on polygon, line and
                 ' point shapefiles.
-                If g_MapWin.Layers.Item(I).LayerType.ToString = "PolygonShapefile" Then
+                If g_MapWin.Layers.Item(I).LayerType.ToString = "PolygonShapefile" Or g_MapWin.Layers.Item(I).LayerType.ToString = "LineShapefile" Then
                     g_MapWin.Layers.Item(I).ClearLabels()
                 End If
                 If g_MapWin.Layers.Item(I).LayerType.ToString = "PointShapefile" Then

@@ -656,7 +656,7 @@ Public Class frmAddLayers
                 If Len(chosenFile) > 0 Then  ' Selected a csv grid file
                     Dim tPath As String = Replace(chosenFile, "sta", "*")   ' Remove the "sta1"/"sat2" from the selected file
                     Dim ExtSplit() As String = Split(tPath, "*")            ' Remove the file extension
-                    WxDirPath = System.IO.Path.GetDirectoryName(tPath) & "\"         ' Extract directory to load
+                    WxDirPath = System.IO.Path.GetDirectoryName(chosenFile) & "\"   ' The chosen file's own folder
                     TxtbxWxDir.Text = WxDirPath
                     ' Tag keeps a copy of the same path alongside the displayed text.
                     TxtbxWxDir.Tag = WxDirPath

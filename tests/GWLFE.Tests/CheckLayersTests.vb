@@ -40,7 +40,7 @@ Public Class CheckLayersTests
         For Each kv In layers
             ws.Host.AddLayer(kv.Value, kv.Key)
         Next
-        ws.WriteMwdat(Path.Combine(ws.Root, "wx") & "/")
+        ws.WriteMwdat(Path.Combine(ws.Root, "stations") & "/")
     End Sub
 
     <Fact>
@@ -117,8 +117,8 @@ Public Class CheckLayersTests
     Public Sub CheckWeatherDataReportsMissingDays()
         Using ws As New GwlfeWorkspace
             ws.MakeLayers()
-            Dim sta1 As String = Path.Combine(ws.Root, "wx", "Sta1.csv")
-            Dim sta2 As String = Path.Combine(ws.Root, "wx", "Sta2.csv")
+            Dim sta1 As String = Path.Combine(ws.Root, "stations", "Sta1.csv")
+            Dim sta2 As String = Path.Combine(ws.Root, "stations", "Sta2.csv")
             GwlfeWorkspace.WriteWx(sta2, "2", 3, {10, 11})
             ws.Save()
             Dim log As String = RunCheck(ws.Plugin, "GWLF_MenuCheckWxDat", New List(Of String), sta1, sta2)

@@ -45,8 +45,8 @@ Friend Class GwlfeWorkspace
     End Sub
 
     ' With loadFields, the six load fields that loading the layers adds to the basins table.
-    Public Function AddBasins(Optional ByVal loadFields As Boolean = False) As Integer
-        Dim file As String = Path.Combine(Root, "basins.shp")
+    Public Function AddBasins(Optional ByVal loadFields As Boolean = False, Optional ByVal fileName As String = "basins") As Integer
+        Dim file As String = Path.Combine(Root, fileName & ".shp")
         Dim loads As String = If(loadFields, "|0.5|0.5|0.5|0.5|0.5|0.5", "")
         WriteShapes(file, "ID:N,NAME:C" & If(loadFields, ",SED_TON:D,TOTN_KG:D,TOTP_KG:D,SED_TON_HA:D,TOTN_KG_HA:D,TOTP_KG_HA:D", ""), {Box(0, 0, 600, 600), Box(600, 0, 1500, 600)}, "1|Upper" & loads, "2|Lower" & loads)
         Return Host.AddLayer(file, "Basins").Handle
@@ -105,13 +105,13 @@ Friend Class GwlfeWorkspace
 
     ''' <summary>
     ''' Every layer of the "Load Data Layers" form, written in the data folder over two 400 ha basins
-    ''' side by side (0..4000, 0..2000), as layer name to file; also the stations' Sta*.csv in the wx
+    ''' side by side (0..4000, 0..2000), as layer name to file; also the stations' Sta*.csv in the stations
     ''' folder and a GWLF-E.exe in the models folder.
     ''' </summary>
     Public Function MakeLayers() As Dictionary(Of String, String)
         Dim d As String = Path.Combine(Root, "data")
         Directory.CreateDirectory(d)
-        Directory.CreateDirectory(Path.Combine(Root, "wx"))
+        Directory.CreateDirectory(Path.Combine(Root, "stations"))
         Directory.CreateDirectory(Path.Combine(Root, "base", "Models", "GWLF-E"))
         File.WriteAllText(Path.Combine(Root, "base", "Models", "GWLF-E", "GWLF-E.exe"), "")
         Dim all As Geometry() = {Box(0, 0, 4000, 2000)}
@@ -137,8 +137,8 @@ Friend Class GwlfeWorkspace
         layers("Point Sources") = WriteShapes(Path.Combine(d, "ptsrc.shp"), "ID:N,TOTAL_N:D,TOTAL_P:D,PTEDIT:N", {Pt(500, 500)}, "1|10.0|1.0|0")
         layers("AFOs") = WriteShapes(Path.Combine(d, "afos.shp"), "CHICKENS:N,TURKEYS:N,SHEEP:N,HOGS:N,HORSES:N,DAIRY:N,BEEF:N,AWMSLVSTK:C,AWMSPLTRY:C,BYFLRC:C,PHYTASEFA:C",
                                    {Pt(2500, 500)}, "10|0|0|5|1|20|30|Yes|No|No|Yes")
-        WriteWx(Path.Combine(Root, "wx", "Sta1.csv"), "1")
-        WriteWx(Path.Combine(Root, "wx", "Sta2.csv"), "2")
+        WriteWx(Path.Combine(Root, "stations", "Sta1.csv"), "1")
+        WriteWx(Path.Combine(Root, "stations", "Sta2.csv"), "2")
         Return layers
     End Function
 

@@ -14,7 +14,7 @@ Public Class LoadLayersTests
         Return New Dictionary(Of String, String) From {
             {"TxtbxBasins", layers("Basins")}, {"TxtbxStreamPath", layers("Streams")}, {"TxtbxSoils", layers("Soils")},
             {"TxtbxLanduse", layers("Landuse")}, {"TxtbxDEM", layers("DEM")}, {"TxtbxSoilTestP", layers("Soil Test P")},
-            {"TxtbxGWN", layers("GWN")}, {"TxtbxWxStations", layers("Weather")}, {"TxtbxWxDir", Path.Combine(root, "wx") & "/"},
+            {"TxtbxGWN", layers("GWN")}, {"TxtbxWxStations", layers("Weather")}, {"TxtbxWxDir", Path.Combine(root, "stations") & "/"},
             {"TxtbxPhysProv", layers("Physiographic Provinces")}, {"TxtbxAnimalDensity", layers("Animal Density")},
             {"TxtbxSepticSystems", layers("Septic Systems")}, {"TxtbxCounties", layers("Counties")}, {"TxtbxUAs", layers("Urban Areas")},
             {"TxtbxRoads", layers("Roads")}, {"TxtbxUnpaved", layers("Unpaved")}, {"TxtbxExtraction", layers("Water Extraction")},
@@ -34,11 +34,15 @@ Public Class LoadLayersTests
                                                  UiDriver.Find(Of TextBox)(f, kv.Key).Text = kv.Value
                                              Next
                                              frm.TilePath = layers("Tile Drain")
+                                             ' The weather folder through its picker: a station file of a folder whose path holds "sta".
+                                             UiDriver.Find(Of Button)(f, "BtnOpenWxDir").PerformClick()
                                              ' Point sources through their pickers, with a new data file.
                                              UiDriver.Find(Of Button)(f, "BtnOpenPointSource").PerformClick()
                                              UiDriver.Find(Of Button)(f, "BtnOpenPtSrcData").PerformClick()
                                              frm.ButtonUpdate()
                                              UiDriver.Click(f, "OK")
+                                         ElseIf f.Text = "Browse for Weather files" Then
+                                             UiDriver.ChooseFiles(f, Path.Combine(ws.Root, "stations", "Sta1.csv"))
                                          ElseIf f.Text = "Browse for Point Source Shapefile" Then
                                              UiDriver.ChooseFiles(f, layers("Point Sources"))
                                          ElseIf f.Text = "Save Point Source Data File" Then
@@ -50,7 +54,7 @@ Public Class LoadLayersTests
                                          End If
                                      End Sub)
                 Assert.True(ws.Host.ClickItem("GWLF_AddGISLayers"))
-                Assert.Equal({"frmAddLayers|Load GIS Data Layers|", "DialogForm|Browse for Point Source Shapefile|",
+                Assert.Equal({"frmAddLayers|Load GIS Data Layers|", "DialogForm|Browse for Weather files|", "DialogForm|Browse for Point Source Shapefile|",
                               "MessageBoxForm|New Point Source Data|Do you want to create a new Point Source data file?",
                               "DialogForm|Save Point Source Data File|",
                               "MessageBoxForm|Save Changes|Source paths have been changed. Do you want to save these changes?"}, ui.Seen.ToArray())
@@ -61,7 +65,7 @@ Public Class LoadLayersTests
             Dim landuse = ws.Host.Layers(LayerNames(ws.Host).IndexOf("Landuse"))
             Assert.Equal(layers("Landuse"), landuse.FileName)
             Assert.IsType(Of MapWinGIS.GridColorScheme)(landuse.ColoringScheme)
-            Assert.Equal({"[WeatherFiles] = " & Path.Combine(ws.Root, "wx") & "/", "[PointSourceDataDBFFile] = " & ptData,
+            Assert.Equal({"[WeatherFiles] = " & Path.Combine(ws.Root, "stations") & "\", "[PointSourceDataDBFFile] = " & ptData,
                           "[UrbanLuCount] = 6", "[SoilTestP] = True"},
                          File.ReadAllLines(Path.ChangeExtension(ws.ProjectFile, ".mwdat")))
             For Each name As String In {"weather", "afos", "extraction"}

@@ -20,13 +20,14 @@ Public Class OutputTests
     End Function
 
     Private Shared Function BasinsColumn(ByVal ws As GwlfeWorkspace, ByVal column As Integer) As String()
-        Return GwlfeWorkspace.ReadTable(Path.Combine(ws.Root, "basins.dbf")).Select(Function(r) r(column)).ToArray()
+        Return GwlfeWorkspace.ReadTable(Path.Combine(ws.Root, "watersheds.dbf")).Select(Function(r) r(column)).ToArray()
     End Function
 
+    ' The Basins layer's file has a name of its own.
     <Fact>
     Public Sub LoadsGoIntoBasinsTableAndLegend()
         Using ws As New GwlfeWorkspace
-            ws.AddBasins(loadFields:=True)
+            ws.AddBasins(loadFields:=True, fileName:="watersheds")
             ws.Save()
             ' Basin 1 has 36 ha, basin 2 54 ha.
             Dim files() As String = {SumFile(ws.Root, 1, "12.5", "360", "18"), SumFile(ws.Root, 2, "27", "270", "54")}

@@ -99,20 +99,26 @@ Public Class PointSourceTests
         End Using
     End Sub
 
-    ' The chosen table is written to the project's settings text file; a later cancel keeps it.
+    ' The chosen table is written to the project's settings text file; a later cancel keeps it,
+    ' and Edit Point Sources then edits that table.
     <Fact>
     Public Sub ResetPointSourceDataKeepsChosenFileWhenCancelled()
         Using ws As New GwlfeWorkspace
             ws.AddBasins()
+            ws.AddPointSources()
             ws.Save()
             Dim chosen As String = Path.Combine(ws.Root, "newsources.dbf")
-            File.WriteAllText(chosen, "")
+            File.Copy(ws.PointTablePath, chosen)
             Dim shownPaths As New List(Of String)
             Dim cancel As Boolean = False
             Using ui As New UiDriver(Sub(f)
                                          If f.GetType().Name = "ChangePtSrcData" Then
                                              shownPaths.Add(UiDriver.Find(Of TextBox)(f, "TxtbxPointSourceData").Text)
                                              If cancel Then f.Close() Else UiDriver.Click(f, "Change")
+                                         ElseIf f.GetType().Name = "EditPtSrc" Then
+                                             UiDriver.Find(Of TextBox)(f, "TextJanN").Text = "2"
+                                             UiDriver.Click(f, "Set N")
+                                             UiDriver.Click(f, "Save")
                                          Else
                                              UiDriver.ChooseOrDismiss(f, "Browse for Point Source Dbf files", chosen)
                                          End If
@@ -120,8 +126,13 @@ Public Class PointSourceTests
                 Assert.True(ws.Host.ClickItem("GWLF_MenuResetPtSrcData"))
                 cancel = True
                 Assert.True(ws.Host.ClickItem("GWLF_MenuResetPtSrcData"))
+                Assert.True(ws.Host.ClickItem("GWLF_EditPtSources"))
+                Dim px As Drawing.Point = ws.Pixel(900, 400)
+                ws.Host.ClickMap(px.X, px.Y)
             End Using
             Assert.Equal({"", chosen}, shownPaths.ToArray())
+            Assert.Equal(Load(2, 0.5, 31), Num(GwlfeWorkspace.ReadTable(chosen)(1)(1)), 3)
+            Assert.Equal("62", GwlfeWorkspace.ReadTable(ws.PointTablePath)(1)(1))
             Assert.Equal(chosen, GW.PtSrcDbfPath)
             Dim settings As String = Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Temp", "test.txt")
             Assert.Equal({"", chosen, "6"}, File.ReadAllLines(settings))

@@ -113,10 +113,12 @@ Public Class ProcessDataTests
 
     ''' <summary>
     ''' Runs Create GWLF Input on both basins, answering frmPreProcessData with these weather years
-    ''' (or, with wdm, the first WDM stations and their whole period) and run name "run".
+    ''' (or, with wdm, the first WDM stations and their whole period) and run name "run"; LS factors
+    ''' by stream density, or with lsFlow by flow accumulation.
     ''' </summary>
     Private Shared Function RunCreateInput(ByVal ws As GwlfeWorkspace, ByVal basins As Integer, ByVal years() As Integer, ByVal aggregate As Boolean,
-                                           Optional ByVal wdm As Boolean = False, Optional ByVal saveClips As Boolean = False, Optional ByVal cancel As Boolean = False) As List(Of String)
+                                           Optional ByVal wdm As Boolean = False, Optional ByVal saveClips As Boolean = False, Optional ByVal cancel As Boolean = False,
+                                           Optional ByVal lsFlow As Boolean = False) As List(Of String)
         Using ui As New UiDriver(Sub(f)
                                      If f.GetType().Name = "frmPreProcessData" Then
                                          If cancel Then
@@ -133,6 +135,7 @@ Public Class ProcessDataTests
                                          Next
                                          UiDriver.Find(Of RadioButton)(f, If(aggregate, "AggYesRb", "AggNoRb")).Checked = True
                                          UiDriver.Find(Of RadioButton)(f, If(saveClips, "RbtnYes", "RbtnNo")).Checked = True
+                                         UiDriver.Find(Of RadioButton)(f, If(lsFlow, "LSFlow", "LSStream")).Checked = True
                                          UiDriver.Find(Of TextBox)(f, "IFN").Text = "run"
                                          UiDriver.Click(f, "OK")
                                      ElseIf f.GetType().Name = "frmTimeSeriesSelector" Then
@@ -177,6 +180,10 @@ Public Class ProcessDataTests
             Dim gms1() As String = RunFile(ws, "1")
             Assert.Equal({"1.0.0,run,1," & Now.ToString("MMyyyy"), "2,2002,2003", "4,10,3,5,9,11"}, gms1.Take(3).ToArray())
             Assert.Equal({"Hay/Past=18", "Forest=18"}, LanduseAreas(gms1, total))
+            ' LS of hay by stream density: 18 ha along 300 m of stream is a slope length of 300 m, so
+            ' (300 / 22.13) ^ 0.3 * (0.065 + 0.043 s + 0.0065 s^2) at its slope s of 1.718 %.
+            Dim hay() As String = gms1(4).Split(","c)
+            Assert.Equal({"0.34552", "1.7180982000298"}, {hay(4), hay(7)})
             Assert.Equal(36, total)
             Dim gms2() As String = RunFile(ws, "2")
             Assert.Equal({"Cropland=18", "Wetland=18", "Ld_Mixed=18"}, LanduseAreas(gms2, total))
@@ -206,13 +213,13 @@ Public Class ProcessDataTests
         End Using
     End Sub
 
-    ' Merged basins with WDM weather: one file for both, and the December header keeps its year;
-    ' the clips are kept in ClipCopy.
+    ' Merged basins with WDM weather and LS factors by flow accumulation: one file for both, and
+    ' the December header keeps its year; the clips are kept in ClipCopy.
     <Fact>
     Public Sub AggregatedBasinsWithWdmWeatherGiveOneMergedRunFile()
         Using ws As New GwlfeWorkspace
             Dim basins As Integer = MakeProject(ws, wdmFile:=True)
-            Dim seen As List(Of String) = RunCreateInput(ws, basins, {}, aggregate:=True, wdm:=True, saveClips:=True)
+            Dim seen As List(Of String) = RunCreateInput(ws, basins, {}, aggregate:=True, wdm:=True, saveClips:=True, lsFlow:=True)
             Assert.Contains(seen, Function(s) s.StartsWith("frmTimeSeriesSelector|"))
             Assert.Equal("MessageBoxForm|Preprocessing Complete", String.Join("|", seen.Last().Split("|"c).Take(2)))
 
@@ -222,6 +229,9 @@ Public Class ProcessDataTests
             Dim total As Double
             LanduseAreas(gms, total)
             Assert.Equal(90, total)
+            ' Flow reaches the edge of the clipped DEM everywhere; each land use still gets its LS.
+            Assert.Equal("0.4,1", gms(3))
+            Assert.All(gms.Skip(4).Take(10).Where(Function(l) Num(l.Split(","c)(1)) > 0), Sub(l) Assert.True(Num(l.Split(","c)(4)) > 0, l))
             Assert.Equal("2,2001,2002", gms(1))
             ' 10 C + 1 C a month, 0.1 inch a day.
             Dim wx As List(Of String) = gms.Skip(gms.Length - 754).ToList()

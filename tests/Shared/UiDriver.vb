@@ -28,6 +28,7 @@ Public Class UiDriver
             If Not f.Visible OrElse f.IsDisposed Then Continue For
             If Not FirstSeen.ContainsKey(f) Then
                 FirstSeen(f) = Now
+                AddHandler f.VisibleChanged, AddressOf Hidden
                 Seen.Add(f.GetType().Name & "|" & f.Text & "|" & MessageText(f))
                 Dim target As Form = f
                 f.BeginInvoke(New MethodInvoker(Sub() Answer(target)))
@@ -36,6 +37,14 @@ Public Class UiDriver
                 f.Close()
             End If
         Next
+    End Sub
+
+    ' A window hidden (a file dialog the form keeps) is a new window when it is shown again.
+    Private Sub Hidden(ByVal sender As Object, ByVal e As EventArgs)
+        Dim f As Form = CType(sender, Form)
+        If f.Visible Then Return
+        RemoveHandler f.VisibleChanged, AddressOf Hidden
+        FirstSeen.Remove(f)
     End Sub
 
     ''' <summary>The text of a message box; "" for other windows.</summary>
