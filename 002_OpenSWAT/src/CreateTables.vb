@@ -619,6 +619,11 @@ Module CreateTables
     End Function
 
     Private Function SoilOf(ByVal aSoil As Object) As DataRow
+        ' A numeric soil is a STMUID of the soil grid, found through its map unit in soilsus.
+        If IsNumeric(aSoil) Then
+            Dim units As DataTable = ReadRows(ParameterDatabase, "SELECT MUID FROM soilsus WHERE STMUID = ?", CInt(aSoil))
+            If units.Rows.Count > 0 Then aSoil = units.Rows(0)("MUID")
+        End If
         Dim rows As DataTable = ReadRows("PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" & g_OSCfg.US_SoilsDatabasePath, "SELECT * FROM statsgo WHERE MUID = ?", aSoil)
         If rows.Rows.Count = 0 Then rows = ReadRows(ParameterDatabase, "SELECT * FROM usersoil WHERE SNAM = ?", aSoil)
         Return If(rows.Rows.Count > 0, rows.Rows(0), Nothing)

@@ -153,8 +153,8 @@ Public Class PlugIn
                 SaveConfig()
             Case "OpenSWAT_LuSoilSlope"
                 ' LoadState fills the form from the map's layers; it returns False when there is
-                ' no subwatershed shape to work in.
-                If g_PrjLuSoilSlope.LoadState() Then ShowForm(g_PrjLuSoilSlope)
+                ' no subwatershed shape to work in. A form already open keeps what was chosen on it.
+                If g_PrjLuSoilSlope.Visible OrElse g_PrjLuSoilSlope.LoadState() Then ShowForm(g_PrjLuSoilSlope)
             Case "OpenSWAT_HRUs"
                 ShowForm(g_PrjHRUs)
             Case "OpenSWAT_WeatherData"

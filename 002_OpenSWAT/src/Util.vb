@@ -50,9 +50,9 @@ Module Util
             strs = line.Split(Chr(44))
             ' Starting at 2 skips the first line as a header, and stopping before UBound drops the
             ' empty token after the final comma. Each line must hold exactly two fields or the
-            ' pairs shift. NewValue keeps the CR LF of its line.
+            ' pairs shift. NewValue drops the CR LF of its line.
             For i As Integer = 2 To UBound(strs) - 1 Step 2
-                tableValues.Rows.Add(strs(i).ToString(), strs(i + 1).ToString())
+                tableValues.Rows.Add(strs(i).ToString(), strs(i + 1).Replace(vbCrLf, ""))
             Next
         Else
             MapWinUtility.Logger.Msg("File " + path.Trim() + " Does Not Exist")

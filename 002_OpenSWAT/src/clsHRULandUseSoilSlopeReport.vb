@@ -110,9 +110,9 @@ Public Class clsHRULandUseSoilSlopeReport
         ' instead of a number.
         watershedArea = CDbl(totalWatershedAreassDT.Tables(0).Rows(0).Item("TotalWatershedArea"))
 
-        ' Areas are divided by 1000 to report hectares, then multiplied by 2.47105381 to get
-        ' acres. For example, 5000 gives 5 ha and 12.3553 acres.
-        Dim watershedAreaHa As Double = watershedArea / 1000
+        ' Areas (square metres) are divided by 10000 to report hectares, then multiplied by 2.47105381 to get
+        ' acres. For example, 50000 gives 5 ha and 12.3553 acres.
+        Dim watershedAreaHa As Double = watershedArea / 10000
         Dim watershedAreaAc As Double = watershedAreaHa * 2.47105381
 
         ' CreateText overwrites any report left by an earlier run.
@@ -205,7 +205,7 @@ Public Class clsHRULandUseSoilSlopeReport
                 landUseDescription = "Residential"
             End If
 
-            Dim areaInHa As Double = area / 1000
+            Dim areaInHa As Double = area / 10000
             Dim areaInacres As Double = areaInHa * 2.47105381
 
             Dim landUsePercentWatArea As Double = area / watershedArea * 100
@@ -256,7 +256,7 @@ Public Class clsHRULandUseSoilSlopeReport
             End If
 
 
-            soilAreaHa = soilArea / 1000
+            soilAreaHa = soilArea / 10000
             soilAreaAc = soilAreaHa * 2.47105381
 
             soilPercentWatArea = soilArea / watershedArea * 100
@@ -287,7 +287,7 @@ Public Class clsHRULandUseSoilSlopeReport
             slopeArea = CDbl(datasetSlope.Tables(0).Rows(i).Item("TotalSlopelArea"))
 
 
-            slopeAreaHa = slopeArea / 1000
+            slopeAreaHa = slopeArea / 10000
             slopeAreaAc = slopeAreaHa * 2.47105381
             slopePercentWatArea = slopeArea / watershedArea * 100
 
@@ -332,7 +332,7 @@ Public Class clsHRULandUseSoilSlopeReport
             If (oDataSet.Tables(0).Rows.Count > 0) Then
                 totalSubbasinArea = CDbl(oDataSet.Tables(0).Rows(0).Item("SubbasinArea"))
             End If
-            totalSubbasinAreaHa = totalSubbasinArea / 1000
+            totalSubbasinAreaHa = totalSubbasinArea / 10000
             totalSubbasinAreaAc = totalSubbasinAreaHa * 2.47105381
             subbasinPercentWatArea = totalSubbasinArea / watershedArea * 100
 
@@ -362,7 +362,7 @@ Public Class clsHRULandUseSoilSlopeReport
                 landUse = datasetSubbasinLU.Tables(0).Rows(cntSubb).Item("LANDUSE")
                 SubbasinLUArea = CDbl(datasetSubbasinLU.Tables(0).Rows(cntSubb).Item("LUSubbasinArea"))
 
-                SubbasinLUAreaHa = SubbasinLUArea / 1000
+                SubbasinLUAreaHa = SubbasinLUArea / 10000
                 SubbasinLUAreaAc = SubbasinLUAreaHa * 2.47105381
 
                 SubbasinLUPercentWatArea = SubbasinLUArea / watershedArea * 100
@@ -423,7 +423,7 @@ Public Class clsHRULandUseSoilSlopeReport
                 soilSubbasinArea = CDbl(datasetSubbasinSoil.Tables(0).Rows(cntSubb).Item("SoilSubbasinArea"))
 
 
-                soilAreaHa = soilSubbasinArea / 1000
+                soilAreaHa = soilSubbasinArea / 10000
                 soilAreaAc = soilAreaHa * 2.47105381
 
                 soilPercentWatArea = soilSubbasinArea / watershedArea * 100
@@ -455,7 +455,7 @@ Public Class clsHRULandUseSoilSlopeReport
 
                 slope = datasetSubbasinSlp.Tables(0).Rows(cntSubb).Item("SLP")
                 slopeSubbasinArea = CDbl(datasetSubbasinSlp.Tables(0).Rows(cntSubb).Item("SlopeSubbasinArea"))
-                slopeAreaHa = slopeSubbasinArea / 1000
+                slopeAreaHa = slopeSubbasinArea / 10000
                 slopeAreaAc = slopeAreaHa * 2.47105381
                 slopePercentWatArea = slopeSubbasinArea / watershedArea * 100
                 slopePercentSubbasinArea = slopeSubbasinArea / totalSubbasinArea * 100
@@ -510,7 +510,7 @@ Public Class clsHRULandUseSoilSlopeReport
                 LUArea = CDbl(datasetSubbasinHRUs.Tables(0).Rows(cntSubb).Item("ARSLP"))
 
 
-                hruAreaHa = LUArea / 1000
+                hruAreaHa = LUArea / 10000
                 spaces = 38 - uniqueCombAnalizedSp
                 hruAreaaAc = hruAreaHa * 2.47105381
                 Dim hruPercentWatArea As Double = LUArea / watershedArea * 100

@@ -7,7 +7,7 @@ Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Writes the land use, soil and slope area report: watershed totals first, then one section
-''' per subbasin. Every row divides a sum of slope.AREA by 1000 for the hectare column, and
+''' per subbasin. Every row divides a sum of slope.AREA (square metres) by 10000 for the hectare column, and
 ''' takes its percent from the raw sum.
 ''' </summary>
 Public Class clsLUSoSLRpt
@@ -72,8 +72,8 @@ Public Class clsLUSoSLRpt
 
         dataSetWatershedArea = DBLayer.FetchData(ConnectionStringPrj, stringSql)
         watershedAreaSq = dataSetWatershedArea.Tables(0).Rows(0)("totArea")
-        ' Example: a totArea of 5000 gives 5 ha in the report.
-        watershedArea = watershedAreaSq / 1000.0
+        ' Example: a totArea of 50000 gives 5 ha in the report.
+        watershedArea = watershedAreaSq / 10000.0
         ' 2.47105381 acres per hectare, so 5 ha gives 12.3553 acres.
         watershedAreaAcres = watershedArea * 2.47105381  'to acres
 
@@ -137,15 +137,15 @@ Public Class clsLUSoSLRpt
                 'If no, then must be Residential:
                 landUseDesc = "Residential"
             End If
-            ' Same conversion as the watershed total: raw sum divided by 1000, then times
+            ' Same conversion as the watershed total: raw sum divided by 10000, then times
             ' 2.47105381.
-            landUseAreaInAcres = (landUseArea / 1000.0) * 2.47105381 'to acres
-            ' The ratio of two raw sums, so the divide by 1000 cancels. Example: 1250 of 5000
+            landUseAreaInAcres = (landUseArea / 10000.0) * 2.47105381 'to acres
+            ' The ratio of two raw sums, so the divide by 10000 cancels. Example: 12500 of 50000
             ' is 25.00.
             landUseInPercentForWatershed = (landUseArea / watershedAreaSq) * 100.0 'in %
             ' Widths 45+4+5 add up to 54, the same as the first column of the soil and slope
             ' rows. The numeric columns then line up under the headers at 74, 95 and 105.
-            strmFileWriter.Write("{0,45}{1,4}{2,5}{3,20}{4,21}{5,10}", landUseDesc, "-->", Replace(strLUCrPNM, vbCrLf, ""), (landUseArea / 1000.0).ToString("#.0000"), landUseAreaInAcres.ToString("#.0000"), landUseInPercentForWatershed.ToString("#.00"))
+            strmFileWriter.Write("{0,45}{1,4}{2,5}{3,20}{4,21}{5,10}", landUseDesc, "-->", Replace(strLUCrPNM, vbCrLf, ""), (landUseArea / 10000.0).ToString("#.0000"), landUseAreaInAcres.ToString("#.0000"), landUseInPercentForWatershed.ToString("#.00"))
             strmFileWriter.WriteLine("")
         Next tmpKeeperLandUse
         strmFileWriter.WriteLine("")
@@ -170,11 +170,11 @@ Public Class clsLUSoSLRpt
                 strSoil = strTmpSoil
             End If
 
-            soilAreaInAcres = (soilArea / 1000.0) * 2.47105381 'to acres
+            soilAreaInAcres = (soilArea / 10000.0) * 2.47105381 'to acres
             soilInPercentForWatershed = (soilArea / watershedAreaSq) * 100.0 'in %
             ' Soil rows have no land-use arrow, so the name takes the full 54-character
             ' column.
-            strmFileWriter.Write("{0,54}{1,20}{2,21}{3,10}", strSoil.Replace(vbCrLf, ""), (soilArea / 1000.0).ToString("#.0000"), soilAreaInAcres.ToString("#.0000"), soilInPercentForWatershed.ToString("#.00"))
+            strmFileWriter.Write("{0,54}{1,20}{2,21}{3,10}", strSoil.Replace(vbCrLf, ""), (soilArea / 10000.0).ToString("#.0000"), soilAreaInAcres.ToString("#.0000"), soilInPercentForWatershed.ToString("#.00"))
             strmFileWriter.WriteLine("")
         Next tmpKeep
 
@@ -194,7 +194,7 @@ Public Class clsLUSoSLRpt
         For tmpKeep As Integer = 0 To dataSetSLOPE_CODE.Tables(0).Rows.Count - 1
             strTmpLandUse = CStr(dataSetSLOPE_CODE.Tables(0).Rows(tmpKeep)("SLOPE_CODE"))
             landUseArea = CDbl(dataSetSLOPE_CODE.Tables(0).Rows(tmpKeep)("Area"))  'In Hectares
-            soilArea = landUseArea / 1000.0
+            soilArea = landUseArea / 10000.0
             soilAreaInAcres = soilArea * 2.47105381 'to acres
             soilInPercentForWatershed = (landUseArea / watershedAreaSq) * 100.0 'in %
             strmFileWriter.Write("{0,54}{1,20}{2,21}{3,10}", Replace(strTmpLandUse, vbCrLf, ""), soilArea.ToString("#.0000"), soilAreaInAcres.ToString("#.0000"), soilInPercentForWatershed.ToString("#.00"))
@@ -231,7 +231,7 @@ Public Class clsLUSoSLRpt
             End If
             ' watershedArea now holds the subbasin area in the report's hectare unit. The
             ' watershed total still lives in watershedAreaSq.
-            watershedArea = (subbasinArea / 1000.0)
+            watershedArea = (subbasinArea / 10000.0)
             watershedAreaAcres = watershedArea * 2.47105381
             ' Despite the name, this is the subbasin's share of the whole watershed.
             SlopeInPercentForWatershed = (subbasinArea / watershedAreaSq) * 100.0 'in %
@@ -252,7 +252,7 @@ Public Class clsLUSoSLRpt
                 landUseArea = CDbl(dataSetLuCodeSubId.Tables(0).Rows(tmpKeeperLandUse)("Area"))
                 ' watershedArea is reused again, this time for the land-use area within this
                 ' subbasin.
-                watershedArea = (landUseArea / 1000.0)
+                watershedArea = (landUseArea / 10000.0)
                 watershedAreaAcres = watershedArea * 2.47105381 'to acres
                 landUseInPercentForWatershed = (landUseArea / watershedAreaSq) * 100.0 'in %
                 ' Example: 300 of a subbasin's 1200 gives 25.00 in %Sub.Area.
@@ -297,10 +297,10 @@ Public Class clsLUSoSLRpt
                 End If
 
                 soilArea = CDbl(dataSetSOILCODE.Tables(0).Rows(iSoil)("Area"))
-                soilAreaInAcres = ((soilArea / 1000.0) * 2.47105381)
+                soilAreaInAcres = ((soilArea / 10000.0) * 2.47105381)
                 soilInPercentForWatershed = (soilArea / watershedAreaSq) * 100.0 'in %
                 SoilInPercentForSubbasin = (soilArea / subbasinArea) * 100.0 'in %
-                strmFileWriter.Write("{0,54}{1,20}{2,21}{3,10}{4,10}", Replace(strSoil, vbCrLf, ""), (soilArea / 1000.0).ToString("#.0000"), soilAreaInAcres.ToString("#.0000"), soilInPercentForWatershed.ToString("#.00"), SoilInPercentForSubbasin.ToString("#.00"))
+                strmFileWriter.Write("{0,54}{1,20}{2,21}{3,10}{4,10}", Replace(strSoil, vbCrLf, ""), (soilArea / 10000.0).ToString("#.0000"), soilAreaInAcres.ToString("#.0000"), soilInPercentForWatershed.ToString("#.00"), SoilInPercentForSubbasin.ToString("#.00"))
                 strmFileWriter.WriteLine("")
             Next iSoil
             strmFileWriter.WriteLine("")
@@ -319,7 +319,7 @@ Public Class clsLUSoSLRpt
             For iSlope As Integer = 0 To num - 1 'SLOPE_CODE = row by row in Slope file
                 strSLOPE_CODE = CStr(dataSetSLOPECODE.Tables(0).Rows(iSlope)("SLOPE_CODE"))
                 landUseArea = CDbl(dataSetSLOPECODE.Tables(0).Rows(iSlope)("Area"))
-                soilArea = landUseArea / 1000.0
+                soilArea = landUseArea / 10000.0
                 soilAreaInAcres = soilArea * 2.47105381
                 soilInPercentForWatershed = (landUseArea / watershedAreaSq) * 100.0 'in %
                 SoilInPercentForSubbasin = (landUseArea / subbasinArea) * 100.0 'in %

@@ -84,6 +84,8 @@ Public Class HRUDefinitionTests
             ' The report reads dahrus: three HRUs, each listed under its own subbasin.
             Dim report As String() = File.ReadAllLines(Path.Combine(ws.ProjectFolder, "Watershed", "text", "HRULandUseSoilSlopeReport.txt"))
             Assert.Contains(report, Function(l) l.Contains("THRESHOLDS : 20 / 10 / 20 [%]"))
+            ' The watershed's 1500 m2 are 0.15 ha, 0.3707 acres.
+            Assert.Contains(String.Format("{0,10}{1,64}{2,21}", "Watershed", 0.15, ".3707"), report)
             Assert.Contains("Number of HRUs: 3", report)
             Dim hruLines As String() = report.Where(Function(l) l.Contains("-->") AndAlso l.Contains("/0-5")).ToArray()
             Assert.Equal(3, hruLines.Length)

@@ -23,6 +23,8 @@ Public Class LandUseSoilSlopeTests
     Private Shared Sub ReclassifyLandUseAndSlope(ByVal ws As WatershedWorkspace, ByVal f As Form)
         ws.Choose(f, "cmbLUGrdShpFileName", "lu")
         ws.Click(f, "cmdLoadData")
+        ' The step chosen again while its form is open keeps what was chosen on it.
+        Assert.Same(f, OpenStep(ws))
         ws.Click(f, "cmdLookUpTable")
         Dim lookup As Form = WatershedWorkspace.GlobalForm("g_PrjLULCLookupTable")
         UiDriver.Find(Of RadioButton)(lookup, "optNLCD2001").Checked = True
@@ -97,6 +99,8 @@ Public Class LandUseSoilSlopeTests
             For Each text As String In {"Forest-Deciduous --> FRSD", "Range-Grasses --> RNGE", "Agricultural Land-Row Crops --> AGRR", "PA001", "PA002", "SUBBASIN #"}
                 Assert.Contains(text, report)
             Next
+            ' Subbasin 1 is 1200 m2: 0.12 ha, 0.2965 acres, half the watershed.
+            Assert.Contains("SUBBASIN #                                          1               .1200                .2965     50.00", report)
         End Using
     End Sub
 

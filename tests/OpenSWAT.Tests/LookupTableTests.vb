@@ -18,7 +18,7 @@ Public Class LookupTableTests
         Assert.False(lookupForm.Visible)
         Dim rows As New List(Of String)
         For Each row As DataGridViewRow In UiDriver.Find(Of DataGridView)(f, "DataGridView1").Rows
-            If Not row.IsNewRow Then rows.Add(CStr(row.Cells("ID").Value) & " " & CStr(row.Cells("Name").Value).Trim())
+            If Not row.IsNewRow Then rows.Add(CStr(row.Cells("ID").Value) & " " & CStr(row.Cells("Name").Value))
         Next
         Return rows.ToArray()
     End Function

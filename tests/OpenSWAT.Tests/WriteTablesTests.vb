@@ -39,7 +39,8 @@ Public Class WriteTablesTests
         Connection = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Dir, "Test.mdb")
         CType(New ADOX.Catalog().Create(Connection), ADODB.Connection).Close()
         DBLayer.createHRUsTable(Connection)
-        DBLayer.AddHRUs(Connection, 1.0, 100.0, "AGRR", 60.0, "PA001", 60.0, "0-9999", 60.0, 2.0, "AGRR/PA001", 1.0)
+        ' The first soil as the soil grid's STMUID of map unit PA001.
+        DBLayer.AddHRUs(Connection, 1.0, 100.0, "AGRR", 60.0, "42001", 60.0, "0-9999", 60.0, 2.0, "AGRR/PA001", 1.0)
         DBLayer.AddHRUs(Connection, 1.0, 100.0, "FRSD", 40.0, "PA002", 40.0, "0-9999", 40.0, 2.0, "FRSD/PA002", 2.0)
         DBLayer.AddHRUs(Connection, 2.0, 100.0, "PAST", 100.0, "DUFFIELD", 100.0, "0-9999", 100.0, 2.0, "PAST/DUFFIELD", 3.0)
         DBLayer.createSubWgnTable(Connection)
