@@ -31,6 +31,7 @@ Public Class EditPtSrc
         PublicVariables.CSOFlag = "N" 'sets CSO flag to "N" by default
 
         'concentrations (mg/l)
+        Try
         PtSrcJanNitro = CDbl(TextJanN.Text)
         ' CDbl uses the current culture and throws on empty or non-numeric text. The handler then
         ' stops before DialogResult is set, so the dialog stays open.
@@ -71,6 +72,12 @@ Public Class EditPtSrc
         PtSrcTempOctFlow = CDbl(TextOctDischarge.Text)
         PtSrcTempNovFlow = CDbl(TextNovDischarge.Text)
         PtSrcTempDecFlow = CDbl(TextDecDischarge.Text)
+        Catch ex As InvalidCastException
+            MsgBox("Please enter a numeric value in every concentration and discharge box.", _
+                        MsgBoxStyle.Exclamation, _
+                        "Invalid Entry")
+            Exit Sub
+        End Try
 
         'convert discharge to L/month
         PtSrcJanFlow = PtSrcTempJanFlow * (3785411.784) * 31
