@@ -12,10 +12,15 @@ Partial Module GWLFUtilities
     Private Sub ClipGridFiles(ByVal GrToClipPath As String, ByVal GrClipPath As String, ByVal ClippingPoly As Shape, ByVal GrIdx As Int32)
         Dim ClipSuccess As Boolean = False
         Dim tmpGrString As String = GrToClipPath
-        ' An .adf input gets a sibling .tif of the same base name, with no check for an existing
-        ' file.
+        ' An .adf input gets a sibling .tif of the same base name, numbered if that name is
+        ' already taken.
         If Path.GetExtension(GrToClipPath) = ".adf" Then
             tmpGrString = Path.ChangeExtension(GrToClipPath, ".tif")
+            Dim p0 As Integer = 1
+            Do While File.Exists(tmpGrString)
+                p0 = p0 + 1
+                tmpGrString = Path.GetDirectoryName(tmpGrString) & "\" & Path.GetFileNameWithoutExtension(tmpGrString) & p0 & ".tif"
+            Loop
             ChangeGridFormat(GrToClipPath, tmpGrString, MapWinGIS.GridFileType.GeoTiff, MapWinGIS.GridDataType.FloatDataType, 1)
         Else
             'First, convert the grid to a tif grid (so that the Clip function works) (and to conserve disk space???) 
@@ -30,7 +35,7 @@ Partial Module GWLFUtilities
         End If
         'Call the MapWinGeoProc.SpatialOperations.ClipGridWithPolygon function (tmpGrString gets clipped and becomes GrClipPath)
         Dim glayertype As MapWindow.Interfaces.eLayerType
-        ' Only grid layers are clipped, and only their temporary TIF is deleted here.
+        ' Only grid layers are clipped; the temporary TIF is deleted in every case.
         glayertype = g_MapWin.Layers.Item(GrIdx).LayerType
         Try
             If glayertype = eLayerType.Grid Then
@@ -40,8 +45,6 @@ Partial Module GWLFUtilities
                     ' StopGWLFE tells the caller to halt the run.
                     StopGWLFE = True
                 End If
-                'Now delete the temporary TIF grids that were created for clipping
-                KillGridFile(tmpGrString)
             End If
         Catch tempExcept As Exception
             Dim ErrStr As String = " Exception " & tempExcept.ToString
@@ -51,6 +54,8 @@ Partial Module GWLFUtilities
             ErrCount = ErrCount + 1
             MinorErrs = True
         End Try
+        'Now delete the temporary TIF grids that were created for clipping
+        KillGridFile(tmpGrString)
         ClipSuccess = True
     End Sub
     Public Sub KillGridFile(ByVal gTempfile As String)
@@ -88,6 +93,7 @@ Partial Module GWLFUtilities
             ' The header is copied so its GlobalCallback can be passed to Slope.
             slopeGridHdr.CopyFrom(InDEMGrid.Header)
             MapWinGeoProc.TerrainAnalysis.Slope(InDEMPath, OutSlopePath, True, slopeGridHdr.GlobalCallback)
+            InDEMGrid.Close()
         End If
     End Sub
 End Module
