@@ -44,8 +44,8 @@ Partial Module GWLFUtilities
             NumRows = SlopeHead.NumberRows     'Get number of rows from the header
             NumCols = SlopeHead.NumberCols
 
-            For SlopeYrow = 0 To NumRows
-                For SlopeXcol = 0 To NumCols
+            For SlopeYrow = 0 To NumRows - 1
+                For SlopeXcol = 0 To NumCols - 1
                     SlopeValue = CDbl(SlopeGrid.Value(SlopeXcol, SlopeYrow))
 
                     ' Nodata is skipped by the header value, and any magnitude of 500 or more is
@@ -149,8 +149,8 @@ Partial Module GWLFUtilities
                                     ' The other grids are sampled at each land-use cell's
                                     ' projected location, so they do not need to share the
                                     ' land-use grid's cell size or origin.
-                                    For LuYrow = 0 To NumRows
-                                        For LuXcol = 0 To NumCols
+                                    For LuYrow = 0 To NumRows - 1
+                                        For LuXcol = 0 To NumCols - 1
                                             LuValue = CShort(LuGrid.Value(LuXcol, LuYrow))
 
                                             ' Any code above 22 other than 255 sets the warning
@@ -1150,6 +1150,13 @@ Partial Module GWLFUtilities
                 End If
             End If
         End If
+        SlopeGrid.Close()
+        DEMGrid.Close()
+        StrmGrid.Close()
+        AwcGrid.Close()
+        KfGrid.Close()
+        HygGrid.Close()
+        LuGrid.Close()
     End Sub
 
 End Module
