@@ -18,6 +18,7 @@ Partial Module GWLFUtilities
             OpenSuccess = .Open(DEMPath, MapWinGIS.GridDataType.UnknownDataType, True, MapWinGIS.GridFileType.UseExtension)
             If Not OpenSuccess Then
                 MsgBox("Clipped DEM grid could not be opened")
+                Exit Sub
             End If
             ' Only the header is kept. The grid is closed before Fill opens the same file by path.
             DEMHead.CopyFrom(.Header)
@@ -152,6 +153,7 @@ Partial Module GWLFUtilities
             OpenSuccess = .Open(SlopeGrPath, MapWinGIS.GridDataType.UnknownDataType, True, MapWinGIS.GridFileType.UseExtension)
             If Not OpenSuccess Then
                 MsgBox("Clipped Slope grid could not be opened")
+                AD8Grid.Close()
                 Exit Sub
             End If
             HeadSlopeGrid.CopyFrom(.Header)
@@ -168,6 +170,8 @@ Partial Module GWLFUtilities
             OpenSuccess = .Open(LuGrPath, MapWinGIS.GridDataType.UnknownDataType, True, MapWinGIS.GridFileType.UseExtension)
             If Not OpenSuccess Then
                 MsgBox("Clipped Landuse grid could not be opened")
+                AD8Grid.Close()
+                SlopeGrid.Close()
                 Exit Sub
             End If
             HeadLuGrid.CopyFrom(.Header)
@@ -176,8 +180,8 @@ Partial Module GWLFUtilities
             LuCols = HeadLuGrid.NumberCols
             ' Each land-use cell is found in the slope and area grids by its projected coordinate,
             ' so the three grids may differ in cell size and extent.
-            For dCrow = 0 To LuRows
-                For dCcol = 0 To LuCols
+            For dCrow = 0 To LuRows - 1
+                For dCcol = 0 To LuCols - 1
                     LuType = CShort(LuGrid.Value(dCcol, dCrow))
 
                     ' Codes 17 to 20 pass this test but match no class below, so they add to no
@@ -341,6 +345,9 @@ Partial Module GWLFUtilities
                 Next dCcol
             Next dCrow
         End With
+        LuGrid.Close()
+        SlopeGrid.Close()
+        AD8Grid.Close()
         'LS factor for RUSLE is derived from the average slope and D8 area of each land use
         m = 0.4 'exponent value in eqn S&B let m=0.4
         n = 1.3 'exponent value in eqn S&B let n=1.3
@@ -402,8 +409,8 @@ Partial Module GWLFUtilities
     End Sub
     ''' <summary>
     ''' Returns the mean of the (2*NbrHood+1)^2 window centred on column c, row r. NoData cells add
-    ''' nothing to the sum but still count in the divisor, which pulls the mean toward zero: 6 cells
-    ''' of 10 and 3 NoData give 60/9 ≈ 6.67. An all-NoData window returns 0, not NoDat.
+    ''' nothing to the sum and are left out of the divisor: 6 cells
+    ''' of 10 and 3 NoData give 60/6 = 10. An all-NoData window returns NoDat.
     ''' </summary>
     Public Function GridSmoothing(ByVal TestGrid As MapWinGIS.Grid, _
                                   ByVal NoDat As Double, _
@@ -415,6 +422,7 @@ Partial Module GWLFUtilities
         Dim AvgValue As Double
         Dim K As Int32
         Dim j As Int32
+        Dim ValidCount As Int32
         ' The upper bound equals the window size. Filling starts at index 1, so index 0 is never
         ' used.
         Dim ValArray(((2 * NbrHood + 1) ^ 2)) As Double
@@ -426,6 +434,7 @@ Partial Module GWLFUtilities
                 ValArray(K) = TestGrid.Value(c + i, r + j)
                 If ValArray(K) <> NoDat Then
                     Sum = Sum + ValArray(K)
+                    ValidCount = ValidCount + 1
                 End If
                 K = K + 1
             Next
@@ -433,12 +442,16 @@ Partial Module GWLFUtilities
 
         'Calculate the neighborhood average value
 
-        AvgValue = Sum / ((2 * NbrHood + 1) ^ 2)
+        If ValidCount > 0 Then
+            AvgValue = Sum / ValidCount
+        Else
+            AvgValue = NoDat
+        End If
         GridSmoothing = AvgValue
     End Function
 
     ''' <summary>
-    ''' Returns the tile-drained share of land-use codes 4, 5 and 6. The numerator sums tile cell
+    ''' Returns the tile-drained share of land-use codes 4, 5 and 6. The numerator sums land-use cell
     ''' area times tile value/10 over those cells, and the denominator sums their land-use cell
     ''' area. Returns 0 if a grid fails to open or no such cell exists.
     ''' </summary>
@@ -477,8 +490,8 @@ Partial Module GWLFUtilities
             HeadTileGrid.CopyFrom(.Header)
             ' TileArea holds the tile grid's NoData value, not an area.
             TileArea = HeadTileGrid.NodataValue
-            ' The tile cell area below is dX squared after rounding through Short. The denominator
-            ' uses the land-use cell width instead.
+            ' The tile cell width is rounded through Short. Both sums below use the land-use
+            ' cell width.
             TileGridY = HeadTileGrid.dX
             TileRows = HeadTileGrid.NumberRows
             TileCols = HeadTileGrid.NumberCols
@@ -489,6 +502,7 @@ Partial Module GWLFUtilities
             OpenSuccess = .Open(LuGrPath, MapWinGIS.GridDataType.UnknownDataType, True, MapWinGIS.GridFileType.UseExtension)
             If Not OpenSuccess Then
                 MsgBox("Clipped Landuse grid could not be opened")
+                TileDrainGrid.Close()
                 Exit Function
             End If
             HeadLuGrid.CopyFrom(.Header)
@@ -496,8 +510,8 @@ Partial Module GWLFUtilities
             LuRows = HeadLuGrid.NumberRows
             LuCols = HeadLuGrid.NumberCols
 
-            For Row = 0 To LuRows
-                For Col = 0 To LuCols
+            For Row = 0 To LuRows - 1
+                For Col = 0 To LuCols - 1
                     LuType = LuGrid.Value(Col, Row)
 
                     LuGrid.CellToProj(Col, Row, xCoord, yCoord)
@@ -517,7 +531,7 @@ Partial Module GWLFUtilities
                         If TileType <> TileArea And TileType >= 0 Then
                             ' TileType / 10 is floating-point division, so a tile value of 7
                             ' counts 0.7 of the cell area.
-                            LuTileArea = LuTileArea + (CDbl(TileGridY) ^ 2) * (TileType / 10)
+                            LuTileArea = LuTileArea + (CDbl(LuGridX) ^ 2) * (TileType / 10)
                         End If
                         TileExtentM = TileExtentM + (LuGridX ^ 2)
                     End If
@@ -525,6 +539,8 @@ Partial Module GWLFUtilities
                 Next Col
             Next Row
         End With
+        LuGrid.Close()
+        TileDrainGrid.Close()
 
         If TileExtentM > 0 Then
             TileExtentA = LuTileArea / TileExtentM
