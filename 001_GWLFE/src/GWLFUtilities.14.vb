@@ -241,6 +241,8 @@ Partial Module GWLFUtilities
                 ReclassGrid.Close()
             Catch ex As System.ApplicationException
                 Throw New Exception("ReclassifyRangeExcepton " & ex.Message)
+            Finally
+                MyGrid.Close()
             End Try
 
         End If
