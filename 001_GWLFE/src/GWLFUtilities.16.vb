@@ -39,6 +39,7 @@ Partial Module GWLFUtilities
 
         'Getting the Point Source Shapefile
         If (g_MapWin.Layers(LayerHndl).LayerType).ToString = "PointShapefile" And PtSrcEditFlag = True Then
+            Dim prevCursor As tkCursor = g_MapWin.View.MapCursor
             g_MapWin.View.MapCursor = tkCursor.crsrWait
             SF2 = g_MapWin.Layers(LayerHndl).GetObject
             ShapeName = g_MapWin.Layers(LayerHndl).Name.ToLower
@@ -65,6 +66,7 @@ Partial Module GWLFUtilities
                     Next
                 End With
             End If
+            g_MapWin.View.MapCursor = prevCursor
         ElseIf PtSrcEditFlag = True And PointSrcFlag = 0 Then
             MsgBox(("The Point Source layer is not loaded into the map view."), _
                MsgBoxStyle.Exclamation, "Point Sources Not Loaded")
