@@ -463,7 +463,10 @@ Partial Module GWLFUtilities
 
             Dim GridPtSrcPt As New MapWinGIS.Table
 
-            GridPtSrcPt.Open(PtDbfPath)
+            If Not GridPtSrcPt.Open(PtDbfPath) Then
+                MsgBox("Error opening " & Path.GetFileName(PtDbfPath) & " as table")
+                Exit Sub
+            End If
             ' Field names are compared upper-cased. If ID or PTEDIT is absent, the index stays 0
             ' and the first column is used instead.
             For Col = 0 To GridPtSrcPt.NumFields - 1
