@@ -136,7 +136,7 @@ Partial Module GWLFUtilities
         PublicVariables.g_MapWin.StatusBar.ShowProgressBar = True
 
         For i = 0 To PublicVariables.g_MapWin.Layers.NumLayers - 1
-            PublicVariables.g_MapWin.StatusBar.ProgressBarValue = CInt((i + 1) / PublicVariables.g_MapWin.Layers.NumLayers)
+            PublicVariables.g_MapWin.StatusBar.ProgressBarValue = CInt((i + 1) * 100 / PublicVariables.g_MapWin.Layers.NumLayers)
             ' Layers are matched by their display name, ignoring case. A layer renamed in the view
             ' is treated as missing. If two layers share a name, both are checked.
             If PublicVariables.g_MapWin.Layers.Item(i).Name.ToLower = "basins" Then
@@ -370,6 +370,7 @@ Partial Module GWLFUtilities
                 PublicVariables.ErrorList.Add("Major Problem Encountered: The Basins Layer does not contain an ID field. Without this field GWLF-E will not run.")
                 PublicVariables.MajorErrs = True
                 ' Leaving here skips the basin area check entirely.
+                BasinIDtable.Close()
                 Exit Sub
             End If
             For rcs = 0 To BasinIDtable.NumRows - 1
@@ -401,7 +402,7 @@ Partial Module GWLFUtilities
         For rcs = 0 To BasinSf.NumShapes - 1
             PublicVariables.BasinID = BasinSf.CellValue(ID, rcs)
             PublicVariables.BasinPoly = BasinSf.Shape(rcs)
-            PublicVariables.g_MapWin.StatusBar.ProgressBarValue = CInt((rcs + 1) / BasinSf.NumShapes)
+            PublicVariables.g_MapWin.StatusBar.ProgressBarValue = CInt((rcs + 1) * 100 / BasinSf.NumShapes)
             ' The area is divided by 10,000 to get hectares, which assumes the map units are
             ' metres. For example, 2,000,000 m² is 200 ha, which is below 250 and gets listed.
             PublicVariables.BasinArea = Math.Round(MapUtils.Area(PublicVariables.BasinPoly))
