@@ -20,12 +20,14 @@ Partial Module GWLFUtilities
         ' missing-field error.
         fldId = -1 : FldTotal_P = -1 : FldTotal_N = -1 : FldPtEdit = -1
         Dim irow, i As Integer
-        ' Binary compare is case-sensitive, so only a lower-case ".shp" is swapped, and every
-        ' occurrence in the path is.
-        DBFFile = Replace(PtSrcSf.Filename, ".shp", ".dbf", , , CompareMethod.Binary)
+        ' Only the file's own extension is swapped, whatever its case.
+        DBFFile = System.IO.Path.ChangeExtension(PtSrcSf.Filename, ".dbf")
         openOK = PtSrcTable.Open(DBFFile)
         If openOK = False Then
             MsgBox("Point Source table could not be opened.")
+            PublicVariables.ErrorList.Add("Major Problem Encountered: The Point Source table could not be opened.")
+            PublicVariables.MajorErrs = True
+            Exit Sub
         End If
         For i = 0 To PtSrcTable.NumFields - 1 Step 1
             ' Names are matched case-insensitively. If two fields match, the later index is kept.
@@ -92,7 +94,7 @@ Partial Module GWLFUtilities
                 FldPtEdit = i
                 FieldObjMin = PtSrcTable.Field(i)
                 If FieldObjMin.Precision > 0 Then
-                    PublicVariables.ErrorList.Add("Minor Problem Encountered: The Point Source layer field PTEDIT has " & FieldObjMin.Precision.ToString & " decimal places at record " & irow.ToString & ". It should have no decimal places.")
+                    PublicVariables.ErrorList.Add("Minor Problem Encountered: The Point Source layer field PTEDIT has " & FieldObjMin.Precision.ToString & " decimal places. It should have no decimal places.")
                     PublicVariables.MinorErrs = True
                 End If
                 ' For PTEDIT, blank or out-of-range values are minor and non-numeric values are
