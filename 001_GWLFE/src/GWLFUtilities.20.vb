@@ -218,6 +218,7 @@ Partial Module GWLFUtilities
             PublicVariables.MajorErrs = True
         End If
 
+        SoilsTable.Close()
         SoilsTable = Nothing
 
     End Sub
@@ -414,6 +415,7 @@ Partial Module GWLFUtilities
             PublicVariables.MajorErrs = True
         End If
 
+        PhysProvTable.Close()
         PhysProvTable = Nothing
 
     End Sub
