@@ -63,17 +63,20 @@ Partial Module GWLFUtilities
         fieldpointer1 = Nothing
 
         'Open the AFOs attribute table
-        DbfName = Replace(AfoSf.Filename, ".shp", ".dbf")
+        DbfName = Replace(AfoSf.Filename, ".shp", ".dbf", 1, -1, CompareMethod.Text)
         ' The attribute table is read from the .dbf beside the shapefile, whose path is found by
         ' replacing ".shp" in the shapefile name, so "afos.shp" is read as "afos.dbf". It is
         ' opened into a separate Table object rather than read through AfoSf.
         OpenTable = AFOsTb.Open(DbfName)
         If Not OpenTable Then
             MsgBox("Tile AFOs table could not be opened.")
+            ErrorList.Add("Major Problem Encountered: The AFOs layer attribute table could not be opened. Without this table GWLF-E will not run.")
+            MajorErrs = True
+            Exit Sub
         End If
-        ' Any exception raised inside this block is caught and discarded, which ends the scan at
-        ' that point. Remaining rows and fields go unchecked, none of the missing-field messages
-        ' after the loop are added, and nothing is written to ErrorList for the exception itself.
+        ' Any exception raised inside this block is caught and reported as a major problem, which
+        ' ends the scan at that point. Remaining rows and fields go unchecked and none of the
+        ' missing-field messages after the loop are added.
         Try
 
             'Look for the required fields and check their types
@@ -640,9 +643,11 @@ Partial Module GWLFUtilities
                 MajorErrs = True
             End If
         Catch ex As Exception
-
+            ErrorList.Add("Major Problem Encountered: The AFOs layer could not be fully checked (" & ex.Message & "). Please check the AFOs Data.")
+            MajorErrs = True
         End Try
         'Release the table
+        AFOsTb.Close()
         AFOsTb = Nothing
     End Sub
 
