@@ -74,6 +74,7 @@ Partial Module GWLFUtilities
             End If
         Next
         'End Determine Basins Layer
+        If bsnSFPath = "" Then ErrorList.Add("Major Problem Encountered: No layer named Basins was found, so no layers could be checked. GWLF-E will not run.") : MajorErrs = True
 
         For S As Integer = 0 To g_MapWin.Layers.NumLayers - 1
             If g_MapWin.Layers(S).Name.ToLower = "streams" Then
@@ -352,9 +353,8 @@ Partial Module GWLFUtilities
                     ' ProjToCell turns projected coordinates into grid indices. A point off the
                     ' grid gets an index below 0 or beyond the counts.
                     ChkGr.ProjToCell(SegX1, SegY1, col, row)
-                    If col > Col1 Or col < 0 Then InOutSeg += 1
-                    ' A point off the grid in both column and row adds 2 to InOutSeg.
-                    If row > Row1 Or row < 0 Then InOutSeg += 1
+                    ' A point off the grid in column, row or both adds 1 to InOutSeg.
+                    If col > Col1 Or col < 0 Or row > Row1 Or row < 0 Then InOutSeg += 1
 
                     g_MapWin.StatusBar.ProgressBarValue = CInt(Math.Round(((J + 1) / (NumSegPts) * 100)))
                     g_MapWin.StatusBar.Item(2).Text = "Checking " & ChkGrName & " for basin " & BasSegID
