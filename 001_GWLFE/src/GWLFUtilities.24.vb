@@ -90,22 +90,22 @@ Partial Module GWLFUtilities
                     For i = 0 To loadDS.NumShapes - 1
                         ' Loads found earlier are reset to zero, so a basin that no summary file
                         ' matches shows zero rather than an old value.
-                        If TotSedTField > 0 Then
+                        If TotSedTField >= 0 Then
                             loadDS.EditCellValue(TotSedTField, i, 0)
                         End If
-                        If TotNTField > 0 Then
+                        If TotNTField >= 0 Then
                             loadDS.EditCellValue(TotNTField, i, 0)
                         End If
-                        If TotPTField > 0 Then
+                        If TotPTField >= 0 Then
                             loadDS.EditCellValue(TotPTField, i, 0)
                         End If
-                        If SedHaField > 0 Then
+                        If SedHaField >= 0 Then
                             loadDS.EditCellValue(SedHaField, i, 0)
                         End If
-                        If NHaField > 0 Then
+                        If NHaField >= 0 Then
                             loadDS.EditCellValue(NHaField, i, 0)
                         End If
-                        If PHaField > 0 Then
+                        If PHaField >= 0 Then
                             loadDS.EditCellValue(PHaField, i, 0)
                         End If
                     Next
@@ -147,10 +147,13 @@ Partial Module GWLFUtilities
                     Dim fName As String = System.IO.Path.GetFileName(CurrentLine)
                     OutFilesDir = Replace(CurrentLine, fName, "")
                     ' The basin id is the part after the first dash, e.g. "run-12_sum.dat" gives
-                    ' "run,12" and then "12". A name with no dash makes strSplit(1) throw.
+                    ' "run,12" and then "12". A name with no dash is skipped.
                     CurrentMo = Replace(fName, "_sum.dat", "")
                     CurrentYr = Replace(CurrentMo, "-", ",")
                     strSplit = Split(CurrentYr, ",", -1, CompareMethod.Text)
+                    If strSplit.GetUpperBound(0) < 1 Then
+                        Continue For
+                    End If
                     NumPt = strSplit(1)
 
                     dataReader = New System.IO.StreamReader(CurrentLine)
