@@ -55,38 +55,26 @@ Partial Module GWLFUtilities
                 ' Data" class added below.
                 If r_Range = 0 Then r_Range = 0.01
                 Break01 = r_Range + f_Step
-                ' Format returns text with one or two decimals, and Option Strict Off converts it
-                ' back to Double. The value is therefore rounded to two decimals, and each later
-                ' break builds on the rounded one before it, so rounding can add up across the
-                ' five classes.
-                r_Range = Format(r_Range, "0.0#")
-                Break01 = Format(Break01, "0.0#")
+                ' Each break is measured from the starting value rather than from the break
+                ' before it, and is kept unrounded, so the top class reaches the maximum.
             End If
             If i_Row = 2 Then
                 ' Each class starts where the previous one ends, so neighbouring classes share a
                 ' boundary value.
                 s_Range = Break01
-                Break02 = Break01 + f_Step
-                s_Range = Format(s_Range, "0.0#")
-                Break02 = Format(Break02, "0.0#")
+                Break02 = r_Range + f_Step * 2
             End If
             If i_Row = 3 Then
                 t_Range = Break02
-                Break03 = Break02 + f_Step
-                t_Range = Format(t_Range, "0.0#")
-                Break03 = Format(Break03, "0.0#")
+                Break03 = r_Range + f_Step * 3
             End If
             If i_Row = 4 Then
                 u_Range = Break03
-                Break04 = Break03 + f_Step
-                u_Range = Format(u_Range, "0.0#")
-                Break04 = Format(Break04, "0.0#")
+                Break04 = r_Range + f_Step * 4
             End If
             If i_Row = 5 Then
                 v_Range = Break04
-                Break05 = Break04 + f_Step
-                v_Range = Format(v_Range, "0.0#")
-                Break05 = Format(Break05, "0.0#")
+                Break05 = Math.Max(r_Range + f_Step * 5, LoadList(LoadList.GetLength(0) - 1))
             End If
             If i_Row < 5 Then
                 f_BrkVal1 = LoadList(0) + (f_Step * i_Row)
