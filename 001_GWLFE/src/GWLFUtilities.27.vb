@@ -231,8 +231,8 @@ Partial Module GWLFUtilities
 
             'find out how many cells are in each unit area
             'LUCntr1 = the number of grid cells evaluated that have a value of the landuse of the basin being evaluated
-            For Rw = 0 To LuRowCnt
-                For Clm = 0 To LuColCnt
+            For Rw = 0 To LuRowCnt - 1
+                For Clm = 0 To LuColCnt - 1
                     ' Cells whose value is not one of the listed codes, such as nodata, 6 or 12,
                     ' are counted nowhere. No code sets LUCntr17 here.
                     [redim] = LUClpGrd.Value(Clm, Rw)
