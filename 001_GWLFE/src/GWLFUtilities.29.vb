@@ -13,7 +13,7 @@ Partial Module GWLFUtilities
         Dim result As Boolean
         Dim col As System.Int32
         Dim row As System.Int32
-        Dim LCellSize As Short
+        Dim LCellSize As Double
         Dim LLand As Short
         Dim LuGrid As New MapWinGIS.Grid
         Dim LuGridHeader As MapWinGIS.GridHeader
@@ -51,6 +51,7 @@ Partial Module GWLFUtilities
         result = LuGrid.Open(LuGrPath)
         If result = False Then
             MsgBox("Clipped Landuse grid could not be opened")
+            UAsGrid.Close()
             Exit Sub
         End If
 
@@ -59,8 +60,8 @@ Partial Module GWLFUtilities
         NumRows = LuGridHeader.NumberRows
         NumCols = LuGridHeader.NumberCols
 
-        For row = 0 To NumRows
-            For col = 0 To NumCols
+        For row = 0 To NumRows - 1
+            For col = 0 To NumCols - 1
                 LLand = LuGrid.Value(col, row)
                 LuGrid.CellToProj(col, row, X, Y)
                 ' Each land-use cell is looked up in the study-area grid by its projected
@@ -91,6 +92,9 @@ Partial Module GWLFUtilities
             Next col
         Next row
 
+        LuGrid.Close()
+        UAsGrid.Close()
+
         ' The square of the cell size over 10000 gives the area per cell. For example, 30 m cells
         ' are 900 m² each, so 100 cells make 9 ha.
         Hay = Math.Round(CellCount(1) * (LCellSize ^ 2) / 10000)
@@ -113,6 +117,7 @@ Partial Module GWLFUtilities
         ' No roads and no rural cells gives 0/0 = NaN. A factor of 1 then leaves the classes
         ' unchanged.
         If UAs.ToString.ToLower = "nan" Then UAs = 1.0 'Case of 0/0
+        If Double.IsInfinity(UAs) Then UAs = 1.0
 
         ' Only the nine rural classes shrink to make room for roads. Each is rounded on its own,
         ' so their sum can differ from TotalPAs minus UnpRoads by a few units.
