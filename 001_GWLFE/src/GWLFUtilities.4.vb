@@ -174,6 +174,7 @@ Partial Module GWLFUtilities
             Dim pt_src_IDarr(nRowsAdded) As Integer
             With PtSrcShp
                 .Open(PublicVariables.PtSrcPath)
+                Try
                 ' Field names are matched without regard to case. If several fields are named ID,
                 ' the last one wins. If none is found, every ID stays 0.
                 For ShpFid = 0 To .NumFields - 1
@@ -186,7 +187,9 @@ Partial Module GWLFUtilities
                         Next pptRowAdd
                     End If
                 Next ShpFid
+                Finally
                 .Close()
+                End Try
             End With
             ' Only rebuilds when a new table is requested. Any existing table at this path is
             ' deleted, so its entered values are lost.
