@@ -739,7 +739,10 @@ Partial Module GWLFUtilities
                                 If tileClass.NumShapes > 0 Then
                                     clip_name_tile = ClipPath & "tile" & BasinID & ".bgd"
                                     ShapeFileToGrid2(tile_clip, lu_clip_grid, clip_name_tile, "LAYER_NUM")
-                                    If StopGWLFE = True Then GoTo Processing_Stopped
+                                    If StopGWLFE = True Then
+                                        tileClass.Close()
+                                        GoTo Processing_Stopped
+                                    End If
                                 End If
 
                                 tileClass.Close()
@@ -911,7 +914,10 @@ Partial Module GWLFUtilities
                                     g_MapWin.StatusBar.Item(2).Text = "Urban ID: " & uaFIPScode & " Griding Urban Areas..."
                                     ShapeFileToGrid2(ClipPath & "uasclip" & uaFIPScode & ".shp", lu_clip_grid, clip_ua_grid, "FIPSCODE")
 
-                                    If StopGWLFE = True Then GoTo Processing_Stopped
+                                    If StopGWLFE = True Then
+                                        ua_Sshp.Close()
+                                        GoTo Processing_Stopped
+                                    End If
 
                                     ' Urban area row: code, name, and area in hectares rounded to
                                     ' whole hectares.
@@ -947,9 +953,12 @@ Partial Module GWLFUtilities
                                     ' 0.758. For example, UADevLand 40 and TotalDevLand 100 give
                                     ' 0.4 * 0.758 = 0.303. UADevLand is read right after
                                     ' UAsGridAnalysis for this urban area. When TotalDevLand is 0,
-                                    ' the Double division gives Infinity or NaN and no exception
-                                    ' is thrown.
-                                    tile_stream = (UADevLand / TotalDevLand) * 0.758
+                                    ' the share is taken as 0.
+                                    If TotalDevLand > 0 Then
+                                        tile_stream = (UADevLand / TotalDevLand) * 0.758
+                                    Else
+                                        tile_stream = 0
+                                    End If
 
                                     ' Six rows are written per urban area in this fixed order.
                                     ' Every row except Stream Bank uses the area share from
