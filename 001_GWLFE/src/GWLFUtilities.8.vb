@@ -93,6 +93,7 @@ Partial Module GWLFUtilities
                     End If
                 Next
 
+                tblPointSrcTable.Close()
                 tblPointSrcTable = Nothing
             End If
         End If
@@ -322,6 +323,7 @@ Partial Module GWLFUtilities
                 Next
                 ' Save edits
                 good = recDrainTable.StopEditingTable(True)
+                recDrainTable.Close()
             End If
         End If
     End Sub
