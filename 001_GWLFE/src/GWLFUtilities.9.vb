@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.IO
+Imports System.Globalization
 Imports atcUtility
 Imports MapWinUtility
 Imports MapWinGIS
@@ -396,7 +397,7 @@ Partial Module GWLFUtilities
                     hogLoad = hogNum * HogFactor / 1000
                     horseLoad = horseNum * HorseFactor / 1000
                     dairyLoad = dairyNum * DairyFactor / 1000
-                    beefLoad = dairyNum * BeefFactor / 1000
+                    beefLoad = beefNum * BeefFactor / 1000
                     BmpLoad = BmpLoad + chickenLoad + turkeyLoad + sheepLoad + hogLoad + horseLoad + dairyLoad + beefLoad
                 End If
                 If PhytaseFa = "Yes" Then
@@ -413,7 +414,7 @@ Partial Module GWLFUtilities
                     hogLoad = hogNum * HogFactor / 1000
                     horseLoad = horseNum * HorseFactor / 1000
                     dairyLoad = dairyNum * DairyFactor / 1000
-                    beefLoad = dairyNum * BeefFactor / 1000
+                    beefLoad = beefNum * BeefFactor / 1000
                     BmpLoad = BmpLoad + chickenLoad + turkeyLoad + sheepLoad + hogLoad + horseLoad + dairyLoad + beefLoad
                 End If
                 chickenLoad = chickenNum / 2 * BroilerFactor / 1000 + chickenNum / 2 * LayerFactor / 1000
@@ -422,12 +423,13 @@ Partial Module GWLFUtilities
                 hogLoad = hogNum * HogFactor / 1000
                 horseLoad = horseNum * HorseFactor / 1000
                 dairyLoad = dairyNum * DairyFactor / 1000
-                beefLoad = dairyNum * BeefFactor / 1000
+                beefLoad = beefNum * BeefFactor / 1000
                 TotalAnimalLoad = chickenLoad + turkeyLoad + sheepLoad + hogLoad + horseLoad + dairyLoad + beefLoad
                 LivestockLoad = sheepLoad + hogLoad + horseLoad + dairyLoad + beefLoad
                 PoultryLoad = chickenLoad + turkeyLoad
             End If
         Next
+        shpAFOs.Close()
 
         ManuresWellRangeFromInt = 0
         ManuresN03 = 0
@@ -461,7 +463,7 @@ Partial Module GWLFUtilities
         ' Every WriteLine below is one record. The order of the lines, and of the comma-separated
         ' fields within them, is the layout of the file.
         objWriter.WriteLine(PublicVariables.VersionNo & ",2373,785,3.38e+15,0.55,0.28,0.83,2373,785,3.38e+15,0.52,0.18,1," & PublicVariables.AnimalFlag.ToString)
-        objWriter.WriteLine(SewPublicPerM.ToString & "," & SewOtherPerM.ToString & "," & SewSepticPerM.ToString & "," & WellRange.ToString & "," & SewPublicLoad.ToString & "," & SewOtherFraction.ToString & "," & waterFrM.ToString & "," & SepticFractionM.ToString & "," & ManuresWellRangeFromInt.ToString & "," & ManuresN03.ToString & "," & ManuresP04.ToString & "," & ManuresOrgN.ToString)
+        objWriter.WriteLine(SewPublicPerM.ToString(CultureInfo.InvariantCulture) & "," & SewOtherPerM.ToString(CultureInfo.InvariantCulture) & "," & SewSepticPerM.ToString(CultureInfo.InvariantCulture) & "," & WellRange.ToString(CultureInfo.InvariantCulture) & "," & SewPublicLoad.ToString(CultureInfo.InvariantCulture) & "," & SewOtherFraction.ToString(CultureInfo.InvariantCulture) & "," & waterFrM.ToString(CultureInfo.InvariantCulture) & "," & SepticFractionM.ToString(CultureInfo.InvariantCulture) & "," & ManuresWellRangeFromInt.ToString(CultureInfo.InvariantCulture) & "," & ManuresN03.ToString(CultureInfo.InvariantCulture) & "," & ManuresP04.ToString(CultureInfo.InvariantCulture) & "," & ManuresOrgN.ToString(CultureInfo.InvariantCulture))
         ' Each animal row holds the name, the basin total, a Y or N flag and three fixed numbers.
         ' Broilers and layers carry the split chicken total.
         objWriter.WriteLine("Dairy Cows," & dairy.ToString & ",Y,0.44,0.07,1.0e+11")
