@@ -335,8 +335,8 @@ Partial Module GWLFUtilities
         ' where the mouse button went down and the current mouse location.
         ' a rectangle with sides paralell to the x and y axes is drawn
         Dim pntnums(4) As Integer
-        Dim xPts(5) As Double
-        Dim yPts(5) As Double
+        Dim xPts(4) As Double
+        Dim yPts(4) As Double
         ' Translate current point under mouse to image coords
         g_MapWin.View.PixelToProj(x_mm, y_mm, LastEndX, LastEndY)
         '1st point 
@@ -552,6 +552,7 @@ CheckErrors:
                 SetLegends(SfPath, SfName)
             Catch ex As Exception
                 ErrorMsg = "Exception " & ex.ToString
+                MsgBox(SfName & " " & "layer could not be added to the map." & Chr(13) & Chr(10) & ErrorMsg)
             End Try
             myShapefile.Close()
             myShapefile = Nothing
