@@ -38,13 +38,13 @@ Public Class Labels
         Me.FontNamesLstBx.Items.Add("Century")
         Me.FontNamesLstBx.Items.Add("Century Gothic")
         Me.FontNamesLstBx.Items.Add("Century Schoolbook")
-        Me.FontNamesLstBx.Items.Add("Comic Sans Serif")
+        Me.FontNamesLstBx.Items.Add("Comic Sans MS")
         Me.FontNamesLstBx.Items.Add("Centaur")
         Me.FontNamesLstBx.Items.Add("Cooper Black")
         Me.FontNamesLstBx.Items.Add("Calisto MT")
         Me.FontNamesLstBx.Items.Add("Copperplate Gothic Bold")
         Me.FontNamesLstBx.Items.Add("Copperplate Gothic Light")
-        Me.FontNamesLstBx.Items.Add("Corrier New")
+        Me.FontNamesLstBx.Items.Add("Courier New")
         Me.FontNamesLstBx.Items.Add("Californian FB")
         Me.FontNamesLstBx.Items.Add("Felix Tilting")
         Me.FontNamesLstBx.Items.Add("Footlight MT Light")
@@ -71,7 +71,7 @@ Public Class Labels
         Me.FontNamesLstBx.Items.Add("Modern No. 20")
         Me.FontNamesLstBx.Items.Add("Nina")
         Me.FontNamesLstBx.Items.Add("OCR A Extended")
-        Me.FontNamesLstBx.Items.Add("Palatrino Linotype")
+        Me.FontNamesLstBx.Items.Add("Palatino Linotype")
         Me.FontNamesLstBx.Items.Add("Perpetua")
         Me.FontNamesLstBx.Items.Add("Perpetua Tilting MT")
         Me.FontNamesLstBx.Items.Add("Poor Richard")
@@ -398,7 +398,7 @@ Public Class Labels
         FontColor = FontColorLbl.ForeColor
         ' The field combo box accepts typed text. Text that matches no item leaves SelectedItem as
         ' Nothing.
-        FieldName = FldNameCbBx.SelectedItem.ToString
+        FieldName = FldNameCbBx.Text
         OKClick = True
         ' OKClick must be set before Close, because Close raises FormClosing and that handler
         ' reads OKClick to decide whether to set LabelCancel.
