@@ -54,9 +54,14 @@ Public Class ReclassifyGrid
         SaveFileDialog1.InitialDirectory = ReclassPath
         ' TempPath is joined with no separator, so it must already end with one.
         SaveFileDialog1.FileName = TempPath & "lureclass.tif"
-        ' The result is ignored. If the save dialog is cancelled, FileName keeps the name preset
-        ' above, and OK is still returned.
-        SaveFileDialog1.ShowDialog()
+        ' If the save dialog is cancelled, both lists are emptied and Cancel is returned,
+        ' as with the Cancel button.
+        If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            OldLanduse.Clear()
+            NewLanduse.Clear()
+            DialogResult = Windows.Forms.DialogResult.Cancel
+            Exit Sub
+        End If
 
         ReclassPath = SaveFileDialog1.FileName
 
