@@ -94,11 +94,15 @@ Partial Module DBLayer
         End If
         Dim strSQL As String = "DROP TABLE " & strTableName & ""
         oleCommand = New OleDbCommand(strSQL, oleConnection)
-        ' There is no Try here, so failures to open or drop reach the caller.
-        oleConnection.Open()
-        cmdDrop = New OleDbCommand(strSQL, oleConnection)
-        cmdDrop.ExecuteNonQuery()
-        oleConnection.Close()
+        ' Failures to open or drop reach the caller; the connection is closed either way.
+        Try
+            oleConnection.Open()
+            cmdDrop = New OleDbCommand(strSQL, oleConnection)
+            cmdDrop.ExecuteNonQuery()
+            bResult = True
+        Finally
+            oleConnection.Close()
+        End Try
         Return bResult
     End Function
 
