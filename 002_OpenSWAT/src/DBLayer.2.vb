@@ -18,6 +18,7 @@ Partial Module DBLayer
         Dim aTbl As New ADOX.Table
 
         aCn.Open(cnString)
+        Try
         ' The catalog must be bound to the open connection before the key column below can be tied
         ' to it.
         aCat.ActiveConnection = aCn
@@ -144,7 +145,9 @@ Partial Module DBLayer
         aCat.Tables.Append(aTbl)
         aTbl = Nothing
         aCat = Nothing
+        Finally
         aCn.Close()
+        End Try
         aCn = Nothing
         Return True
     End Function
@@ -162,6 +165,7 @@ Partial Module DBLayer
         Dim aTbl As New ADOX.Table
 
         aCn.Open(cnString)
+        Try
         aCat.ActiveConnection = aCn
 
         aTbl.Name = "chm"
@@ -278,7 +282,9 @@ Partial Module DBLayer
         aCat.Tables.Append(aTbl)
         aTbl = Nothing
         aCat = Nothing
+        Finally
         aCn.Close()
+        End Try
         aCn = Nothing
         Return True
     End Function
@@ -295,6 +301,7 @@ Partial Module DBLayer
         Dim aTbl As New ADOX.Table
 
         aCn.Open(cnString)
+        Try
         aCat.ActiveConnection = aCn
 
         aTbl.Name = "cio"
@@ -357,7 +364,9 @@ Partial Module DBLayer
         aCat.Tables.Append(aTbl)
         aTbl = Nothing
         aCat = Nothing
+        Finally
         aCn.Close()
+        End Try
         aCn = Nothing
         Return True
     End Function
