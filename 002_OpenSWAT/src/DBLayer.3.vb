@@ -22,6 +22,7 @@ Partial Module DBLayer
         ' The connection string must open an existing Access database through an OLE DB provider
         ' that ADOX can edit. A bad string throws here, before anything is created.
         doConnection.Open(cnString)
+        Try
 
         'select database
         docatalog.ActiveConnection = doConnection
@@ -75,12 +76,14 @@ Partial Module DBLayer
         ' only builds the definition in memory.
         docatalog.Tables.Append(doTable)
 
+        Finally
         ' The table and catalog references are dropped before the connection they used is closed.
         doTable = Nothing
         docatalog = Nothing
 
         doConnection.Close()
         doConnection = Nothing
+        End Try
         createGwTable = True
     End Function
 
@@ -97,6 +100,7 @@ Partial Module DBLayer
         Dim doConnection As New ADODB.Connection
 
         doConnection.Open(cnString)
+        Try
 
         'select database
         docatalog.ActiveConnection = doConnection
@@ -147,11 +151,13 @@ Partial Module DBLayer
 
         docatalog.Tables.Append(doTable)
 
+        Finally
         doTable = Nothing
         docatalog = Nothing
 
         doConnection.Close()
         doConnection = Nothing
+        End Try
         createHruTable = True
     End Function
 
@@ -168,6 +174,7 @@ Partial Module DBLayer
         Dim doConnection As New ADODB.Connection
 
         doConnection.Open(cnString)
+        Try
 
         'select database
         docatalog.ActiveConnection = doConnection
@@ -217,11 +224,13 @@ Partial Module DBLayer
 
         docatalog.Tables.Append(doTable)
 
+        Finally
         doTable = Nothing
         docatalog = Nothing
 
         doConnection.Close()
         doConnection = Nothing
+        End Try
         createMgt1Table = True
     End Function
 
@@ -238,6 +247,7 @@ Partial Module DBLayer
         Dim doConnection As New ADODB.Connection
 
         doConnection.Open(cnString)
+        Try
 
         'select database
         docatalog.ActiveConnection = doConnection
@@ -349,11 +359,13 @@ Partial Module DBLayer
 
         docatalog.Tables.Append(doTable)
 
+        Finally
         doTable = Nothing
         docatalog = Nothing
 
         doConnection.Close()
         doConnection = Nothing
+        End Try
         createMgt2Table = True
     End Function
 
@@ -370,6 +382,7 @@ Partial Module DBLayer
         Dim doConnection As New ADODB.Connection
 
         doConnection.Open(cnString)
+        Try
 
         'select database
         docatalog.ActiveConnection = doConnection
@@ -437,11 +450,13 @@ Partial Module DBLayer
 
         docatalog.Tables.Append(doTable)
 
+        Finally
         doTable = Nothing
         docatalog = Nothing
 
         doConnection.Close()
         doConnection = Nothing
+        End Try
         createPndTable = True
 
     End Function
