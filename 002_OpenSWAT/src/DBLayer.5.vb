@@ -17,6 +17,7 @@ Partial Module DBLayer
 
         ' The catalog borrows this connection, so it has to be open before it is handed over.
         SWATdb.Open(cnString)
+        Try
         ' Every catalog call below, including the AutoIncrement property and the final table
         ' append, runs on this connection.
         DBcase.ActiveConnection = SWATdb
@@ -205,10 +206,12 @@ Partial Module DBLayer
 
         tableInstance = Nothing
         DBcase = Nothing
+        Finally
         ' Closing the connection ends this method's hold on the database. The catalog and table
         ' references are dropped first because they were working through it.
         SWATdb.Close()
         SWATdb = Nothing
+        End Try
 
         Return True
     End Function
@@ -230,6 +233,7 @@ Partial Module DBLayer
         Dim tableInstance As New ADOX.Table
 
         SWATdb.Open(cnString)
+        Try
         DBcase.ActiveConnection = SWATdb
 
         With tableInstance
@@ -370,8 +374,10 @@ Partial Module DBLayer
 
         tableInstance = Nothing
         DBcase = Nothing
+        Finally
         SWATdb.Close()
         SWATdb = Nothing
+        End Try
 
         Return True
     End Function
