@@ -27,6 +27,7 @@ Partial Module DBLayer
         ' The connection string must point at a database that already exists. Opening a connection
         ' does not create the file.
         cn.Open(cnString)
+        Try
         catx.ActiveConnection = cn
 
         swqtb.Name = "swq"
@@ -82,7 +83,9 @@ Partial Module DBLayer
         ' created in any order.
         swqtb = Nothing
         catx = Nothing
+        Finally
         cn.Close()
+        End Try
         cn = Nothing
         Return True
     End Function
@@ -95,6 +98,7 @@ Partial Module DBLayer
         Dim catx As New ADOX.Catalog
 
         cn.Open(cnString)
+        Try
         catx.ActiveConnection = cn
 
         tstb.Name = "TimeSeries"
@@ -120,7 +124,9 @@ Partial Module DBLayer
         catx.Tables.Append(tstb)
         tstb = Nothing
         catx = Nothing
+        Finally
         cn.Close()
+        End Try
         cn = Nothing
         Return True
     End Function
@@ -133,6 +139,7 @@ Partial Module DBLayer
         Dim catx As New ADOX.Catalog
 
         cn.Open(cnString)
+        Try
         catx.ActiveConnection = cn
 
         tstypetb.Name = "TSType"
@@ -160,7 +167,9 @@ Partial Module DBLayer
         catx.Tables.Append(tstypetb)
         tstypetb = Nothing
         catx = Nothing
+        Finally
         cn.Close()
+        End Try
         cn = Nothing
         Return True
     End Function
@@ -179,6 +188,7 @@ Partial Module DBLayer
         Dim catx As New ADOX.Catalog
 
         cn.Open(cnString)
+        Try
         catx.ActiveConnection = cn
 
         wgntb.Name = "wgn"
@@ -374,7 +384,9 @@ Partial Module DBLayer
         catx.Tables.Append(wgntb)
         wgntb = Nothing
         catx = Nothing
+        Finally
         cn.Close()
+        End Try
         cn = Nothing
         Return True
     End Function
