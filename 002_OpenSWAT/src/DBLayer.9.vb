@@ -48,8 +48,11 @@ Partial Module DBLayer
         mycommand.Parameters.AddWithValue("@SLOPE_CD", If(SLOPE_CD, ""))
         ' Any database error surfaces here as an exception. The row count this call returns is not
         ' used.
-        mycommand.ExecuteNonQuery()
-        connection.Close()
+        Try
+            mycommand.ExecuteNonQuery()
+        Finally
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -86,13 +89,13 @@ Partial Module DBLayer
         SQL = "INSERT INTO mgt2 ( SUBBASIN , HRU , LANDUSE , SOIL , SLOPE_CD , CROP , [YEAR] , [MONTH] , [DAY] , HUSC , MGT_OP , HEATUNITS , PLANT_ID , CURYR_MAT , " & _
         "LAI_INIT , BIO_INIT , HI_TARG , BIO_TARG , CNOP , IRR_AMT , FERT_ID , FRT_KG , FRT_SURFACE , PEST_ID , PST_KG , TILLAGE_ID , HARVEFF , HI_OVR , " & _
         "GRZ_DAYS , MANURE_ID , BIO_EAT , BIO_TRMP , MANURE_KG , WSTRS_ID , AUTO_WSTRS , AFERT_ID , AUTO_NSTRS , AUTO_NAPP , AUTO_NYR , AUTO_EFF , AFRT_SURFACE , " & _
-        "SWEEPEFF , FR_CURB , IMP_TRIG , FERT_DAYS , CFRT_ID , IFRT_FREQ , CFRT_KG, PST_DEP, IHV_GBM  ) Values (" & (SUBBASIN) & "  ," & (HRU) & "  , ?" & _
-        "  , ?  , ?  , ?  ," & (YEAR) & "  ," & (MONTH) & "  ," & (DAY) & "  ," & (HUSC) & _
-        "  ," & (MGT_OP) & "  ," & (HEATUNITS) & "  ," & (PLANT_ID) & "  ," & (CURYR_MAT) & "  ," & (LAI_INIT) & "  ," & (BIO_INIT) & "  ," & (HI_TARG) & _
-        "  ," & (BIO_TARG) & "  ," & (CNOP) & "  ," & (IRR_AMT) & "  ," & (FERT_ID) & "  ," & (FRT_KG) & "  ," & (FRT_SURFACE) & "  ," & (PEST_ID) & "  ," & (PST_KG) & _
-        "  ," & (TILLAGE_ID) & "  ," & (HARVEFF) & "  ," & (HI_OVR) & "  ," & (GRZ_DAYS) & "  ," & (MANURE_ID) & "  ," & (BIO_EAT) & "  ," & (BIO_TRMP) & "  ," & (MANURE_KG) & _
-        "  ," & (WSTRS_ID) & "  ," & (AUTO_WSTRS) & "  ," & (AFERT_ID) & "  ," & (AUTO_NSTRS) & "  ," & (AUTO_NAPP) & "  ," & (AUTO_NYR) & "  ," & (AUTO_EFF) & "  ," & (AFRT_SURFACE) & _
-        "  ," & (SWEEPEFF) & "  ," & (FR_CURB) & "  ," & (IMP_TRIG) & "  ," & (FERT_DAYS) & "  ," & (CFRT_ID) & "  ," & (IFRT_FREQ) & "  ," & (CFRT_KG) & " , " & (PST_DEP) & " ," & (IHV_GBM) & " )"
+        "SWEEPEFF , FR_CURB , IMP_TRIG , FERT_DAYS , CFRT_ID , IFRT_FREQ , CFRT_KG, PST_DEP, IHV_GBM  ) Values (" & Str(SUBBASIN) & "  ," & Str(HRU) & "  , ?" & _
+        "  , ?  , ?  , ?  ," & Str(YEAR) & "  ," & Str(MONTH) & "  ," & Str(DAY) & "  ," & Str(HUSC) & _
+        "  ," & Str(MGT_OP) & "  ," & Str(HEATUNITS) & "  ," & Str(PLANT_ID) & "  ," & Str(CURYR_MAT) & "  ," & Str(LAI_INIT) & "  ," & Str(BIO_INIT) & "  ," & Str(HI_TARG) & _
+        "  ," & Str(BIO_TARG) & "  ," & Str(CNOP) & "  ," & Str(IRR_AMT) & "  ," & Str(FERT_ID) & "  ," & Str(FRT_KG) & "  ," & Str(FRT_SURFACE) & "  ," & Str(PEST_ID) & "  ," & Str(PST_KG) & _
+        "  ," & Str(TILLAGE_ID) & "  ," & Str(HARVEFF) & "  ," & Str(HI_OVR) & "  ," & Str(GRZ_DAYS) & "  ," & Str(MANURE_ID) & "  ," & Str(BIO_EAT) & "  ," & Str(BIO_TRMP) & "  ," & Str(MANURE_KG) & _
+        "  ," & Str(WSTRS_ID) & "  ," & Str(AUTO_WSTRS) & "  ," & Str(AFERT_ID) & "  ," & Str(AUTO_NSTRS) & "  ," & Str(AUTO_NAPP) & "  ," & Str(AUTO_NYR) & "  ," & Str(AUTO_EFF) & "  ," & Str(AFRT_SURFACE) & _
+        "  ," & Str(SWEEPEFF) & "  ," & Str(FR_CURB) & "  ," & Str(IMP_TRIG) & "  ," & Str(FERT_DAYS) & "  ," & Str(CFRT_ID) & "  ," & Str(IFRT_FREQ) & "  ," & Str(CFRT_KG) & " , " & Str(PST_DEP) & " ," & Str(IHV_GBM) & " )"
         mycommand = New OleDbCommand(SQL, connection)
         ' Positional binding means these four calls must follow the order of the ? marks: LANDUSE,
         ' SOIL, SLOPE_CD, CROP. A null string is stored as ''.
@@ -100,8 +103,11 @@ Partial Module DBLayer
         mycommand.Parameters.AddWithValue("@SOIL", If(SOIL, ""))
         mycommand.Parameters.AddWithValue("@SLOPE_CD", If(SLOPE_CD, ""))
         mycommand.Parameters.AddWithValue("@CROP", If(CROP, ""))
-        mycommand.ExecuteNonQuery()
-        connection.Close()
+        Try
+            mycommand.ExecuteNonQuery()
+        Finally
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -154,8 +160,11 @@ Partial Module DBLayer
         mycommand = New OleDbCommand(SQL, connection)
         ' With no parameters, the statement text alone defines the row. Any database error
         ' surfaces here as an exception.
-        mycommand.ExecuteNonQuery()
-        connection.Close()
+        Try
+            mycommand.ExecuteNonQuery()
+        Finally
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -199,8 +208,11 @@ Partial Module DBLayer
         mycommand.Parameters.AddWithValue("@ANNUALREC", If(ANNUALREC, ""))
         mycommand.Parameters.AddWithValue("@MONTHLYREC", If(MONTHLYREC, ""))
         mycommand.Parameters.AddWithValue("@DAILYREC", If(DAILYREC, ""))
-        mycommand.ExecuteNonQuery()
-        connection.Close()
+        Try
+            mycommand.ExecuteNonQuery()
+        Finally
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -242,8 +254,11 @@ Partial Module DBLayer
         mycommand.Parameters.AddWithValue("@ANNUALREC", If(ANNUALREC, ""))
         mycommand.Parameters.AddWithValue("@MONTHLYREC", If(MONTHLYREC, ""))
         mycommand.Parameters.AddWithValue("@DAILYREC", If(DAILYREC, ""))
-        mycommand.ExecuteNonQuery()
-        connection.Close()
+        Try
+            mycommand.ExecuteNonQuery()
+        Finally
+            connection.Close()
+        End Try
 
     End Sub
 
