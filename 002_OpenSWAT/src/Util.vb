@@ -47,6 +47,7 @@ Module Util
             While sr.Peek <> -1
                 line += sr.ReadLine + Chr(13) + Chr(10) + ","
             End While
+            sr.Close()
             strs = line.Split(Chr(44))
             ' Starting at 2 skips the first line as a header, and stopping before UBound drops the
             ' empty token after the final comma. Each line must hold exactly two fields or the
@@ -67,8 +68,8 @@ Module Util
     ''' </summary>
     Public Function openDBF(ByVal dbPath As String, ByVal dbName As String, ByVal fieldName As String) As Boolean
 
+        Dim dbCon As OleDbConnection = Nothing
         Try
-            Dim dbCon As OleDbConnection
             Dim connString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" _
       + dbPath + ";Extended Properties=dBase III"
             dbCon = New OleDbConnection(connString)
@@ -84,6 +85,7 @@ Module Util
             dbCon.Close()
             Return True
         Catch ex As Exception
+            If dbCon IsNot Nothing Then dbCon.Close()
             Return False
         End Try
 
@@ -215,6 +217,9 @@ Module Util
                 Return True
             Catch ex As Exception
                 Logger.Msg(ex.ToString, MsgBoxStyle.Critical, "Reclassification Error")
+            Finally
+                outputGrid.Close()
+                SwatInputGrid.Close()
             End Try
         End If
 
@@ -394,7 +399,7 @@ L0:
         Dim pcpLocationFolder As String = ""
         Dim strCon As String = ""
         Dim strSQL As String = ""
-        Dim oleCon As OleDbConnection
+        Dim oleCon As OleDbConnection = Nothing
         Dim strPcpFile As String
         Dim dsData As System.Data.DataSet = New System.Data.DataSet()
         Dim numOfPcpStations As Integer = 0
@@ -420,6 +425,7 @@ L0:
 
         ' CreateText overwrites any earlier pcp1.pcp.
         newPcpFile = File.CreateText(g_OSCfg.SwatProjectFolder + "\Scenarios\Default\TxtInOut\pcp1.pcp")
+        Try
         newPcpFile.WriteLine("Precipitation Input File pcp.pcp     {0,10:MM/dd/yyyy}   - OpenSWAT Interface", Now)
         Dim connStr As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" + g_OSCfg.SwatProjectFolder + "\" + g_OSCfg.SwatProjectName
         strSQL = "SELECT DISTINCT SubPcp.Station, SubPcp.OrderID  FROM (SubPcp) ORDER BY SubPcp.OrderID;"
@@ -534,14 +540,17 @@ L0:
 
         Next
 
-        newPcpFile.Close()
+        Finally
+            newPcpFile.Close()
+            If oleCon IsNot Nothing Then oleCon.Close()
+        End Try
     End Sub
 
     Public Sub createTmpFiles(ByVal tmpLocDirectory As String, ByVal tmpTableName As String)
         Dim pcpLocationFolder As String = ""
         Dim strCon As String = ""
         Dim strSQL As String = ""
-        Dim oleCon As OleDbConnection
+        Dim oleCon As OleDbConnection = Nothing
         Dim strtmpFile As String
         Dim dsData As System.Data.DataSet = New System.Data.DataSet()
         Dim numOftmpStations As Integer = 0
@@ -566,6 +575,7 @@ L0:
         Dim newtmpFile As StreamWriter
 
         newtmpFile = File.CreateText(g_OSCfg.SwatProjectFolder + "\Scenarios\Default\TxtInOut\tmp1.tmp")
+        Try
         newtmpFile.WriteLine("Temperature Input File tmp.tmp     {0,10:MM/dd/yyyy}   - OpenSWAT Interface", Now)
 
         Dim connStr As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" + g_OSCfg.SwatProjectFolder + "\" + g_OSCfg.SwatProjectName
@@ -678,7 +688,10 @@ L0:
 
         Next
 
-        newtmpFile.Close()
+        Finally
+            newtmpFile.Close()
+            If oleCon IsNot Nothing Then oleCon.Close()
+        End Try
     End Sub
 
     ''' <summary>
