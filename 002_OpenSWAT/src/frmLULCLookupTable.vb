@@ -2,7 +2,7 @@ Imports Microsoft
 Public Class frmLULCLookupTable
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        ' This stays empty if the file dialog is cancelled or the query returns no table. Every
+        ' This stays empty if the query returns no table. Every
         ' grid code below then becomes NoData.
         Dim l_tblUSGSLU As New DataTable
         Dim l_strConn As String
@@ -42,6 +42,8 @@ Public Class frmLULCLookupTable
             If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 l_tblUSGSLU = getTextFileValues(OpenFileDialog1.FileName.ToString())
                 g_OSCfg.LUGridFilled = True
+            Else
+                Exit Sub
             End If
 
 
