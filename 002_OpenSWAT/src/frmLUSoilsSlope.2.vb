@@ -123,6 +123,7 @@ Partial Public Class frmLUSoilsSlope
                 Me.Cursor = Cursors.Default
                 Logger.Msg("Land Use reclassification successfully completed!", MsgBoxStyle.Information, "LU Reclassification")
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
                 Logger.Msg(ex.Message, MsgBoxStyle.Information, "Reclassification of Land Use")
             End Try
         End If
