@@ -138,8 +138,8 @@ Partial Public Class frmLUSoilsSlope
         result = OpenFileDialog1.ShowDialog()
         ' Hashtable.Add throws on a duplicate key, so an entry under the same path is dropped
         ' first; reopening a grid replaces its entry instead of failing.
-        If htSoilsGrid.Contains(OpenFileDialog1.FileName.ToString) Then htSoilsGrid.Remove(OpenFileDialog1.FileName.ToString)
         If result = Windows.Forms.DialogResult.OK Then
+            If htSoilsGrid.Contains(OpenFileDialog1.FileName.ToString) Then htSoilsGrid.Remove(OpenFileDialog1.FileName.ToString)
             ' The key is the full path and the combo shows only the file name without extension.
             htSoilsGrid.Add(OpenFileDialog1.FileName.ToString, (New clsGridStructure(System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString), OpenFileDialog1.FileName.ToString, "S")))
             cmbSoilGridName.Items.Add(System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString))
