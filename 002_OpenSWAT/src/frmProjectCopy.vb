@@ -23,7 +23,9 @@ Public Class frmProjectCopy
         Dim newfileName As String = txtDestinationGDB.Text
 
         Try
-            If IO.File.Exists(oldfile) Then
+            If String.IsNullOrEmpty(newfileName) Then
+                Logger.Msg("No destination folder has been chosen", MsgBoxStyle.Information, "Copy Project")
+            ElseIf IO.File.Exists(oldfile) Then
                 Dim MustSelect As String = IO.Path.GetFileName(oldfile)
                 ' Copy never overwrites, so an existing file with that name throws and is reported
                 ' below.
