@@ -68,6 +68,15 @@ Public Class frmProjectNew
             Return (False)
         End If
 
+        ' The parameter database is checked before the settings, folders and project database
+        ' are written, so a wrong path leaves nothing behind and the dialog stays open.
+        If Not IO.File.Exists(Me.txtSWATGDB.Text.Trim) Then
+            Logger.Message("SWAT database '" & Me.txtSWATGDB.Text.Trim & _
+                           "' does not exist.  Please supply the correct path to the SWAT database.", _
+                           "SWAT Parameter Database", MessageBoxButtons.OK, MessageBoxIcon.Information, DialogResult.OK)
+            Return False
+        End If
+
         'Setting cfg variables
         With g_OSCfg
             .SwatProjectName = Me.txtOutGDB.Text.Trim
@@ -93,17 +102,8 @@ Public Class frmProjectNew
             Setup.CreateAccessDatabase(.SwatProjectName, .SwatProjectFolder)
             g_OSCfg.NewProjectKey = True
         End With
-        ' The parameter database is checked only after the settings, folders and project database
-        ' are written, so a wrong path leaves them in place and the dialog stays open.
-        If Not IO.File.Exists(g_OSCfg.Swat2005ParamDbPath) Then
-            Logger.Message("SWAT database '" & g_OSCfg.Swat2005ParamDbPath & _
-                           "' does not exist.  Please supply the correct path to the SWAT database.", _
-                           "SWAT Parameter Database", MessageBoxButtons.OK, MessageBoxIcon.Information, DialogResult.OK)
-            Return False
-        Else
-            Logger.Msg("SWAT Project Setup successful!", MsgBoxStyle.Information, "SWAT Project")
-            Return True
-        End If
+        Logger.Msg("SWAT Project Setup successful!", MsgBoxStyle.Information, "SWAT Project")
+        Return True
     End Function
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
@@ -135,7 +135,10 @@ Public Class frmProjectNew
             Me.txtOutGDB.Text = "Output.mdb"
         ElseIf Not Directory.Exists(OpenPath) Then
             If Logger.Msg("Directory doesn't exist, do you wish to create it?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Directory.CreateDirectory(OpenPath)
+                Try
+                    Directory.CreateDirectory(OpenPath)
+                Catch ex As Exception
+                End Try
                 ' Checked again after creating, and the name is derived only if the folder now
                 ' exists; answering No leaves everything unchanged.
                 If Directory.Exists(OpenPath) Then
