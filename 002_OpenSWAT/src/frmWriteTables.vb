@@ -178,6 +178,7 @@ Public Class frmWriteTables
         Catch ex As Exception
             ' Any exception stops the remaining tables, but tables already written in this run are
             ' not undone.
+            Me.Cursor = Cursors.Default
             Logger.Msg(ex.Message, vbOKOnly, "Writing Tables Problem")
             Me.Hide()
         End Try
