@@ -529,10 +529,10 @@ Partial Public Class frmLUSoilsSlope
         ' Hashtable.Add throws on an existing key, so a file that is picked again replaces its
         ' earlier entry. The key is the name the combo shows, as LoadState keys map layers and
         ' cmbLUGrdShpFileName_SelectedIndexChanged looks it up.
-        If htLUGrid.Contains(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString)) Then
-            htLUGrid.Remove(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString))
-        End If
         If (res = Windows.Forms.DialogResult.OK) Then
+            If htLUGrid.Contains(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString)) Then
+                htLUGrid.Remove(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString))
+            End If
             htLUGrid.Add(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString), _
                     New clsGridStructure(Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName.ToString), _
                                           OpenFileDialog1.FileName.ToString, "L"))
