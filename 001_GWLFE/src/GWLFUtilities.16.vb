@@ -53,7 +53,7 @@ Partial Module GWLFUtilities
                     FileName = .Filename
                     ' The attribute table sits beside the shapefile, for example "sources.shp"
                     ' gives "sources.dbf".
-                    File = Replace(FileName, ".shp", ".dbf")
+                    File = Replace(FileName, ".shp", ".dbf", 1, -1, CompareMethod.Text)
                     'Getting the Field
                     For Shape = 0 To .NumFields - 1
                         If .Field(Shape).Name.ToUpper = "ID" Then

@@ -354,9 +354,9 @@ Partial Module GWLFUtilities
         MapUtils = New Utils
         BasinIDtable = New Table
         found = False
-        ' The attribute table is found by replacing ".shp" in the shapefile name. Replace compares
-        ' case-sensitively by default, so a name ending ".SHP" is passed through unchanged.
-        StrFile = Replace(BasinSf.Filename, ".shp", ".dbf")
+        ' The attribute table is found by replacing ".shp" in the shapefile name, whatever its
+        ' case.
+        StrFile = Replace(BasinSf.Filename, ".shp", ".dbf", 1, -1, CompareMethod.Text)
         Aok = BasinIDtable.Open(StrFile)
         If Aok = True Then
             ' The field name is matched ignoring case. If several fields match, the last one wins.
@@ -458,7 +458,7 @@ Partial Module GWLFUtilities
         cls = -1
 
         WxTable = New Table
-        Dim StrFile As String = Replace(WxSf.Filename, ".shp", ".dbf")
+        Dim StrFile As String = Replace(WxSf.Filename, ".shp", ".dbf", 1, -1, CompareMethod.Text)
         Aok = WxTable.Open(StrFile)
         If Aok = False Then MsgBox("Weather table could not be opened.")
 

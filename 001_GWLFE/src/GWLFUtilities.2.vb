@@ -19,7 +19,7 @@ Partial Module GWLFUtilities
 
         ' SfPath must end in ".shp" so that the rendering file lands beside the shapefile with the
         ' same base name. For example, C:\Data\Weather.shp gives C:\Data\Weather.mwsr.
-        SrPath = Replace(SfPath, ".shp", ".mwsr")
+        SrPath = Replace(SfPath, ".shp", ".mwsr", 1, -1, CompareMethod.Text)
 
         'Now write the following files because MapWindow decides to pick up/ use out of date mwsr files
         'Write the MWSR files

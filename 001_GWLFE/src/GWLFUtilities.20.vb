@@ -11,8 +11,7 @@ Partial Module GWLFUtilities
         Dim MuAWCindex, MuKFindex, MuHSGDOMindex As Integer
 
         ' The attribute table is read from the .dbf that shares the shapefile's path. The path has
-        ' every lower-case ".shp" replaced, and Replace compares case by default, so the shapefile
-        ' name is expected to use lower-case ".shp".
+        ' every ".shp" replaced, whatever its case.
         Dim SoilsTable As New MapWinGIS.Table
 
         ' -1 means the field name was never matched during the scan. The missing-field checks
@@ -25,7 +24,7 @@ Partial Module GWLFUtilities
         ' must between 0 and 1 (simulate) or <=100 (not simulate)
 
         ' open the table
-        If SoilsTable.Open(Replace(SoilsSf.Filename, ".shp", ".dbf")) = False Then
+        If SoilsTable.Open(Replace(SoilsSf.Filename, ".shp", ".dbf", 1, -1, CompareMethod.Text)) = False Then
             ' Only a message box is shown. Nothing goes into ErrorList and the method does not
             ' return, so the field scan below still runs. If the table then reports no fields, all
             ' three missing-field errors are recorded.
@@ -240,7 +239,7 @@ Partial Module GWLFUtilities
         RainCoolindex = -1
 
         ' open the table
-        If PhysProvTable.Open(Replace(PhysProvSf.Filename, ".shp", ".dbf")) = False Then
+        If PhysProvTable.Open(Replace(PhysProvSf.Filename, ".shp", ".dbf", 1, -1, CompareMethod.Text)) = False Then
             ' Only a message box is shown and the scan continues. If the table then reports no
             ' fields, the three missing-field errors below are recorded.
             MsgBox("Physiographic Provinces table could not be opened.")

@@ -62,7 +62,7 @@ Partial Module GWLFUtilities
                     loadDS.Open(g_MapWin.Layers(ind).FileName)
                     NumRecords = loadDS.NumShapes
                     locFN = g_MapWin.Layers(ind).FileName
-                    dbfName = Replace(g_MapWin.Layers(ind).FileName, ".shp", ".dbf")
+                    dbfName = Replace(g_MapWin.Layers(ind).FileName, ".shp", ".dbf", 1, -1, CompareMethod.Text)
                     For i = 0 To loadDS.NumFields - 1
                         If loadDS.Field(i).Name.ToUpper = "ID" Then
                             BasinID = i

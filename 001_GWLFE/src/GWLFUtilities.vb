@@ -420,10 +420,9 @@ CheckErrors:
                 MsgBox("Weather directory " & WxDirPath & " could not be found.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Weather Directory Not Found")
             End If
             AFOsPath = frmAddLayer.AFOsPath
-            ' Replace is case-sensitive and replaces every ".shp" in the path, e.g.
-            ' "C:\gis\basins.shp" becomes "C:\gis\basins.dbf"; a path ending in ".SHP" comes back
-            ' unchanged.
-            Dim BasinDBF As String = Replace(BasinsPath, ".shp", ".dbf", 1, -1)
+            ' Replace ignores case and replaces every ".shp" in the path, e.g.
+            ' "C:\gis\basins.shp" becomes "C:\gis\basins.dbf".
+            Dim BasinDBF As String = Replace(BasinsPath, ".shp", ".dbf", 1, -1, CompareMethod.Text)
             AddOutputLoadFlds(BasinDBF)
             ' Each layer is added only if its file exists; the third argument gives its position
             ' in the layer list.
@@ -530,8 +529,8 @@ CheckErrors:
         Dim MWSRpath, MWlegPath, ErrorMsg As String
         Dim Exists As Boolean
         Dim myShapefile As New Shapefile
-        MWSRpath = Replace(SfPath, ".shp", ".mwsr", 1, -1)
-        MWlegPath = Replace(SfPath, ".shp", ".mwleg", 1, -1)
+        MWSRpath = Replace(SfPath, ".shp", ".mwsr", 1, -1, CompareMethod.Text)
+        MWlegPath = Replace(SfPath, ".shp", ".mwleg", 1, -1, CompareMethod.Text)
         ' Old .mwsr and .mwleg files are removed and the .mwsr rewritten, so settings from an
         ' earlier load are not reused; File.Delete does not throw when the file is missing.
         System.IO.File.Delete(MWSRpath)
