@@ -100,6 +100,7 @@ Public Class CheckLayersTests
             Dim layers = ws.MakeLayers()
             WriteShapes(layers("Counties"), "C_CROP:D", {Box(10000, 10000, 11000, 11000)}, "0.4")
             WriteGrid(layers("Landuse"), 40, 20, 100, 10050, 50, Function(c, r) 1)
+            WriteGrid(layers("DEM"), 40, 20, 100, 10050, 10050, Function(c, r) 300)
             StartWith(ws, layers)
             Dim log As String = RunCheck(ws.Plugin, "GWLF_MenuCheckLayerAlign", New List(Of String))
             Dim problems = ProblemLines(log).Select(Function(s) s.Split("."c)(0)).ToList()
@@ -109,7 +110,11 @@ Public Class CheckLayersTests
                 "Major Problem Encountered: None of the Landuse layer does not lie beneath the Basin ID 1",
                 "Minor Problem Encountered: 100% of basins perimeter lies outside of the Landuse layer for Basin ID 1",
                 "Major Problem Encountered: None of the Landuse layer does not lie beneath the Basin ID 2",
-                "Minor Problem Encountered: 100% of basins perimeter lies outside of the Landuse layer for Basin ID 2"}, problems)
+                "Minor Problem Encountered: 100% of basins perimeter lies outside of the Landuse layer for Basin ID 2",
+                "Major Problem Encountered: None of the DEM layer does not lie beneath the Basin ID 1",
+                "Minor Problem Encountered: 100% of basins perimeter lies outside of the DEM layer for Basin ID 1",
+                "Major Problem Encountered: None of the DEM layer does not lie beneath the Basin ID 2",
+                "Minor Problem Encountered: 100% of basins perimeter lies outside of the DEM layer for Basin ID 2"}, problems)
         End Using
     End Sub
 

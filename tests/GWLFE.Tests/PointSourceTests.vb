@@ -29,6 +29,9 @@ Public Class PointSourceTests
             Using ui As New UiDriver(Sub(f)
                                          If f.GetType().Name = "EditPtSrc" Then
                                              shown.Add(f.Text & "|" & UiDriver.Find(Of TextBox)(f, "TextJanN").Text & "|" & UiDriver.Find(Of TextBox)(f, "TextJanDischarge").Text)
+                                             ' An empty box is refused and the form stays open.
+                                             UiDriver.Find(Of TextBox)(f, "TextJanN").Text = ""
+                                             UiDriver.Click(f, "Save")
                                              UiDriver.Find(Of TextBox)(f, "TextJanN").Text = "2"
                                              UiDriver.Click(f, "Set N")
                                              UiDriver.Click(f, "Save")
@@ -44,6 +47,7 @@ Public Class PointSourceTests
                 ws.Host.ClickMap(px.X, px.Y)
                 ' Point 12: 62 kg N in January at 0.5 MGD is 1.057 mg/L.
                 Assert.Equal({"Editing Point Source Id 12|1.057|0.5"}, shown.ToArray())
+                Assert.Contains("MessageBoxForm|Invalid Entry|Please enter a numeric value in every concentration and discharge box.", ui.Seen)
             End Using
 
             Dim rows As List(Of String()) = GwlfeWorkspace.ReadTable(ws.PointTablePath)

@@ -16,6 +16,10 @@ Public Class LookupTableTests
         UiDriver.Find(Of RadioButton)(lookupForm, optionName).Checked = True
         ws.Act(Sub() UiDriver.Click(lookupForm, "OK"), file)
         Assert.False(lookupForm.Visible)
+        Return Names(f)
+    End Function
+
+    Private Shared Function Names(ByVal f As Form) As String()
         Dim rows As New List(Of String)
         For Each row As DataGridViewRow In UiDriver.Find(Of DataGridView)(f, "DataGridView1").Rows
             If Not row.IsNewRow Then rows.Add(CStr(row.Cells("ID").Value) & " " & CStr(row.Cells("Name").Value))
@@ -39,6 +43,13 @@ Public Class LookupTableTests
             Dim reclass As String = Path.Combine(ws.Root, "lu-reclass.txt")
             File.WriteAllLines(reclass, {"Value,Landuse", "82,CORN", "41,FRSE"})
             Assert.Equal({"82 CORN", "41 FRSE", "71 NoData"}, LookUp(ws, f, "optUserTable", reclass))
+
+            ' A cancelled file choice leaves the names and the lookup form as they were.
+            ws.Click(f, "cmdLookUpTable")
+            Dim lookupForm As Form = WatershedWorkspace.GlobalForm("g_PrjLULCLookupTable")
+            ws.Act(Sub() UiDriver.Click(lookupForm, "OK"))
+            Assert.True(lookupForm.Visible)
+            Assert.Equal({"82 CORN", "41 FRSE", "71 NoData"}, Names(f))
         End Using
     End Sub
 

@@ -39,9 +39,9 @@ Public Class ProjectTests
         UiDriver.Find(Of TextBox)(f, name).Text = text
     End Sub
 
-    Private Function NewProject(ByVal folder As String, ByVal dbName As String, Optional ByVal reply As String = Nothing) As List(Of String)
+    Private Function NewProject(ByVal folder As String, ByVal dbName As String, Optional ByVal reply As String = Nothing, Optional ByVal paramDb As String = Nothing) As List(Of String)
         ' The parameter database the part ships, where the form's picker opens.
-        Dim paramDb As String = Path.Combine(Path.GetDirectoryName(GetType(Global.OpenSWAT.PlugIn).Assembly.Location), "Databases", "SWAT2005.mdb")
+        If paramDb Is Nothing Then paramDb = Path.Combine(Path.GetDirectoryName(GetType(Global.OpenSWAT.PlugIn).Assembly.Location), "Databases", "SWAT2005.mdb")
         Return Run("OpenSWAT_NewProject", Sub(f)
                                               SetText(f, "txtOpenPath", folder)
                                               SetText(f, "txtOutGDB", dbName)
@@ -59,6 +59,9 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub NewProjectMakesFoldersEmptyDatabaseAndConfig()
+        ' A parameter database that is not there leaves nothing behind.
+        Assert.Contains(NewProject(Dir, "Test.mdb", paramDb:=Path.Combine(Dir, "none.mdb")), Function(s) s.Contains("does not exist"))
+        Assert.False(Directory.Exists(Path.Combine(Dir, "Scenarios")))
         Dim seen As List(Of String) = NewProject(Dir, "Test.mdb")
         Assert.Contains(seen, Function(s) s.EndsWith("SWAT Project Setup successful!"))
         For Each folder As String In {"Scenarios/Default/Scen", "Scenarios/Default/TablesIn", "Scenarios/Default/TablesOut",
