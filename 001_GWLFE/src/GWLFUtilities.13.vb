@@ -470,14 +470,13 @@ Partial Module GWLFUtilities
         Dim xTileRow As Integer
         Dim LuType As Short
         Dim TileType As Short
-        Dim TileArea As Double
+        Dim NoDatTile As Double
         Dim LuTileArea As Double
         Dim TileExtentA As Double
         Dim TileExtentM As Double
         Dim HeadLuGrid As New MapWinGIS.GridHeader
         Dim HeadTileGrid As New MapWinGIS.GridHeader
         Dim GridUtils As New MapWinGIS.Utils
-        Dim TileGridY As Short
         Dim TileRows As Integer
         Dim TileCols As Integer
 
@@ -488,11 +487,7 @@ Partial Module GWLFUtilities
                 Exit Function
             End If
             HeadTileGrid.CopyFrom(.Header)
-            ' TileArea holds the tile grid's NoData value, not an area.
-            TileArea = HeadTileGrid.NodataValue
-            ' The tile cell width is rounded through Short. Both sums below use the land-use
-            ' cell width.
-            TileGridY = HeadTileGrid.dX
+            NoDatTile = HeadTileGrid.NodataValue
             TileRows = HeadTileGrid.NumberRows
             TileCols = HeadTileGrid.NumberCols
         End With
@@ -528,10 +523,10 @@ Partial Module GWLFUtilities
                         ' NoData and negative tile values add nothing to the numerator, but the
                         ' cell still counts in the denominator. Example: two cells 30 wide with
                         ' tile values 10 and 0 give 900/1800 = 0.5.
-                        If TileType <> TileArea And TileType >= 0 Then
+                        If TileType <> NoDatTile And TileType >= 0 Then
                             ' TileType / 10 is floating-point division, so a tile value of 7
                             ' counts 0.7 of the cell area.
-                            LuTileArea = LuTileArea + (CDbl(LuGridX) ^ 2) * (TileType / 10)
+                            LuTileArea = LuTileArea + (LuGridX ^ 2) * (TileType / 10)
                         End If
                         TileExtentM = TileExtentM + (LuGridX ^ 2)
                     End If
