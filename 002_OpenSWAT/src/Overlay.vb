@@ -161,28 +161,25 @@ Module Overlay
                         Next
                     End If
 
-                    ' Ids follow fnames: Ids(1) is the soil and Ids(2) the slope class. The soil
-                    ' is read into the sSlpRng names and the slope class into the ssoil names,
-                    ' and AddSlope below takes them in that same crossed order, so the SOIL_
-                    ' columns get the soil and the SLOPE_ columns the slope class.
-                    Dim sSlpRngID As String = .Ids(1)
-                    Dim dSlpRngGroupID As Double = -1
-                    If sSlpRngID <> "Missing" Then
+                    ' Ids follow fnames: Ids(1) is the soil and Ids(2) the slope class.
+                    Dim sSoilID As String = .Ids(1)
+                    Dim dSoilGroupID As Double = -1
+                    If sSoilID <> "Missing" Then
                         ' A non-numeric soil ID (NoData, or a STATSGO MUID) gets number -1
                         ' here. A non-numeric slope class instead throws and skips the HRU.
-                        If IsNumeric(sSlpRngID) Then
-                            dSlpRngGroupID = CDbl(sSlpRngID)
+                        If IsNumeric(sSoilID) Then
+                            dSoilGroupID = CDbl(sSoilID)
                         Else
-                            dSlpRngGroupID = -1
+                            dSoilGroupID = -1
                         End If
                     End If
 
-                    Dim ssoilId As String = .Ids(2)
-                    Dim dSoilGroupID As Double = -1
-                    If ssoilId <> "Missing" Then dSoilGroupID = CDbl(ssoilId)
+                    Dim sSlpRngID As String = .Ids(2)
+                    Dim dSlpRngGroupID As Double = -1
+                    If sSlpRngID <> "Missing" Then dSlpRngGroupID = CDbl(sSlpRngID)
 
                     If dSwatSubId > 0 Then
-                        AddSlope(g_OSCfg.prjConnectionString(), .Handle, Double.Parse(.Ids.Item(3)), dLUGroupID, sLUID, dSlpRngGroupID, sSlpRngID, dSoilGroupID, ssoilId, .SlopeMean, .Area)
+                        AddSlope(g_OSCfg.prjConnectionString(), .Handle, Double.Parse(.Ids.Item(3)), dLUGroupID, sLUID, dSoilGroupID, sSoilID, dSlpRngGroupID, sSlpRngID, .SlopeMean, .Area)
 
                     Else
                         Debug.Print("Skip " & .Key)
