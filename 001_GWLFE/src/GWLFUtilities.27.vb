@@ -30,7 +30,7 @@ Partial Module GWLFUtilities
         Dim CellSize As Integer
         Dim LuRowCnt As Integer
         Dim LuColCnt As Integer
-        Dim [redim] As Integer
+        Dim LuCode As Integer
         Dim LUCntr1, LUCntr2, LUCntr3, LUCntr4, LUCntr5, LUCntr7, LUCntr8, LUCntr9,
         LUCntr10, LUCntr11, LUCntr13, LUCntr16, LUCntr17 As Integer
         Dim TotLuArea As Double
@@ -235,19 +235,19 @@ Partial Module GWLFUtilities
                 For Clm = 0 To LuColCnt - 1
                     ' Cells whose value is not one of the listed codes, such as nodata, 6 or 12,
                     ' are counted nowhere. No code sets LUCntr17 here.
-                    [redim] = LUClpGrd.Value(Clm, Rw)
-                    If [redim] = 1 Then LUCntr1 = LUCntr1 + 1
-                    If [redim] = 2 Then LUCntr2 = LUCntr2 + 1
-                    If [redim] = 3 Then LUCntr3 = LUCntr3 + 1
-                    If [redim] = 4 Then LUCntr4 = LUCntr4 + 1
-                    If [redim] = 5 Then LUCntr5 = LUCntr5 + 1
-                    If [redim] = 7 Then LUCntr7 = LUCntr7 + 1
-                    If [redim] = 8 Then LUCntr8 = LUCntr8 + 1
-                    If [redim] = 9 Then LUCntr9 = LUCntr9 + 1
-                    If [redim] = 10 Then LUCntr10 = LUCntr10 + 1
-                    If [redim] = 11 Then LUCntr11 = LUCntr11 + 1
-                    If [redim] = 13 Then LUCntr13 = LUCntr13 + 1
-                    If [redim] = 16 Then LUCntr16 = LUCntr16 + 1
+                    LuCode = LUClpGrd.Value(Clm, Rw)
+                    If LuCode = 1 Then LUCntr1 = LUCntr1 + 1
+                    If LuCode = 2 Then LUCntr2 = LUCntr2 + 1
+                    If LuCode = 3 Then LUCntr3 = LUCntr3 + 1
+                    If LuCode = 4 Then LUCntr4 = LUCntr4 + 1
+                    If LuCode = 5 Then LUCntr5 = LUCntr5 + 1
+                    If LuCode = 7 Then LUCntr7 = LUCntr7 + 1
+                    If LuCode = 8 Then LUCntr8 = LUCntr8 + 1
+                    If LuCode = 9 Then LUCntr9 = LUCntr9 + 1
+                    If LuCode = 10 Then LUCntr10 = LUCntr10 + 1
+                    If LuCode = 11 Then LUCntr11 = LUCntr11 + 1
+                    If LuCode = 13 Then LUCntr13 = LUCntr13 + 1
+                    If LuCode = 16 Then LUCntr16 = LUCntr16 + 1
                 Next
             Next
 

@@ -98,8 +98,8 @@ Partial Module GWLFUtilities
         shpTractNoClip = New Shapefile
         sFileName = PublicVariables.ClipPath & "septclip" & PublicVariables.BasinID & ".shp"
         If File.Exists(sFileName) Then
-            Dim bTemporalRunled As Boolean = shpSAClip.Open(sFileName)
-            If Not bTemporalRunled Then
+            Dim OpenSuccess As Boolean = shpSAClip.Open(sFileName)
+            If Not OpenSuccess Then
                 MsgBox("Septic Systems Clip could not be opened")
                 Exit Sub
             End If
@@ -288,7 +288,7 @@ Partial Module GWLFUtilities
         Dim ManuresOrgN As Double
 
         Dim ExistAFO As Boolean
-        Dim bTemporalRunled As Boolean
+        Dim OpenSuccess As Boolean
         Dim gisUtils As MapWinGIS.Utils
 
         shpAFOs = New Shapefile
@@ -307,8 +307,8 @@ Partial Module GWLFUtilities
         TurkeyFactor = 6.8
         OtherFactor = 0.0#
 
-        bTemporalRunled = shpAFOs.Open(PublicVariables.AFOsPath)
-        If Not bTemporalRunled Then
+        OpenSuccess = shpAFOs.Open(PublicVariables.AFOsPath)
+        If Not OpenSuccess Then
             MsgBox("AFOs attribute table could not be opened")
             Exit Sub
         End If
