@@ -89,7 +89,7 @@ Partial Module GWLFUtilities
     ''' </summary>
     Private Sub AddGridLayers(ByVal GrPath As String, ByVal GrName As String, ByVal i As Integer)
         'Adds Grids to the view
-        Dim MysGrid As String
+        Dim ErrStr As String
         Dim MwsrFile As String
         Dim MwleFile As String
 
@@ -124,11 +124,11 @@ Partial Module GWLFUtilities
                 ' A failure while adding is treated as a minor error. The text goes to ErrorList,
                 ' ErrCount rises by one, MinorErrs is set and the message is shown. The sub then
                 ' closes the file and returns normally.
-                MysGrid = "Exception " & ex.ToString
-                PublicVariables.ErrorList.Add("Minor Problem Encountered: GWLF-E could not load the data layer " & GrName & " into the view." & vbCrLf & "This caused the following error to occur:" & vbCrLf & "***************************" & vbCrLf & MysGrid)
+                ErrStr = "Exception " & ex.ToString
+                PublicVariables.ErrorList.Add("Minor Problem Encountered: GWLF-E could not load the data layer " & GrName & " into the view." & vbCrLf & "This caused the following error to occur:" & vbCrLf & "***************************" & vbCrLf & ErrStr)
                 PublicVariables.ErrCount = (PublicVariables.ErrCount + 1)
                 PublicVariables.MinorErrs = True
-                MsgBox(MysGrid)
+                MsgBox(ErrStr)
             End Try
             ' Closed after the Try, so the file is released whether or not the layer was added.
             MapImg.Close()
@@ -154,11 +154,11 @@ Partial Module GWLFUtilities
                     SetLegends(GrPath, GrName)
                 End If
             Catch ex As Exception
-                MysGrid = "Exception " & ex.ToString
-                PublicVariables.ErrorList.Add("Minor Problem Encountered: GWLF-E could not load the data layer " & GrName & " into the view." & vbCrLf & "This caused the following error to occur:" & vbCrLf & "***************************" & vbCrLf & MysGrid)
+                ErrStr = "Exception " & ex.ToString
+                PublicVariables.ErrorList.Add("Minor Problem Encountered: GWLF-E could not load the data layer " & GrName & " into the view." & vbCrLf & "This caused the following error to occur:" & vbCrLf & "***************************" & vbCrLf & ErrStr)
                 PublicVariables.ErrCount = (PublicVariables.ErrCount + 1)
                 PublicVariables.MinorErrs = True
-                MsgBox(MysGrid)
+                MsgBox(ErrStr)
             End Try
             ' As with the image, the grid is released whether or not the add succeeded.
             MapGrd.Close()

@@ -55,10 +55,10 @@ Partial Module GWLFUtilities
         Dim fieldpointer10 As MapWinGIS.Field
         Dim fieldpointer11 As MapWinGIS.Field
 
-        ' Aferow doubles as the record number in every row message, so reported records run from 0
+        ' AfoRow doubles as the record number in every row message, so reported records run from 0
         ' to NumRows - 1.
         Dim J As Integer
-        Dim Aferow As Integer
+        Dim AfoRow As Integer
 
         fieldpointer1 = Nothing
 
@@ -96,26 +96,26 @@ Partial Module GWLFUtilities
                     If fieldpointer1.Type = MapWinGIS.FieldType.STRING_FIELD Or fieldpointer1.Type = MapWinGIS.FieldType.INTEGER_FIELD Then
                         ' With zero rows the loop body never runs. A field that exists in an empty
                         ' table therefore adds no row messages and still counts as found.
-                        For Aferow = 0 To AFOsTb.NumRows - 1
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
                             ' The blank test must come before IsNumeric. IsNumeric("") is False,
                             ' so a blank would otherwise fall into the non-numeric branch. The
                             ' record number is the zero-based row index, so the first row is
                             ' reported as record 0.
-                            If AFOsTb.CellValue(ChickensIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                            If AFOsTb.CellValue(ChickensIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
-                            ElseIf IsNumeric(AFOsTb.CellValue(ChickensIndex, Aferow)) Then
+                            ElseIf IsNumeric(AFOsTb.CellValue(ChickensIndex, AfoRow)) Then
                                 ' The IsNumeric test has to come first. Under late binding,
                                 ' comparing a non-numeric string such as "n/a" to 0 converts it to
                                 ' Double and throws, which would end all checks through the Catch.
                                 ' The raw cell value is compared here with no rounding, so a
                                 ' fractional -0.4 is reported as out of range.
-                                If AFOsTb.CellValue(ChickensIndex, Aferow) < 0 Then
-                                    ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is out of range at record " & Aferow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
+                                If AFOsTb.CellValue(ChickensIndex, AfoRow) < 0 Then
+                                    ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is out of range at record " & AfoRow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
                                     MinorErrs = True
                                 End If
                             Else
-                                ErrorList.Add("Major Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
+                                ErrorList.Add("Major Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
                                 MajorErrs = True
                             End If
                         Next
@@ -123,17 +123,17 @@ Partial Module GWLFUtilities
                         ' This branch repeats exactly the same row checks as the accepted-type
                         ' branch. The field type therefore decides only whether the extra type
                         ' message below is added, never how individual rows are judged.
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(ChickensIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(ChickensIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
-                            ElseIf IsNumeric(AFOsTb.CellValue(ChickensIndex, Aferow)) Then
-                                If AFOsTb.CellValue(ChickensIndex, Aferow) < 0 Then
-                                    ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is out of range at record " & Aferow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
+                            ElseIf IsNumeric(AFOsTb.CellValue(ChickensIndex, AfoRow)) Then
+                                If AFOsTb.CellValue(ChickensIndex, AfoRow) < 0 Then
+                                    ErrorList.Add("Minor Problem Encountered: A value for field CHICKENS in the AFOs layer is out of range at record " & AfoRow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
                                     MinorErrs = True
                                 End If
                             Else
-                                ErrorList.Add("Major Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
+                                ErrorList.Add("Major Problem Encountered: A value for field CHICKENS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
                                 MajorErrs = True
                             End If
                         Next
@@ -153,32 +153,32 @@ Partial Module GWLFUtilities
                     fieldpointer2 = AFOsTb.Field(J)
 
                     If fieldpointer2.Type = MapWinGIS.FieldType.STRING_FIELD Or fieldpointer2.Type = MapWinGIS.FieldType.INTEGER_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(TurkeysIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(TurkeysIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
-                            ElseIf IsNumeric(AFOsTb.CellValue(TurkeysIndex, Aferow)) Then
-                                If AFOsTb.CellValue(TurkeysIndex, Aferow) < 0 Then
-                                    ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is out of range at record " & Aferow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
+                            ElseIf IsNumeric(AFOsTb.CellValue(TurkeysIndex, AfoRow)) Then
+                                If AFOsTb.CellValue(TurkeysIndex, AfoRow) < 0 Then
+                                    ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is out of range at record " & AfoRow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
                                     MinorErrs = True
                                 End If
                             Else
-                                ErrorList.Add("Major Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
+                                ErrorList.Add("Major Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
                                 MajorErrs = True
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(TurkeysIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(TurkeysIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
-                            ElseIf IsNumeric(AFOsTb.CellValue(TurkeysIndex, Aferow)) Then
-                                If AFOsTb.CellValue(TurkeysIndex, Aferow) < 0 Then
-                                    ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is out of range at record " & Aferow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
+                            ElseIf IsNumeric(AFOsTb.CellValue(TurkeysIndex, AfoRow)) Then
+                                If AFOsTb.CellValue(TurkeysIndex, AfoRow) < 0 Then
+                                    ErrorList.Add("Minor Problem Encountered: A value for field TURKEYS in the AFOs layer is out of range at record " & AfoRow.ToString & "; GWLF-E will create model input file(s), but model results may be unsatisfactory.")
                                     MinorErrs = True
                                 End If
                             Else
-                                ErrorList.Add("Major Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
+                                ErrorList.Add("Major Problem Encountered: A value for field TURKEYS in the AFOs layer is blank at record " & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run")
                                 MajorErrs = True
                             End If
                         Next
@@ -192,21 +192,21 @@ Partial Module GWLFUtilities
                     fieldpointer11 = AFOsTb.Field(J)
 
                     If fieldpointer11.Type = MapWinGIS.FieldType.STRING_FIELD Or fieldpointer11.Type = MapWinGIS.FieldType.INTEGER_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(SheepId, Aferow).ToString.Length = 0 Then
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(SheepId, AfoRow).ToString.Length = 0 Then
                                 ErrorList.Add("Major Problem Encountered: A value for field SHEEP in the AFOs layer are missing or incorrectly-formatted; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(SheepId, Aferow)) Then
+                                If IsNumeric(AFOsTb.CellValue(SheepId, AfoRow)) Then
                                     ' CInt rounds to the nearest whole number, with halves going
                                     ' to even, before the sign test. So -0.4 becomes 0 and is not
                                     ' reported, -0.6 becomes -1 and is, and 2.5 becomes 2. A
                                     ' numeric string beyond the Integer range, such as 3000000000,
                                     ' makes CInt throw, and the Catch below then ends the whole
                                     ' check.
-                                    Sheep = CInt(AFOsTb.CellValue(SheepId, Aferow))
+                                    Sheep = CInt(AFOsTb.CellValue(SheepId, AfoRow))
                                     If Sheep < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Sheep value of " & Sheep.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Sheep value of " & Sheep.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
@@ -216,15 +216,15 @@ Partial Module GWLFUtilities
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(SheepId, Aferow).ToString.Length = 0 Then
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(SheepId, AfoRow).ToString.Length = 0 Then
                                 ErrorList.Add("Major Problem Encountered: A value for field SHEEP in the AFOs layer are missing or incorrectly-formatted; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(SheepId, Aferow)) Then
-                                    Sheep = CInt(AFOsTb.CellValue(SheepId, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(SheepId, AfoRow)) Then
+                                    Sheep = CInt(AFOsTb.CellValue(SheepId, AfoRow))
                                     If Sheep < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Sheep value of " & Sheep.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Sheep value of " & Sheep.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
@@ -246,37 +246,37 @@ Partial Module GWLFUtilities
                     fieldpointer3 = AFOsTb.Field(J)
 
                     If fieldpointer3.Type = MapWinGIS.FieldType.STRING_FIELD Or fieldpointer3.Type = MapWinGIS.FieldType.INTEGER_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(HogsId, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(HogsId, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(HogsId, Aferow)) Then
-                                    Hogs = CInt(AFOsTb.CellValue(HogsId, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(HogsId, AfoRow)) Then
+                                    Hogs = CInt(AFOsTb.CellValue(HogsId, AfoRow))
                                     If Hogs < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Hogs value of " & Hogs.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Hogs value of " & Hogs.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(HogsId, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(HogsId, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(HogsId, Aferow)) Then
-                                    Hogs = CInt(AFOsTb.CellValue(HogsId, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(HogsId, AfoRow)) Then
+                                    Hogs = CInt(AFOsTb.CellValue(HogsId, AfoRow))
                                     If Hogs < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Hogs value of " & Hogs.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Hogs value of " & Hogs.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A value for field HOGS in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
@@ -291,37 +291,37 @@ Partial Module GWLFUtilities
                     fieldpointer5 = AFOsTb.Field(J)
 
                     If fieldpointer5.Type = MapWinGIS.FieldType.STRING_FIELD Or fieldpointer5.Type = MapWinGIS.FieldType.INTEGER_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(HorsesIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(HorsesIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(HorsesIndex, Aferow)) Then
-                                    Horses = CInt(AFOsTb.CellValue(HorsesIndex, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(HorsesIndex, AfoRow)) Then
+                                    Horses = CInt(AFOsTb.CellValue(HorsesIndex, AfoRow))
                                     If Horses < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Horses value of " & Horses.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Horses value of " & Horses.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(HorsesIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(HorsesIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(HorsesIndex, Aferow)) Then
-                                    Horses = CInt(AFOsTb.CellValue(HorsesIndex, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(HorsesIndex, AfoRow)) Then
+                                    Horses = CInt(AFOsTb.CellValue(HorsesIndex, AfoRow))
                                     If Horses < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Horses value of " & Horses.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Horses value of " & Horses.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A value for field HORSES in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
@@ -336,37 +336,37 @@ Partial Module GWLFUtilities
                     fieldpointer4 = AFOsTb.Field(J)
 
                     If fieldpointer4.Type = MapWinGIS.FieldType.STRING_FIELD Or fieldpointer4.Type = MapWinGIS.FieldType.INTEGER_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(DairyIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field DAIRY in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(DairyIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field DAIRY in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(DairyIndex, Aferow)) Then
-                                    Dairy = CInt(AFOsTb.CellValue(DairyIndex, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(DairyIndex, AfoRow)) Then
+                                    Dairy = CInt(AFOsTb.CellValue(DairyIndex, AfoRow))
                                     If Dairy < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Dairy value of " & Dairy.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Dairy value of " & Dairy.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A non-numeric value for field DAIRY in the AFOs layer was found, or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A non-numeric value for field DAIRY in the AFOs layer was found, or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(DairyIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field DAIRY in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(DairyIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field DAIRY in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(DairyIndex, Aferow)) Then
-                                    Dairy = CInt(AFOsTb.CellValue(DairyIndex, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(DairyIndex, AfoRow)) Then
+                                    Dairy = CInt(AFOsTb.CellValue(DairyIndex, AfoRow))
                                     If Dairy < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Dairy value of " & Dairy.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Dairy value of " & Dairy.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A non-numeric value for field DAIRY in the AFOs layer was found, or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A non-numeric value for field DAIRY in the AFOs layer was found, or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
@@ -381,37 +381,37 @@ Partial Module GWLFUtilities
                     fieldpointer6 = AFOsTb.Field(J)
 
                     If fieldpointer6.Type = MapWinGIS.FieldType.STRING_FIELD Or fieldpointer6.Type = MapWinGIS.FieldType.INTEGER_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(BeefIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field BEEF in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(BeefIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field BEEF in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(BeefIndex, Aferow)) Then
-                                    Beef = CInt(AFOsTb.CellValue(BeefIndex, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(BeefIndex, AfoRow)) Then
+                                    Beef = CInt(AFOsTb.CellValue(BeefIndex, AfoRow))
                                     If Beef < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Beef value of " & Beef.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Beef value of " & Beef.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A non-numieric value for field BEEF in the AFOs layer was found, or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A non-numieric value for field BEEF in the AFOs layer was found, or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            If AFOsTb.CellValue(BeefIndex, Aferow).ToString.Length = 0 Then
-                                ErrorList.Add("Minor Problem Encountered: A value for field BEEF in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            If AFOsTb.CellValue(BeefIndex, AfoRow).ToString.Length = 0 Then
+                                ErrorList.Add("Minor Problem Encountered: A value for field BEEF in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run properly.")
                                 MajorErrs = True
                             Else
-                                If IsNumeric(AFOsTb.CellValue(BeefIndex, Aferow)) Then
-                                    Beef = CInt(AFOsTb.CellValue(BeefIndex, Aferow))
+                                If IsNumeric(AFOsTb.CellValue(BeefIndex, AfoRow)) Then
+                                    Beef = CInt(AFOsTb.CellValue(BeefIndex, AfoRow))
                                     If Beef < 0 Then
-                                        ErrorList.Add("Minor Problem Encountered: A Beef value of " & Beef.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                        ErrorList.Add("Minor Problem Encountered: A Beef value of " & Beef.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                         MinorErrs = True
                                     End If
                                 Else
-                                    ErrorList.Add("Major Problem Encountered: A non-numieric value for field BEEF in the AFOs layer was found, or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                    ErrorList.Add("Major Problem Encountered: A non-numieric value for field BEEF in the AFOs layer was found, or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                     MajorErrs = True
                                 End If
                             End If
@@ -429,13 +429,13 @@ Partial Module GWLFUtilities
                     ' also accept INTEGER_FIELD. A yes/no field of any other type still gets the
                     ' same row checks and then one minor type message.
                     If fieldpointer7.Type = MapWinGIS.FieldType.STRING_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
                             ' CStr turns the cell into text so that all four yes/no fields can
                             ' share AwmsChk. The value is overwritten on every row and only feeds
                             ' that row's test and message.
-                            AwmsChk = CStr(AFOsTb.CellValue(AwmsLvStk, Aferow))
+                            AwmsChk = CStr(AFOsTb.CellValue(AwmsLvStk, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field AWMSLVSTK in the AFOs layer is missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field AWMSLVSTK in the AFOs layer is missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             ' The comparison ignores case but is otherwise exact: "Yes", "YES" and
@@ -444,21 +444,21 @@ Partial Module GWLFUtilities
                             ' this minor message as well.
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A AWMS Livestock value of " & AwmsChk & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A AWMS Livestock value of " & AwmsChk & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            AwmsChk = CStr(AFOsTb.CellValue(AwmsLvStk, Aferow))
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            AwmsChk = CStr(AFOsTb.CellValue(AwmsLvStk, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field AWMSLVSTK in the AFOs layer is missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field AWMSLVSTK in the AFOs layer is missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A AWMS Livestock value of " & AwmsChk & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A AWMS Livestock value of " & AwmsChk & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If
@@ -473,29 +473,29 @@ Partial Module GWLFUtilities
                     fieldpointer8 = AFOsTb.Field(J)
 
                     If fieldpointer8.Type = MapWinGIS.FieldType.STRING_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            AwmsChk = CStr(AFOsTb.CellValue(AwmsPltry, Aferow))
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            AwmsChk = CStr(AFOsTb.CellValue(AwmsPltry, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field AWMSPLTRY in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field AWMSPLTRY in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A AWMS Poultry value of " & AwmsChk & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A AWMS Poultry value of " & AwmsChk & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            AwmsChk = CStr(AFOsTb.CellValue(AwmsPltry, Aferow))
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            AwmsChk = CStr(AFOsTb.CellValue(AwmsPltry, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field AWMSPLTRY in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field AWMSPLTRY in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A AWMS Poultry value of " & AwmsChk & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A AWMS Poultry value of " & AwmsChk & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If
@@ -513,29 +513,29 @@ Partial Module GWLFUtilities
                     fieldpointer9 = AFOsTb.Field(J)
 
                     If fieldpointer9.Type = MapWinGIS.FieldType.STRING_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            AwmsChk = CStr(AFOsTb.CellValue(ByFlrc, Aferow))
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            AwmsChk = CStr(AFOsTb.CellValue(ByFlrc, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field BYFLRC in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field BYFLRC in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A Runoff Control value of " & AwmsChk & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A Runoff Control value of " & AwmsChk & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            AwmsChk = CStr(AFOsTb.CellValue(ByFlrc, Aferow))
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            AwmsChk = CStr(AFOsTb.CellValue(ByFlrc, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field BYFLRC in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field BYFLRC in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A Runoff Control value of " & AwmsChk & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A Runoff Control value of " & AwmsChk & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If
@@ -550,29 +550,29 @@ Partial Module GWLFUtilities
                     fieldpointer10 = AFOsTb.Field(J)
 
                     If fieldpointer10.Type = MapWinGIS.FieldType.STRING_FIELD Then
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            AwmsChk = CStr(AFOsTb.CellValue(PhytaseFa, Aferow))
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            AwmsChk = CStr(AFOsTb.CellValue(PhytaseFa, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field PHYTASEFA in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field PHYTASEFA in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A Phytase value of " & AwmsChk.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A Phytase value of " & AwmsChk.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If
                         Next
                     Else
-                        For Aferow = 0 To AFOsTb.NumRows - 1
-                            AwmsChk = CStr(AFOsTb.CellValue(PhytaseFa, Aferow))
+                        For AfoRow = 0 To AFOsTb.NumRows - 1
+                            AwmsChk = CStr(AFOsTb.CellValue(PhytaseFa, AfoRow))
                             If AwmsChk.Length = 0 Then
-                                ErrorList.Add("Major Problem Encountered: A value for field PHYTASEFA in the AFOs layer are missing or incorrectly-formatted at record" & Aferow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
+                                ErrorList.Add("Major Problem Encountered: A value for field PHYTASEFA in the AFOs layer are missing or incorrectly-formatted at record" & AfoRow.ToString & "; without a correctly-formatted value in this field GWLF-E will not run.")
                                 MajorErrs = True
                             End If
                             If Not AwmsChk.ToLower = "yes" Then
                                 If Not AwmsChk.ToLower = "no" Then
-                                    ErrorList.Add("Minor Problem Encountered: A Phytase value of " & AwmsChk.ToString & " was found in the AFOs layer at record" & Aferow.ToString & ". Please check the AFOs Data.")
+                                    ErrorList.Add("Minor Problem Encountered: A Phytase value of " & AwmsChk.ToString & " was found in the AFOs layer at record" & AfoRow.ToString & ". Please check the AFOs Data.")
                                     MinorErrs = True
                                 End If
                             End If

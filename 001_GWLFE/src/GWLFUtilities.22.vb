@@ -265,7 +265,7 @@ Partial Module GWLFUtilities
         Dim Year As Long
         Dim Month As String
 
-        Dim YLns As Short
+        Dim YearDays As Short
         ' Arrays are indexed by day number from 1, and slot 0 is never used. February allows 29
         ' days for leap years.
         Dim Jan(31) As Integer, Feb(29) As Integer, Mar(31) As Integer, Apr(31) As Integer, May(31) As Integer, Jun(31) As Integer, Jul(31) As Integer, Aug(31) As Integer, Sep(31) As Integer, Oct(31) As Integer, Nov(31) As Integer, Dec(31) As Integer
@@ -352,8 +352,8 @@ Partial Module GWLFUtilities
                 If DayUnits = "FEB" Then
                     ' The February day count comes from LeapYear. The February arrays hold days 1
                     ' to 29, so a larger bound would overrun them.
-                    YLns = LeapYear(Year)
-                    For I = 1 To YLns
+                    YearDays = LeapYear(Year)
+                    For I = 1 To YearDays
                         Feb(I) = Line1(I + 3)
                         Feb2(I) = Line2(I + 3)
                         FebP(I) = Line3(I + 3)

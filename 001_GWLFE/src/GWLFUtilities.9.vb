@@ -39,8 +39,8 @@ Partial Module GWLFUtilities
         ' already end with a path separator.
         Dim fFileName As String = PublicVariables.ClipPath & "physprovclip" & PublicVariables.BasinID & ".shp"
         If File.Exists(fFileName) Then
-            Dim booTem As Boolean = shpClip.Open(fFileName)
-            If (Not (booTem)) Then
+            Dim OpenSuccess As Boolean = shpClip.Open(fFileName)
+            If (Not (OpenSuccess)) Then
                 MsgBox("Physicographic Prvinces Clip could not be opened")
                 Exit Function
             End If

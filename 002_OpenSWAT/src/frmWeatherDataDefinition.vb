@@ -50,15 +50,15 @@ Public Class frmWeatherDataDefinition
                 Shape = Shapefile.Shape(xx)
                 Centroid = MapWinGeoProc.Utils.Centroid(Shape)
                 Dim CenX As Double = 0
-                Dim THetaY As Double = 0
+                Dim CenY As Double = 0
                 CenX = Centroid.x
-                THetaY = Centroid.y
+                CenY = Centroid.y
                 If Not g_MapWin.Project.ProjectProjection = Nothing Then
                     ' The centroid is reprojected to geographic WGS84 so it sits in the same
                     ' longitude/latitude space as WLONGITUDE and WLATITUDE. Without a project
                     ' projection it stays in project units and the message repeats for every
                     ' subwatershed.
-                    XProject = MapWinGeoProc.SpatialReference.ProjectPoint(CenX, THetaY, g_MapWin.Project.ProjectProjection, ProjStr)
+                    XProject = MapWinGeoProc.SpatialReference.ProjectPoint(CenX, CenY, g_MapWin.Project.ProjectProjection, ProjStr)
                 Else
                     Logger.Message("Please define a projection for the project", "Project projection", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
@@ -109,7 +109,7 @@ Public Class frmWeatherDataDefinition
                         Lat = ds.Tables("tableData").Rows(i).Item("WLATITUDE")
                         Wgn_Elv = ds.Tables("tableData").Rows(i).Item("WELEV")
 
-                        sDist = findShortDisantceFromTwoPoints(CenX, THetaY, [Long], Lat)
+                        sDist = findShortDisantceFromTwoPoints(CenX, CenY, [Long], Lat)
                         CurStn = i + 1
                         ' The first row seeds the minimum, so any distance can replace the initial
                         ' zero.
@@ -238,7 +238,7 @@ Public Class frmWeatherDataDefinition
             strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sFolderName & ";Extended Properties=dBase IV"
 
             Dim Connection As New OleDbConnection(strConn)
-            Dim Adaptre As OleDbStandIn.OleDbDataAdapter
+            Dim Adapter As OleDbStandIn.OleDbDataAdapter
             Dim dSet As DataSet
             Dim sSelect As String
 
@@ -264,8 +264,8 @@ Public Class frmWeatherDataDefinition
             Else
                 sSelect = "SELECT NAME, XPR, YPR, ELEVATION FROM [" & Replace(sFileName, "]", "]]") & "]"
             End If
-            Adaptre = New OleDbStandIn.OleDbDataAdapter(sSelect, Connection)
-            Adaptre.Fill(dSet, "tableData")
+            Adapter = New OleDbStandIn.OleDbDataAdapter(sSelect, Connection)
+            Adapter.Fill(dSet, "tableData")
 
             ' Read the locations table
             Dim Shapefile As New MapWinGIS.Shapefile
@@ -327,9 +327,9 @@ Public Class frmWeatherDataDefinition
                         Shape = Shapefile.Shape(xx)
                         Centroid = MapWinGeoProc.Utils.Centroid(Shape)
                         Dim CenX As Double = 0
-                        Dim THetaY As Double = 0
+                        Dim CenY As Double = 0
                         CenX = Centroid.x
-                        THetaY = Centroid.y
+                        CenY = Centroid.y
                         sName = dSet.Tables("tableData").Rows(i).Item("NAME")
                         [Long] = dSet.Tables("tableData").Rows(i).Item("XPR")
                         Lat = dSet.Tables("tableData").Rows(i).Item("YPR")
@@ -342,7 +342,7 @@ Public Class frmWeatherDataDefinition
                         ' Same nearest-station rule as the US database: the first row seeds the
                         ' minimum, ties go to the later row, and the station number is the 1-based
                         ' row position.
-                        sDist = findShortDisantceFromTwoPoints(CenX, THetaY, [Long], Lat)
+                        sDist = findShortDisantceFromTwoPoints(CenX, CenY, [Long], Lat)
                         CurStn = i + 1
                         If i = 0 Then ShrtDist = sDist
                         If ShrtDist >= sDist Then
