@@ -12,9 +12,9 @@ case "$1" in
     mkdir -p "$base/Models/GWLF-E"
     cp "$ext" "$base/Models/GWLF-E/GWLF-E.exe"; cp "$ext" "$base/Models/GWLF-E/UAViewer.exe"
     csharp -e "Microsoft.Win32.Registry.SetValue(@\"HKEY_LOCAL_MACHINE\SOFTWARE\AQUA TERRA Consultants\BASINS\", \"Base Directory\", \"$base\");"
-    dll=001_GWLFE/src/bin/Debug/GWLFE.dll ;;
+    dll=GWLFE/src/bin/Debug/GWLFE.dll ;;
   openswat)
-    dll=002_OpenSWAT/src/bin/Debug/OpenSWAT.dll ;;
+    dll=OpenSWAT/src/bin/Debug/OpenSWAT.dll ;;
   *) echo "usage: bash start.sh gwlfe|openswat [project file]"; exit 2 ;;
 esac
 shift
