@@ -34,7 +34,7 @@ Public Class EditPtSrc
         Try
         PtSrcJanNitro = CDbl(TextJanN.Text)
         ' CDbl uses the current culture and throws on empty or non-numeric text. The handler then
-        ' stops before DialogResult is set, so the dialog stays open.
+        ' says so and stops before DialogResult is set, so the dialog stays open.
         PtSrcFebNitro = CDbl(TextFebN.Text)
         PtSrcMarNitro = CDbl(TextMarN.Text)
         PtSrcAprNitro = CDbl(TextAprN.Text)
