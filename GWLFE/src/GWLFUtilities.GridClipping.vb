@@ -12,27 +12,18 @@ Partial Module GWLFUtilities
     Private Sub ClipGridFiles(ByVal GrToClipPath As String, ByVal GrClipPath As String, ByVal ClippingPoly As Shape, ByVal GrIdx As Int32)
         Dim ClipSuccess As Boolean = False
         Dim tmpGrString As String = GrToClipPath
-        ' An .adf input gets a sibling .tif of the same base name, numbered if that name is
-        ' already taken.
-        If Path.GetExtension(GrToClipPath) = ".adf" Then
-            tmpGrString = Path.ChangeExtension(GrToClipPath, ".tif")
-            Dim p0 As Integer = 1
-            Do While File.Exists(tmpGrString)
-                p0 = p0 + 1
-                tmpGrString = Path.GetDirectoryName(tmpGrString) & "\" & Path.GetFileNameWithoutExtension(tmpGrString) & p0 & ".tif"
-            Loop
-            ChangeGridFormat(GrToClipPath, tmpGrString, MapWinGIS.GridFileType.GeoTiff, MapWinGIS.GridDataType.FloatDataType, 1)
-        Else
-            'First, convert the grid to a tif grid (so that the Clip function works) (and to conserve disk space???) 
-            Dim p1 As Integer = 1
-            ' tmpGrString starts as the input path, so this runs at least once. Each pass appends
-            ' the counter to the previous name, e.g. dem.tif -> dem2.tif -> dem23.tif.
-            Do Until Not File.Exists(tmpGrString)
-                p1 = p1 + 1
-                tmpGrString = Path.GetDirectoryName(tmpGrString) & "\" & Path.GetFileNameWithoutExtension(tmpGrString) & p1 & ".tif"
-            Loop
-            ChangeGridFormat(GrToClipPath, tmpGrString, MapWinGIS.GridFileType.GeoTiff, MapWinGIS.GridDataType.FloatDataType, 1)
-        End If
+        ' An .adf input starts from a sibling .tif of the same base name, numbered below like any
+        ' other name that is already taken.
+        If Path.GetExtension(GrToClipPath) = ".adf" Then tmpGrString = Path.ChangeExtension(GrToClipPath, ".tif")
+        'First, convert the grid to a tif grid (so that the Clip function works) (and to conserve disk space???) 
+        Dim p1 As Integer = 1
+        ' For any other input tmpGrString starts as the input path, so this runs at least once. Each
+        ' pass appends the counter to the previous name, e.g. dem.tif -> dem2.tif -> dem23.tif.
+        Do Until Not File.Exists(tmpGrString)
+            p1 = p1 + 1
+            tmpGrString = Path.GetDirectoryName(tmpGrString) & "\" & Path.GetFileNameWithoutExtension(tmpGrString) & p1 & ".tif"
+        Loop
+        ChangeGridFormat(GrToClipPath, tmpGrString, MapWinGIS.GridFileType.GeoTiff, MapWinGIS.GridDataType.FloatDataType, 1)
         'Call the MapWinGeoProc.SpatialOperations.ClipGridWithPolygon function (tmpGrString gets clipped and becomes GrClipPath)
         Dim glayertype As MapWindow.Interfaces.eLayerType
         ' Only grid layers are clipped; the temporary TIF is deleted in every case.
