@@ -79,6 +79,7 @@ Public Class UiDriver
         If MessageText(f) <> "" OrElse f.GetType().Name = "MessageBoxForm" Then
             Controls(Of Button)(f).First().PerformClick()
         Else
+            AwaitListing(f)
             f.Close()
         End If
     End Sub
@@ -90,10 +91,25 @@ Public Class UiDriver
     Public Shared Sub ChooseFiles(ByVal f As Form, ByVal ParamArray files() As String)
         Dim box As ComboBox = Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
         Dim ok As Button = Controls(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
+        AwaitListing(f)
         box.Text = IO.Path.GetDirectoryName(files(0))
         ok.PerformClick()
+        AwaitListing(f)
         box.Text = If(files.Length = 1, files(0), String.Join(" ", files.Select(Function(p) """" & p & """")))
         ok.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the toolkit's file dialog to list its folder: the listing's thread fails, and ends
+    ''' the run, when the dialog closes before it is done.
+    ''' </summary>
+    Private Shared Sub AwaitListing(ByVal f As Form)
+        Const Inner As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        For Each view As Control In Controls(Of Control)(f).Where(Function(c) c.GetType().Name = "MWFFileView")
+            Dim vfs As Object = view.GetType().GetField("vfs", Inner).GetValue(view)
+            Dim worker As Threading.Thread = CType(vfs.GetType().GetField("worker", Inner).GetValue(vfs), Threading.Thread)
+            If worker IsNot Nothing Then worker.Join()
+        Next
     End Sub
 
     ''' <summary>A window of one of these titles ("|" between them) gets the files; any other is dismissed.</summary>
