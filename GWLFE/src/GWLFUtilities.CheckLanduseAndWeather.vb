@@ -313,6 +313,13 @@ Partial Module GWLFUtilities
                 Line1 = Split(Temp, ",", -1, CompareMethod.Text)
                 Line2 = Split(Temp2, ",", -1, CompareMethod.Text)
                 Line3 = Split(Temp3, ",", -1, CompareMethod.Text)
+                ' A missing TMIN or PRCP row leaves this row without its partners (or pairs it with
+                ' a shorter month), and every later row is paired wrongly, so the check stops here.
+                If Line2.Length < Line1.Length Or Line3.Length < Line1.Length Then
+                    ErrorList.Add("Major Problem Encountered: TMIN or PRCP rows are missing in weather file " & WxFl & " from line " & LnCnt.ToString & ". There should be one of each for every TMAX row. GWLF-E will not run.")
+                    MajorErrs = True
+                    Exit For
+                End If
                 Month = Line1(1).ToLower
                 Year = Line1(2)
                 Dim DayUnits As String = Line1(3).ToUpper
@@ -452,10 +459,12 @@ Partial Module GWLFUtilities
                     in1 = in1 + 1
                 End If
                 ' in1 counts month rows since the last complete year. A DEC row closes the year:
-                ' fewer than 12 counted reports missing months, and exactly 12 resets the count.
+                ' fewer than 12 counted reports missing months, and either way the count starts
+                ' again for the next year.
                 If DayUnits = "DEC" And in1 < 12 Then
                     ErrorList.Add("Major Problem Encountered: One or more months is missing in " & WxFl & " for year " & Year.ToString & ". Check the month sequence for this yeaer.")
                     MajorErrs = True
+                    in1 = 0
                 ElseIf DayUnits = "DEC" And in1 = 12 Then
                     in1 = 0
                 End If

@@ -180,9 +180,9 @@ Partial Module GWLFUtilities
 
                     g_MapWin.Refresh()
 
-                    ' The raster is written only when NewLanduse has one entry per old value. A
-                    ' nonempty NewLanduse of a different length falls to the final Else and leaves
-                    ' without a message or an output file.
+                    ' The raster is written only when NewLanduse has one entry per old value. Any
+                    ' other length (a blank box, or more than the dialog's 40 values) gets the
+                    ' mismatch message and no output file.
                     If NewLanduse.Count > 0 And NewLanduse.Count = OldLanduse.Count Then
                         ' j is reset so the second pass drives the same progress scale from zero.
                         j = 0
@@ -223,7 +223,7 @@ Partial Module GWLFUtilities
                         g_MapWin.StatusBar.ShowProgressBar = False
                         g_MapWin.StatusBar(2).Text = ""
                         g_MapWin.StatusBar.ProgressBarValue = 0
-                    ElseIf OldLanduse.Count > 0 And NewLanduse.Count = 0 Then
+                    ElseIf OldLanduse.Count > 0 And NewLanduse.Count <> OldLanduse.Count Then
                         MsgBox("The number of original grid values must match the number of reclassified landuses.", MsgBoxStyle.Exclamation, "Grid Value Number Mismatch")
                         ' Both lists are cleared on this path, so a later call does not start with
                         ' the values from this run.

@@ -184,6 +184,9 @@ Partial Module GWLFUtilities
                 MUHYG_NUMIndex = MUHSG_DOMIndex + 1
                 lResult = sTab.StartEditingTable()
                 lResult = sTab.EditInsertField(newFld, MUHYG_NUMIndex)
+            Else
+                ' An existing MUHYG_NUM is filled in place, which needs the table in edit mode too.
+                lResult = sTab.StartEditingTable()
             End If
 
             For i = 0 To numrows - 1
@@ -453,13 +456,13 @@ Partial Module GWLFUtilities
 
         ElseIf Lu = 22 Then
             If HygGrp = "A" Then
-                CN21 = 98
+                CN22 = 98
             ElseIf HygGrp = "B" Then
-                CN21 = 98
+                CN22 = 98
             ElseIf HygGrp = "C" Then
-                CN21 = 98
+                CN22 = 98
             ElseIf HygGrp = "D" Then
-                CN21 = 98
+                CN22 = 98
             End If
         End If
     End Sub

@@ -170,7 +170,7 @@ Public Module PublicVariables
     Public Lu1, Lu2, Lu3, Lu4, Lu5, Lu7, Lu10, Lu11, Lu12, Lu13, Lu14, Lu15, Lu16, Lu17, Lu18, Lu19, Lu20 As Integer
     Public LuArea1, LuArea2, LuArea3, LuArea4, LuArea5, LuArea7, LuArea8, LuArea9, LuArea10, LuArea11 As Double
     Public LuArea12, LuArea13, LuArea14, LuArea15, LuArea16, LuArea17, LuArea18, LuArea19, LuArea20 As Double
-    Public CN1, CN2, CN3, CN4, CN5, CN7, CN10, CN11, CN12, CN13, CN14, CN15, CN16, CN21 As Double
+    Public CN1, CN2, CN3, CN4, CN5, CN7, CN10, CN11, CN12, CN13, CN14, CN15, CN16, CN21, CN22 As Double
     Public C1, C2, C3, C4, C5, C7, C10, C11, C12, C13, C14, C15, C16, C21, C22 As Double
     Public P1, P2, P3, P4, P5, P7, P10, P11, P12, P13, P14, P15, P16, P21, P22 As Double
     Public LS1, LS2, LS3, LS4, LS5, LS7, LS10, LS11, LS12, LS13, LS14, LS15, LS16 As Double

@@ -32,7 +32,11 @@ Public Class frmPreProcessData
         Else : LSMethod = 0
         End If
         RefDate = TxtbxRefDate.Text
-        ' CDbl throws if the text box doesn't hold a number.
+        ' CDbl throws if the text box doesn't hold a number, so that is told first.
+        If Not IsNumeric(TextBoxIrrigWater.Text) Then
+            MsgBox("Please enter a numeric value for the fraction of irrigation water.", MsgBoxStyle.Exclamation, "Invalid Entry")
+            Exit Sub
+        End If
         IrrigWater = CDbl(TextBoxIrrigWater.Text)
         ' An empty WDMFile means csv weather years, while Nothing or a path takes the WDM branch.
         ' SetYearLists makes the same test when choosing which group to enable.
@@ -63,6 +67,8 @@ Public Class frmPreProcessData
             End If
         End If
 
+        ' Cleared so that a month left from an earlier showing can't stand in for a missing one.
+        BegGrowMo = 0 : EndGrowMo = 0
         If ChkBxJanGrow.Checked = True Then
             GrowCnt = GrowCnt + 1
             BegGrowMo = 1
@@ -112,10 +118,10 @@ Public Class frmPreProcessData
             EndGrowMo = 12
         End If
 
-        ' Exactly two growing-season boxes must be checked. January to June only sets the begin
-        ' month and July to December only the end month, and the later checked box in each half
-        ' wins. April and October give BegGrowMo = 4 and EndGrowMo = 10.
-        If GrowCnt > 2 Or GrowCnt < 2 Then
+        ' Exactly two growing-season boxes must be checked, one in each half: January to June only
+        ' sets the begin month and July to December only the end month. April and October give
+        ' BegGrowMo = 4 and EndGrowMo = 10.
+        If GrowCnt > 2 Or GrowCnt < 2 Or BegGrowMo = 0 Or EndGrowMo = 0 Then
             MsgBox("Select only two months for duration of growing season.", MsgBoxStyle.Exclamation, "Growing Season Length")
             Exit Sub
         End If

@@ -155,10 +155,10 @@ Partial Module DBLayer
         oTbl.Columns.Append("K_l", ADOX.DataTypeEnum.adDouble)
         oTbl.Columns.Append("K_n", ADOX.DataTypeEnum.adDouble)
         oTbl.Columns.Append("K_p", ADOX.DataTypeEnum.adDouble)
-        ' Lambda0 and Lambda1 are 4-byte integers while Lambda2 is a double, so only whole numbers
-        ' can be stored in the first two.
-        oTbl.Columns.Append("Lambda0", ADOX.DataTypeEnum.adInteger, 4)
-        oTbl.Columns.Append("Lambda1", ADOX.DataTypeEnum.adInteger, 4)
+        ' The light extinction coefficients hold fractions, so Lambda0 and Lambda1 are doubles like
+        ' Lambda2.
+        oTbl.Columns.Append("Lambda0", ADOX.DataTypeEnum.adDouble)
+        oTbl.Columns.Append("Lambda1", ADOX.DataTypeEnum.adDouble)
         oTbl.Columns.Append("Lambda2", ADOX.DataTypeEnum.adDouble)
         oTbl.Columns.Append("P_n", ADOX.DataTypeEnum.adDouble)
 

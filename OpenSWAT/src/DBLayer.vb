@@ -391,6 +391,7 @@ Partial Module DBLayer
             cat = Nothing
             cn.Close()
             cn = Nothing
+            Return True
         Catch ex As Exception
             'Will return false (can later Msg() the ex.Message if more user info is needed)
         End Try
@@ -488,6 +489,7 @@ Partial Module DBLayer
             cat = Nothing
             cn.Close()
             cn = Nothing
+            Return True
         Catch ex As Exception
             'Will return false (can later Msg() the ex.Message if more user info is needed)
         End Try
@@ -534,6 +536,7 @@ Partial Module DBLayer
             cat = Nothing
             cn.Close()
             cn = Nothing
+            Return True
         Catch ex As Exception
             'Will return false (can later Msg() the ex.Message if more user info is needed)
         End Try

@@ -114,6 +114,7 @@ Module Setup
         If openFileDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If g_Shapefile.Open(openFileDlg.FileName) Then
                 g_MapWin.Layers.Add(g_Shapefile, "My Shapefile")
+                openShapefile = True
             Else
                 MsgBox("An error occurred opening the grid. Please go stand in the corner.")
                 openShapefile = False

@@ -110,6 +110,7 @@ Friend Class clsOpenSwatConfig
             End With
             ' Closed here, so that a later Save can write the same file.
             strmFileReader.Close()
+            Return True
         End If
     End Function
 

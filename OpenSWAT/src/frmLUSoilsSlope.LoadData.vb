@@ -98,6 +98,8 @@ Partial Public Class frmLUSoilsSlope
 
                     If tblOldSoil.Columns.Contains("Name") Then tblOldSoil.Columns.Remove("Name")
                     If tblOldSoil.Columns.Contains("Stmuid") Then tblOldSoil.Columns.Remove("Stmuid")
+                    If tblOldSoil.Columns.Contains("S5id") Then tblOldSoil.Columns.Remove("S5id")
+                    If tblOldSoil.Columns.Contains("Seqn") Then tblOldSoil.Columns.Remove("Seqn")
                     If tblOldSoil.Columns.Contains("ID") Then tblOldSoil.Columns.Remove("ID")
                     If tblOldSoil.Columns.Contains("Value") Then tblOldSoil.Columns.Remove("Value")
                     If optStmuid.Checked = True Then optStmuid.Checked = False

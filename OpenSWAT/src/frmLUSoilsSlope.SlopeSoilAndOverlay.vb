@@ -185,6 +185,7 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("Name") = True Then tblOldSoil.Columns.Remove("Name")
             If tblOldSoil.Columns.Contains("Stmuid") = True Then tblOldSoil.Columns.Remove("Stmuid")
             If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
+            If tblOldSoil.Columns.Contains("Seqn") = True Then tblOldSoil.Columns.Remove("Seqn")
 
             tblOldSoil.Columns.Add(col3)
             ' The name is set after the column is in the table, so the table checks it against the
@@ -205,6 +206,8 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("Stmuid") = True Then
                 tblOldSoil.Columns.Remove("Stmuid")
             End If
+            If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
+            If tblOldSoil.Columns.Contains("Seqn") = True Then tblOldSoil.Columns.Remove("Seqn")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "Name"
             tblOldSoil.Columns.Add(col4)
@@ -221,6 +224,7 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("Name") = True Then tblOldSoil.Columns.Remove("Name")
             If tblOldSoil.Columns.Contains("Stmuid") = True Then tblOldSoil.Columns.Remove("Stmuid")
             If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
+            If tblOldSoil.Columns.Contains("Seqn") = True Then tblOldSoil.Columns.Remove("Seqn")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "S5id"
             DataGridView2.DataSource = tblOldSoil
@@ -237,6 +241,7 @@ Partial Public Class frmLUSoilsSlope
                 If tblOldSoil.Columns.Contains("Name") = True Then tblOldSoil.Columns.Remove("Name")
                 If tblOldSoil.Columns.Contains("Stmuid") = True Then tblOldSoil.Columns.Remove("Stmuid")
                 If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
+                If tblOldSoil.Columns.Contains("Seqn") = True Then tblOldSoil.Columns.Remove("Seqn")
 
                 tblOldSoil.Columns.Add(col3)
                 col3.ColumnName = "Stmuid"
@@ -265,10 +270,12 @@ Partial Public Class frmLUSoilsSlope
             If tblOldSoil.Columns.Contains("Name") = True Then tblOldSoil.Columns.Remove("Name")
             If tblOldSoil.Columns.Contains("Stmuid") = True Then tblOldSoil.Columns.Remove("Stmuid")
             If tblOldSoil.Columns.Contains("S5id") = True Then tblOldSoil.Columns.Remove("S5id")
+            If tblOldSoil.Columns.Contains("Seqn") = True Then tblOldSoil.Columns.Remove("Seqn")
             tblOldSoil.Columns.Add(col3)
             col3.ColumnName = "Stmuid"
+            ' Named before it is added: col4 may still be called Stmuid from the Stmuid+Name option.
+            col4.ColumnName = "Seqn"
             tblOldSoil.Columns.Add(col4)
-            col4.ColumnName = "Stmuid"
             DataGridView2.DataSource = tblOldSoil
             DataGridView2.Refresh()
         End If
@@ -280,8 +287,9 @@ Partial Public Class frmLUSoilsSlope
                                           ByVal e As System.EventArgs) Handles cmdReclassifySlope.Click
         Dim b As Boolean = False
         ' The slope file sits beside the DEM with "slope" prefixed to the DEM file name. For
-        ' example, C:\dem\elev.tif gives C:\dem\slopeelev.tif.
-        Dim slopeFileName As String = Path.GetDirectoryName(g_OSCfg.DEMFolderPath) & "\slope" & Path.GetFileName(g_OSCfg.DEMFolderPath)
+        ' example, C:\dem\elev.tif gives C:\dem\slopeelev.tif. With no DEM there is no name, as
+        ' GetDirectoryName throws on the empty path.
+        Dim slopeFileName As String = If(g_OSCfg.DEMFolderPath.Length = 0, "", Path.GetDirectoryName(g_OSCfg.DEMFolderPath) & "\slope" & Path.GetFileName(g_OSCfg.DEMFolderPath))
         If (g_OSCfg.DEMFolderPath.Length = 0) Then
             Logger.Msg("No DEM specified to use in calculating slope.  Specify the DEM.", "Reclassify Slope")
         Else

@@ -125,13 +125,25 @@ Public Class CheckLayersTests
             Dim sta1 As String = Path.Combine(ws.Root, "stations", "Sta1.csv")
             Dim sta2 As String = Path.Combine(ws.Root, "stations", "Sta2.csv")
             GwlfeWorkspace.WriteWx(sta2, "2", 3, {10, 11})
+            ' Sta3: two years that each lack May; Sta4: the tmin row of February is missing.
+            Dim sta3 As String = Path.Combine(ws.Root, "stations", "Sta3.csv")
+            Dim sta4 As String = Path.Combine(ws.Root, "stations", "Sta4.csv")
+            GwlfeWorkspace.WriteWx(sta3, "3")
+            Dim year As List(Of String) = File.ReadAllLines(sta3).Where(Function(l) Not l.Contains(",may,")).ToList()
+            File.WriteAllLines(sta3, year.Concat(year.Select(Function(l) l.Replace(",2000,", ",2001,"))))
+            GwlfeWorkspace.WriteWx(sta4, "4")
+            File.WriteAllLines(sta4, File.ReadAllLines(sta4).Where(Function(l) Not l.StartsWith("4,tmin,2000,feb")))
             ws.Save()
-            Dim log As String = RunCheck(ws.Plugin, "GWLF_MenuCheckWxDat", New List(Of String), sta1, sta2)
+            Dim log As String = RunCheck(ws.Plugin, "GWLF_MenuCheckWxDat", New List(Of String), sta1, sta2, sta3, sta4)
             Dim problems = ProblemLines(log)
             Assert.StartsWith("Major Data Errors Found", log)
-            Assert.Equal(6, problems.Count)
-            Assert.All(problems, Sub(s) Assert.Contains(" in weather file " & sta2 & " at day 1", s))
+            Assert.Equal(9, problems.Count)
+            Assert.Equal(6, problems.Where(Function(s) s.Contains(" in weather file " & sta2 & " at day 1")).Count)
             Assert.Contains("Major Problem Encountered: MAR Precip in weather file " & sta2 & " at day 11 is -999999 for year 2000. It must be a numeric value. GWLF-E will not run.", problems)
+            For Each yr As String In {"2000", "2001"}
+                Assert.Contains("Major Problem Encountered: One or more months is missing in " & sta3 & " for year " & yr & ". Check the month sequence for this yeaer.", problems)
+            Next
+            Assert.Contains("Major Problem Encountered: TMIN or PRCP rows are missing in weather file " & sta4 & " from line 3. There should be one of each for every TMAX row. GWLF-E will not run.", problems)
         End Using
     End Sub
 

@@ -114,11 +114,11 @@ Public Class ProcessDataTests
     ''' <summary>
     ''' Runs Create GWLF Input on both basins, answering frmPreProcessData with these weather years
     ''' (or, with wdm, the first WDM stations and their whole period) and run name "run"; LS factors
-    ''' by stream density, or with lsFlow by flow accumulation.
+    ''' by stream density, or with lsFlow by flow accumulation. edit changes the form before OK.
     ''' </summary>
     Private Shared Function RunCreateInput(ByVal ws As GwlfeWorkspace, ByVal basins As Integer, ByVal years() As Integer, ByVal aggregate As Boolean,
                                            Optional ByVal wdm As Boolean = False, Optional ByVal saveClips As Boolean = False, Optional ByVal cancel As Boolean = False,
-                                           Optional ByVal lsFlow As Boolean = False) As List(Of String)
+                                           Optional ByVal lsFlow As Boolean = False, Optional ByVal edit As Action(Of Form) = Nothing) As List(Of String)
         Using ui As New UiDriver(Sub(f)
                                      If f.GetType().Name = "frmPreProcessData" Then
                                          If cancel Then
@@ -137,6 +137,7 @@ Public Class ProcessDataTests
                                          UiDriver.Find(Of RadioButton)(f, If(saveClips, "RbtnYes", "RbtnNo")).Checked = True
                                          UiDriver.Find(Of RadioButton)(f, If(lsFlow, "LSFlow", "LSStream")).Checked = True
                                          UiDriver.Find(Of TextBox)(f, "IFN").Text = "run"
+                                         If edit IsNot Nothing Then edit(f)
                                          UiDriver.Click(f, "OK")
                                      ElseIf f.GetType().Name = "frmTimeSeriesSelector" Then
                                          UiDriver.Find(Of ListBox)(f, "lstPrecip").SetSelected(0, True)
@@ -251,6 +252,15 @@ Public Class ProcessDataTests
             Dim basins As Integer = MakeProject(ws, wdmFile:=False)
             Dim seen As List(Of String) = RunCreateInput(ws, basins, {2001, 2003}, aggregate:=False, cancel:=True)
             Assert.Equal({"frmPreProcessData|GWLF Input Parameters|"}, seen.ToArray())
+            ' An irrigation fraction that is no number, or growing months both in one half, is told
+            ' and ends the run as a cancel does.
+            seen = RunCreateInput(ws, basins, {2001, 2003}, aggregate:=False, edit:=Sub(f) UiDriver.Find(Of TextBox)(f, "TextBoxIrrigWater").Text = "")
+            Assert.Equal("MessageBoxForm|Invalid Entry", String.Join("|", seen(1).Split("|"c).Take(2)))
+            seen = RunCreateInput(ws, basins, {2001, 2003}, aggregate:=False, edit:=Sub(f)
+                                                                                      UiDriver.Find(Of CheckBox)(f, "ChkBxOctGrow").Checked = False
+                                                                                      UiDriver.Find(Of CheckBox)(f, "ChkBxJunGrow").Checked = True
+                                                                                  End Sub)
+            Assert.Equal("MessageBoxForm|Growing Season Length", String.Join("|", seen(1).Split("|"c).Take(2)))
             Assert.False(Directory.Exists(Path.Combine(ws.Root, "base", "Models", "GWLF-E", "Runfiles", "run")))
             Assert.Empty(Directory.GetFiles(GW.ClipPath))
         End Using

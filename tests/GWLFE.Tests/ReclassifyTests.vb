@@ -28,7 +28,7 @@ Public Class ReclassifyTests
                                          ElseIf f.GetType().Name = "ReclassifyGrid" Then
                                              oldValues.Add(String.Join(",", Enumerable.Range(1, 6).Select(Function(i) UiDriver.Find(Of TextBox)(f, "OldLu" & i).Text)))
                                              If layer = "Small Grid" Then
-                                                 UiDriver.Find(Of TextBox)(f, "NewLu2").Text = "1"
+                                                 UiDriver.Find(Of TextBox)(f, "NewLu2").Text = If(outFile.EndsWith("third.tif"), "", "1")
                                              Else
                                                  UiDriver.Find(Of TextBox)(f, "NewLu2").Text = "3"
                                                  UiDriver.Find(Of TextBox)(f, "NewLu5").Text = "8"
@@ -42,8 +42,14 @@ Public Class ReclassifyTests
                 layer = "Landuse"
                 outFile = Path.Combine(ws.Root, "second.tif")
                 Assert.True(ws.Host.ClickItem("GWLF_MenuReclassifyLu"))
+                ' A box left blank maps no value: the counts differ, which is told, and no grid is written.
+                layer = "Small Grid"
+                outFile = Path.Combine(ws.Root, "third.tif")
+                Assert.True(ws.Host.ClickItem("GWLF_MenuReclassifyLu"))
+                Assert.Equal("MessageBoxForm|Grid Value Number Mismatch", String.Join("|", ui.Seen.Last().Split("|"c).Take(2)))
+                Assert.False(File.Exists(outFile))
             End Using
-            Assert.Equal({"4,7,,,,", "1,2,4,5,9,"}, oldValues.ToArray())
+            Assert.Equal({"4,7,,,,", "1,2,4,5,9,", "4,7,,,,"}, oldValues.ToArray())
 
             Dim g As New MapWinGIS.Grid
             Assert.True(g.Open(Path.Combine(ws.Root, "first.tif")))

@@ -31,8 +31,10 @@ Public Class LandUseSoilSlopeTests
         ws.Act(Sub() UiDriver.Click(lookup, "OK"))
         Assert.Contains(ws.Click(f, "cmdLUReclassify"), Function(s) s.EndsWith("Land Use reclassification successfully completed!"))
 
-        ws.Choose(f, "cmbDEMGrid", "dem")
         UiDriver.Find(Of RadioButton)(f, "rbMultipleSlope").Checked = True
+        ' Before a DEM is chosen there is nothing to take the slope of, which is told.
+        Assert.Contains(ws.Click(f, "cmdReclassifySlope"), Function(s) s.EndsWith("No DEM specified to use in calculating slope.  Specify the DEM."))
+        ws.Choose(f, "cmbDEMGrid", "dem")
         ws.Choose(f, "cmbClasses", "2")
         ws.Choose(f, "cmbCurentSlopeClass", "1")
         UiDriver.Find(Of TextBox)(f, "txtUpperLimit").Text = "5"
