@@ -736,217 +736,217 @@ Public Class frmAddLayers
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Jan_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Feb_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "March_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "April_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "May_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "June_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "July_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "August_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Sept_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Oct_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Nov_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Dec_N"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Jan_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Feb_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "March_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "April_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "May_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "June_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "July_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "August_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Sept_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Oct_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Nov_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Dec_P"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Jan_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Feb_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "March_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "April_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "May_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "June_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "July_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "August_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Sept_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Oct_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Nov_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)
                 Fld = New MapWinGIS.Field
                 Fld.Name = "Dec_FL"
-                Fld.Type = MapWinGIS.FieldType.INTEGER_FIELD
+                Fld.Type = MapWinGIS.FieldType.DOUBLE_FIELD
                 Fld.Width = 16
                 Fld.Precision = 2
                 InstallFields.Add(Fld)

@@ -341,7 +341,7 @@ Partial Public Class frmLUSoilsSlope
                 Next
                 Try
                     Dim HighValue As Double
-                    Dim distValue As Double = 0
+                    Dim distValue As Double = Double.NaN
                     Dim distSlopeClass As Double = 0
                     Dim newGrid As New Grid
                     ' The grid is created under a bare file name and only written to the DEM
@@ -352,9 +352,8 @@ Partial Public Class frmLUSoilsSlope
                         For j As Integer = 0 To sGrid.Header.NumberCols - 1
                             HighValue = CType(sGrid.Value(j, i), Double)
                             ' The class is only looked up again when a cell differs from the
-                            ' previous cell, so runs of equal slope skip the row scan. Because
-                            ' distValue and distSlopeClass both start at 0, leading cells equal to
-                            ' 0 are written as class 0.
+                            ' previous cell, so runs of equal slope skip the row scan. distValue
+                            ' starts as NaN, which equals no slope, so the first cell is looked up.
                             If distValue <> HighValue Then
                                 If DataGridView3.Rows.Count = 0 Then
                                     ' With no class rows, slopes of 255 or more are copied through

@@ -97,6 +97,7 @@ Public Class LoadLayersTests
     Public Sub LoadDataLayersKeepsTheFormOpenWhileARequiredPathIsEmpty()
         Using ws As New GwlfeWorkspace
             Dim layers = ws.MakeLayers()
+            Dim ptData As String = Path.Combine(ws.Root, "data", "ptdata.dbf")
             ws.Save()
             Dim openAfterOk As Boolean
             Using ui As New UiDriver(Sub(f)
@@ -104,12 +105,15 @@ Public Class LoadLayersTests
                                              For Each kv In Boxes(ws.Root, layers)
                                                  UiDriver.Find(Of TextBox)(f, kv.Key).Text = kv.Value
                                              Next
+                                             UiDriver.Find(Of Button)(f, "BtnOpenPtSrcData").PerformClick()
                                              CType(f, Global.GWLFE.frmAddLayers).ButtonUpdate()
                                              ' The DEM box is emptied after OK was enabled.
                                              UiDriver.Find(Of TextBox)(f, "TxtbxDEM").Text = ""
                                              UiDriver.Click(f, "OK")
                                              openAfterOk = f.Visible
                                              UiDriver.Click(f, "Close")
+                                         ElseIf f.Text = "Save Point Source Data File" Then
+                                             UiDriver.ChooseFiles(f, ptData)
                                          ElseIf UiDriver.MessageText(f).StartsWith("Source paths have been changed") Then
                                              UiDriver.Click(f, "No")
                                          Else
@@ -117,11 +121,17 @@ Public Class LoadLayersTests
                                          End If
                                      End Sub)
                 Assert.True(ws.Host.ClickItem("GWLF_AddGISLayers"))
-                Assert.Equal({"", "You must add all required GIS layer paths to the form.", "Source paths have been changed. Do you want to save these changes?"},
+                Assert.Equal({"", "Do you want to create a new Point Source data file?", "", "You must add all required GIS layer paths to the form.", "A Point Source Data File must be selected.",
+                              "Source paths have been changed. Do you want to save these changes?"},
                              ui.Seen.Select(Function(s) s.Split("|"c)(2)))
             End Using
             Assert.True(openAfterOk)
             Assert.Equal(0, ws.Host.Layers.NumLayers)
+            ' The point-source data file made on the form keeps the decimals of its monthly loads and flows.
+            Dim ptTable As New MapWinGIS.Table
+            Assert.True(ptTable.Open(ptData))
+            Assert.All(Enumerable.Range(1, 36), Sub(i) Assert.Equal(MapWinGIS.FieldType.DOUBLE_FIELD, ptTable.Field(i).Type))
+            ptTable.Close()
         End Using
     End Sub
 

@@ -113,6 +113,7 @@ Public Class LandUseSoilSlopeTests
             Dim statsgo As String = Path.Combine(ws.Root, "statsgo.shp")
             WriteShapes(statsgo, "AREA:D,STATE:C,MUID:C", {Box(-10, 30, 70, 50), Box(-10, -10, 70, 30)}, "1600.0|PA|PA001", "3200.0|PA|PA002")
 
+            ws.Host.AddLayer(WriteGrid(Path.Combine(ws.Root, "flat.tif"), 8, 6, 10, -5, -5, Function(c, r) 10, MapWinGIS.GridDataType.FloatDataType))
             Dim f As Form = OpenStep(ws)
             ReclassifyLandUseAndSlope(ws, f)
             UiDriver.Find(Of RadioButton)(f, "rbnStatsgo").Checked = True
@@ -124,6 +125,13 @@ Public Class LandUseSoilSlopeTests
             Assert.Equal(ExpectedAreas(Function(r) If(r = 0, "PA001", "PA002")), OverlaidAreas(ws))
             Dim report As String = File.ReadAllText(Path.Combine(ws.ProjectFolder, "Watershed", "text", "LandUseSoilSlopeReport.txt"))
             Assert.Contains("PA002", report)
+            ' On a flat DEM every slope is 0, which lies in the first class.
+            ws.Choose(f, "cmbDEMGrid", "flat")
+            Assert.Contains(ws.Click(f, "cmdReclassifySlope"), Function(s) s.EndsWith("Slope reclassification successfully completed!"))
+            Dim reclass As New MapWinGIS.Grid
+            Assert.True(reclass.Open(Path.Combine(ws.Root, "slopeReclass.tif")))
+            Assert.Equal(1.0, CDbl(reclass.Value(0, 0)))
+            reclass.Close()
         End Using
     End Sub
 
